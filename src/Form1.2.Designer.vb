@@ -1,0 +1,60 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FichierToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NouveauToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OuvrirToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents QuitterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnnulerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CouperToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopierToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CollerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents EffacerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AideToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AuSujetDeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnregistrerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnregistrerSousToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LanguesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnglishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FrançaisToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ServiceController1 As System.ServiceProcess.ServiceController
+    Friend WithEvents SplitContainer7 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents Button21 As System.Windows.Forms.Button
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents Accords As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu3notes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Menu4Notes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuNotes9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Renversements As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Renversement1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Renversement2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Renversement3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Renversement4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Renversement5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuNotes11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OctaveToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Octave0 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OctaveMoins1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents OctavePlus1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OctaveMoins2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ContextMenuStrip3 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents Transpo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ContextMenu3Accord As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Tempo_Aff_EventH As System.Windows.Forms.Timer
+    Friend WithEvents Accord1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents MIDIResetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuExportsMIDI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip4 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents CAD_Accord As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Renversements As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Renversement1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Renversement2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Renversement3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Renversement4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Renversement5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OctaveToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_OctavePlus1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_Octave0 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_OctaveMoins1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_OctaveMoins2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ComboMidiOut As System.Windows.Forms.ComboBox
+    Friend WithEvents Timer_Aff_MidiIn As System.Windows.Forms.Timer
+    Friend WithEvents EtendreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_EtendreNote1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_EtendreNote2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_EtendreNote3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_EtendreNote4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CAD_EtendreNote5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EtebdreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EtendreNote1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EtendreNote2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EtendreNote3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EtendreNote4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EtendreNote5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents T_Maj_AutoV As System.Windows.Forms.Timer
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Button28 As System.Windows.Forms.Button
+    Friend WithEvents Métrique As System.Windows.Forms.Label
+    Friend WithEvents Button29 As System.Windows.Forms.Button
+    Friend WithEvents Accord11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord13 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord15 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord16 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord17 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord18 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Accord11_1 As System.Windows.Forms.ToolStripMenuItem
+End Class

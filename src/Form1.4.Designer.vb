@@ -1,0 +1,55 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Accord12_1 As ToolStripMenuItem
+    Friend WithEvents Accord13_1 As ToolStripMenuItem
+    Friend WithEvents Accord14_1 As ToolStripMenuItem
+    Friend WithEvents Accord15_1 As ToolStripMenuItem
+    Friend WithEvents Accord16_1 As ToolStripMenuItem
+    Friend WithEvents Accord17_1 As ToolStripMenuItem
+    Friend WithEvents Accord18_1 As ToolStripMenuItem
+    Friend WithEvents Accord11_2 As ToolStripMenuItem
+    Friend WithEvents Accord12_2 As ToolStripMenuItem
+    Friend WithEvents Accord13_2 As ToolStripMenuItem
+    Friend WithEvents Accord14_2 As ToolStripMenuItem
+    Friend WithEvents Accord15_2 As ToolStripMenuItem
+    Friend WithEvents Accord16_2 As ToolStripMenuItem
+    Friend WithEvents Accord17_2 As ToolStripMenuItem
+    Friend WithEvents Accord18_2 As ToolStripMenuItem
+    Friend WithEvents ErrorProvider1 As ErrorProvider
+    Friend WithEvents ToolStripMenuItem6 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents TimerToutesNotesOff As Timer
+    Friend WithEvents SiteWebToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ComboBox2 As ComboBox
+    Friend WithEvents ComboBox1 As ComboBox
+    Friend WithEvents Button2 As Button
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Répéter As CheckBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Terme As NumericUpDown
+    Friend WithEvents Début As NumericUpDown
+    Friend WithEvents Label26 As Label
+    Friend WithEvents Label25 As Label
+    Friend WithEvents PlayMidi As Button
+    Friend WithEvents StopMidi As Button
+    Friend WithEvents Tempo As NumericUpDown
+    Friend WithEvents Label11 As Label
+    Friend WithEvents BGW As System.ComponentModel.BackgroundWorker
+    Friend WithEvents TimerCTRL As Timer
+    Friend WithEvents PlayToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StopToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripMenuItem
+    Friend WithEvents TabControl4 As TabControl
+    Friend WithEvents Tab_HyperArp As TabPage
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Button32 As Button
+    Friend WithEvents PanelBarreOutil As Panel
+    Friend WithEvents SaveFileDialog2 As SaveFileDialog
+    Friend WithEvents TabControl5 As TabControl
+    Friend WithEvents Magneto1 As TabPage
+    Friend WithEvents Magneto2 As TabPage
+    Friend WithEvents Magneto3 As TabPage
+End Class
