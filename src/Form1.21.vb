@@ -435,7 +435,7 @@ Partial Public Class Form1
             ' same whether or not the send fails.
             NoteAEtéJouée = True
         Catch excep As System.Exception
-            MessageHV.TypBouton = "OK"
+            MessageHV.PTypBouton = "OK"
             If LangueIHM = "fr" Then
                 MessageHV.PTitre = "Problème de ressource MIDI"
                 MessageHV.PContenuMess = "Warning : détection d'une erreur dans procédure JouerNote2" & vbCrLf & "- Message  : " & excep.Message & vbCrLf & "- Votre sortie MIDI pourrait être occupé par une autre application" & vbCrLf & "- Essayer de choisir une autre sortie MIDI"

@@ -1,0 +1,9 @@
+' Fenêtre Vue des notes.
+Public Class VisuN
+    Inherits Form
+
+    Public Sub New()
+        Text = "Vue des notes"
+    End Sub
+
+End Class
