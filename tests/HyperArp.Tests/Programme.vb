@@ -1,0 +1,46 @@
+Imports System.Reflection
+
+' Aide des tests : démarre la fenêtre principale comme le programme, appelle ses membres privés,
+' et répond aux boîtes MessageHV.
+Public Module Programme
+
+    Private Const Drapeaux As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Public Function Démarrer() As HyperArp.Form1
+        Dim f As New HyperArp.Form1()
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Public Function Appeler(ByVal f As Object, ByVal Nom As String, ParamArray Args() As Object) As Object
+        Dim m As MethodInfo = f.GetType().GetMethods(Drapeaux).First(Function(x) x.Name = Nom AndAlso x.GetParameters().Length = Args.Length)
+        Return m.Invoke(f, Args)
+    End Function
+
+    Public Function Champ(ByVal f As Object, ByVal Nom As String) As Object
+        Return f.GetType().GetField(Nom, Drapeaux).GetValue(f)
+    End Function
+
+    Public Sub FixerChamp(ByVal f As Object, ByVal Nom As String, ByVal Valeur As Object)
+        f.GetType().GetField(Nom, Drapeaux).SetValue(f, Valeur)
+    End Sub
+
+    ' Ferme chaque MessageHV qui s'ouvre en donnant la réponse ; rend la liste des textes montrés.
+    Public Function RépondreDialogues(ByVal Réponse As String) As List(Of String)
+        Dim Textes As New List(Of String)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each m In Application.OpenForms.OfType(Of HyperArp.MessageHV)().ToList()
+                                   If m.Visible Then
+                                       Textes.Add(m.PContenuMess)
+                                       m.PSortie = Réponse
+                                       m.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return Textes
+    End Function
+
+End Module
