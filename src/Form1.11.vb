@@ -849,6 +849,8 @@ Partial Public Class Form1
 
         End If
 
+        Maj_AccordCadence(indice) ' substitutions et modulations de l'accord cliqué
+
         ' Ctrl + left click plays the chord in the key taken from the first word of ComboBox1, but
         ' only if a MIDI output is listed.
         If e.Button = MouseButtons.Left And My.Computer.Keyboard.CtrlKeyDown = True Then

@@ -214,6 +214,10 @@ Partial Public Class Form1
 
                 End If
 
+            ElseIf Reflection.Assembly.GetEntryAssembly() Is Reflection.Assembly.GetExecutingAssembly() AndAlso My.Application.CommandLineArgs.Count >= 1 Then
+                ' Outside ClickOnce, the file comes as the first command-line argument.
+                FichierEntréSurClic = My.Application.CommandLineArgs(0)
+                Ouvrir2()
             End If
         Catch ex As Exception
         End Try

@@ -234,7 +234,8 @@ Partial Public Class Form1
                             Num_octave = LN
                         End If
 
-                        SortieMidi(ChoixSortieMidi).SendNoteOn(System.Convert.ToByte(CanalEcoute.Text), numtstr, System.Convert.ToInt32(VéloEcoute.Value))
+                        SortieMidi(ChoixSortieMidi).SendNoteOn(System.Convert.ToByte(CanalEcoute.Text) - 1, numtstr, System.Convert.ToInt32(VéloEcoute.Value))
+                        AccordJouerPiano.Notes.Add(numtstr)
                         Nnotessansoctave = Det_NoteSansOctave(Trim(Carctliste(il)))
 
                     Next

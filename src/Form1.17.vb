@@ -399,7 +399,7 @@ Partial Public Class Form1
 
     ReadOnly Property Récup_ExportCTRL As Boolean
         Get
-            Dim result As Boolean = ExportCTRL
+            Dim result As Boolean = ExporterCTRL
             Return result
         End Get
     End Property

@@ -314,9 +314,10 @@ Partial Public Class Form1
         TabTonalitésMineurs.Add("G Minor")
         TabTonalitésMineurs.Add("C Minor")
         TabTonalitésMineurs.Add("F Minor")
-        ' Always uses the English tables, whatever LangueIHM holds. An unmatched tonaMaj throws
-        ' the same way as in Det_TonaMinCours3.
+        ' The key is looked up in the English then the French names; the minor note returned is
+        ' English. An unmatched tonaMaj throws the same way as in Det_TonaMinCours3.
         idx = TabTonalités.IndexOf(Trim(tonaMaj))
+        If idx = -1 Then idx = TabToniques.IndexOf(Trim(tonaMaj))
         chaine = TabTonalitésMineurs.Item(idx)
         res = Split(chaine, " ")
         Return res(0)

@@ -125,6 +125,7 @@ Partial Public Class Form1
 
             Init_Fichier()
 
+            Horloge1 = New Midi.Clock(CSng(Tempo.Value))
             CréationRegistry()
 
 

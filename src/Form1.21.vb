@@ -210,16 +210,16 @@ Partial Public Class Form1
         End If
 
         For c = FirstC To LastC
-            Macc = Trim(Grid2.Cell(2, c).Text)
-            If Macc <> "" Then
+            Macc = Trim(TableEventH(c, 1, 1).Accord)
+            If Trim(Grid2.Cell(2, c).Text) <> "" Then
                 Dim Yacc() As String  'Accord
 
                 Yacc = Macc.Split(" ")
                 ' Transposer_Note handles both directions, so Num may be negative here, unlike
                 ' Transposer.
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
-                Grid2.Cell(2, c).Text = Join(Yacc, " ")
-                TableEventH(c, 1, 1).Accord = Trim(Grid2.Cell(2, c).Text)
+                TableEventH(c, 1, 1).Accord = Trim(Join(Yacc, " "))
+                Grid2.Cell(2, c).Text = TradAcc_AnglLat(TableEventH(c, 1, 1).Accord)
 
                 Yacc = TableEventH(c, 1, 1).Mode.Split(" ")
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
@@ -378,7 +378,7 @@ Partial Public Class Form1
         mélodie = TableEventH(m, 1, 1).Accord.Split(" ")
         mélodie(0) = TradDB(mélodie(0), alteration)
         TableEventH(m, 1, 1).Accord = Join(mélodie, " ")
-        Grid2.Cell(2, m).Text = Trim(TableEventH(m, 1, 1).Accord)
+        Grid2.Cell(2, m).Text = TradAcc_AnglLat(Trim(TableEventH(m, 1, 1).Accord))
 
         mélodie = TableEventH(m, 1, 1).Gamme.Split(" ")
         mélodie(0) = TradDB(mélodie(0), alteration)

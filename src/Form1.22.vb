@@ -248,7 +248,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub TabControl4_Deselected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControl4.Deselected
         ' Fires when a user deselects a tab.
-        PIANOROLLNPréced = e.TabPageIndex - 1
+        PIANOROLLNPréced = Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, e.TabPageIndex)
     End Sub
 
     Private Sub TabControl4_Selected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControl4.Selected
@@ -261,12 +261,12 @@ Partial Public Class Form1
         'Copie de la notelist de l'onglet précédent vers l'onglet actuel
 
         Dim C As Integer
-        ' Only piano rolls 0 to 4 (tab pages 1 to 5) take part. Leaving or entering any other page
-        ' copies nothing.
+        ' Only piano rolls 0 to 4 (tab pages 1 to 3, 5 and 6) take part. Leaving or entering any
+        ' other page copies nothing.
         Dim nb_pistes As Integer = 5
 
         B = PIANOROLLNPréced
-        C = e.TabPageIndex - 1
+        C = Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, e.TabPageIndex)
 
         If B >= 0 And B < nb_pistes And C >= 0 And C < nb_pistes Then
 

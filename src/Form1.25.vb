@@ -1,23 +1,214 @@
+Imports System.IO
+Imports FlexCell
+
 Partial Public Class Form1
 
     ' Fichiers projet : Nouveau, Ouvrir, Enregistrer, Quitter.
 
+    ' Retour = "OK" quand un nouveau projet est demandé, RetourSTR = sa signature (lus par
+    ' NouveauAvecSignatireToolStripMenuItem_Click).
     Private Retour As String = ""
     Private RetourSTR As String = ""
 
+    ' Texte du projet au dernier Nouveau, Ouvrir ou Enregistrer : NouveauConfirm ne demande
+    ' d'enregistrer que si le projet en cours en diffère.
+    Private ProjetEnregistré As String = ""
+
+    '------------------------------------ MENUS --------------------------------------------
+
+    Private Sub Standard_Click(sender As Object, e As EventArgs) Handles Standard.Click
+        Button11_Click_3(sender, e)
+    End Sub
+
+    Private Sub Quick_Blues_Click(sender As Object, e As EventArgs) Handles Quick_Blues.Click
+        NouveauProjet()
+        If Retour = "OK" Then QuickBluesToolStripMenuItem1_Click(sender, e)
+    End Sub
+
+    Private Sub QuitterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuitterToolStripMenuItem.Click
+        ' Form1_FormClosed écrit le registre, ferme le MIDI et efface le dossier temporaire.
+        Me.Close()
+    End Sub
+
+    Private Sub Form1_Shown_Projet(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Projet de départ : rien à enregistrer tant qu'il n'est pas modifié.
+        If ProjetEnregistré = "" Then ProjetEnregistré = Det_TexteProjet()
+    End Sub
+
+    '------------------------------------ NOUVEAU ------------------------------------------
+
     Private Function NouveauConfirm() As MsgBoxResult
-        Return MsgBoxResult.No
+        If Det_TexteProjet() = ProjetEnregistré Then Return MsgBoxResult.No
+        Cacher_FormTransparents()
+        If LangueIHM = "fr" Then
+            Return MsgBox("Le projet en cours a été modifié. Voulez-vous l'enregistrer ?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "HyperArp")
+        Else
+            Return MsgBox("The current project has changed. Do you want to save it?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "HyperArp")
+        End If
     End Function
+
     Private Sub NouveauProjet()
+        Cacher_FormTransparents()
+        Retour = "OK"
+        Select Case NouveauConfirm()
+            Case MsgBoxResult.Yes
+                Enregistrer()
+            Case MsgBoxResult.Cancel
+                Retour = ""
+        End Select
+        RetourSTR = "4/4"
+        NouveauAvecSignatireToolStripMenuItem_Click(Nothing, Nothing)
+        If Retour = "OK" Then
+            ' Le nouveau projet n'a pas de fichier : Enregistrer demandera un nom.
+            FichierEnreg = ""
+            IndicateurEnreg = False
+            Me.Text = "HyperArp"
+            ProjetEnregistré = Det_TexteProjet()
+        End If
     End Sub
+
+    '------------------------------------ OUVRIR -------------------------------------------
+
+    ''' <summary>
+    ''' Ouvre FichierEntréSurClic s'il est donné (fichier passé au démarrage), sinon le demande ;
+    ''' la lecture est celle de Ouvrir.
+    ''' </summary>
     Private Sub Ouvrir2()
+        Ouvrir()
+        FichierEntréSurClic = ""
+        If FichierOuvrir <> "" Then ProjetEnregistré = Det_TexteProjet()
     End Sub
+
+    '------------------------------------ ENREGISTRER --------------------------------------
+
+    ''' <summary>
+    ''' Ecrit FichierEnreg : une ligne par enregistrement lu par Ouvrir, champs séparés par des
+    ''' virgules, chaque ligne entourée d'un caractère à chaque bout (WriteLine met des guillemets,
+    ''' que ReadLine enlève).
+    ''' </summary>
     Private Sub EnregistrerSous()
+        Dim Lignes As List(Of String) = Det_LignesProjet()
+        Dim NumFich As Integer = FreeFile()
+
+        Try
+            FileOpen(NumFich, FichierEnreg, OpenMode.Output)
+            For Each Ligne As String In Lignes
+                WriteLine(NumFich, Ligne)
+            Next
+            FileClose(NumFich)
+            ProjetEnregistré = Join(Lignes.ToArray, vbCrLf)
+
+        Catch ex As Exception
+            FileClose(NumFich)
+            If LangueIHM = "fr" Then
+                MessageHV.PTitre = "Avertissement"
+                MessageHV.PContenuMess = "Erreur interne : procédure EnregistrerSous : " & ex.Message
+            Else
+                MessageHV.PTitre = "Warning"
+                MessageHV.PContenuMess = "Internal Error : procédure EnregistrerSous : " & ex.Message
+            End If
+            MessageHV.PTypBouton = "OK"
+            Cacher_FormTransparents()
+            MessageHV.ShowDialog()
+        End Try
     End Sub
-    Private Function Création_CTemp() As String
-        Return ""
+
+    Private Function Det_TexteProjet() As String
+        Return Join(Det_LignesProjet().ToArray, vbCrLf)
     End Function
+
+    ''' <summary>Les lignes du fichier projet, dans l'ordre des cas de Ouvrir.</summary>
+    Private Function Det_LignesProjet() As List(Of String)
+        Dim Lignes As New List(Of String)
+        Dim L As String
+        Dim i, r, c As Integer
+
+        Lignes.Add("ListSyst,Tempo " & CInt(Tempo.Value) & ",Métrique " & Trim(Métrique.Text) & ",Debut " & CInt(Début.Value) & ",Fin " & CInt(Terme.Value) _
+                   & ",Repeter " & Répéter.Checked & ",TopRow " & listPIANOROLL(0).PTopRow & ",Accent " & RadioButton4.Checked)
+
+        ' Lignes 1 (marqueurs), 2 (accords) et 3 (répétitions) de Grid2, puis la variation de
+        ' chaque colonne.
+        Lignes.Add("ListMarq" & Det_LigneGrid2(1))
+        Lignes.Add("ListChiffAcc" & Det_LigneGrid2(2))
+        Lignes.Add("ListRepet" & Det_LigneGrid2(3))
+        L = "ListMagnetos"
+        For i = 1 To Grid2.Cols - 1
+            L = L & "," & IdentVariation(i)
+        Next
+        Lignes.Add(L)
+
+        ' Les 42 blocs.
+        Lignes.Add("ListMute" & Join(PisteMute.Select(Function(o) "," & o.Checked).ToArray, ""))
+        Lignes.Add("ListPRG" & Join(PistePRG.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListMotifs" & Join(PisteMotif.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListDurees" & Join(PisteDurée.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListOctaves" & Join(PisteOctave.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListDyn" & Join(PisteDyn.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListSouches" & Join(PisteSouche.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListRetards" & Join(PisteRetard.Select(Function(o) "," & o.SelectedIndex).ToArray, ""))
+        Lignes.Add("ListDelay" & Join(PisteDelay.Select(Function(o) "," & o.Checked).ToArray, ""))
+        Lignes.Add("ListDébutSouche" & Join(PisteDébut.Select(Function(o) "," & o.Checked).ToArray, ""))
+        Lignes.Add("ListRadio1" & Join(PisteRadio1.Select(Function(o) "," & o.Checked).ToArray, ""))
+        Lignes.Add("ListRadio2" & Join(PisteRadio2.Select(Function(o) "," & o.Checked).ToArray, ""))
+        Lignes.Add("ListRadio3" & Join(PisteRadio3.Select(Function(o) "," & o.Checked).ToArray, ""))
+
+        ' Grilles Perso : "*" = note écrite, "c" = case seulement colorée (MAJ_Specific).
+        For i = 0 To MotifsPerso.Count - 1
+            L = "ListSpecific," & i
+            For r = 1 To MotifsPerso(i).Rows - 1
+                For c = 1 To MotifsPerso(i).Cols - 1
+                    If Trim(MotifsPerso(i).Cell(r, c).Text) = "*" Then
+                        L = L & ",*;" & r & ";" & c
+                    ElseIf MotifsPerso(i).Cell(r, c).BackColor.ToArgb = Couleur_Notes.ToArgb Then
+                        L = L & ",c;" & r & ";" & c
+                    End If
+                Next
+            Next
+            Lignes.Add(L)
+        Next
+
+        For i = 0 To 60
+            With TableEventH(i, 1, 1)
+                If .Ligne <> -1 Then
+                    Lignes.Add("EventH," & i & "," & .Ligne & "," & .Position & "," & .Marqueur & "," & .Tonalité & "," & .Accord & "," & .Mode _
+                               & "," & .Degré & "," & .NumAcc & "," & .NumMagnéto & "," & .Répet)
+                End If
+            End With
+        Next
+
+        For i = 0 To UBound(TZone)
+            With TZone(i)
+                Lignes.Add("Zone," & i & "," & .DébutZ & "," & .TermeZ & "," & .NoteRacine & "," & .Racine & "," & .OctaveRacine _
+                           & "," & CInt(.OctavePlus1) & "," & CInt(.OctaveMoins1) & "," & .VoixAsso_OctaveMoins1 & "," & .VoixAsso_OctavePlus1 _
+                           & "," & .ComboVoixAInd & "," & .ComboVoixBInd)
+            End With
+        Next
+
+        Lignes.Add(listPIANOROLL(0).Det_LigneNotes())
+
+        Return Lignes
+    End Function
+
+    Private Function Det_LigneGrid2(Ligne As Integer) As String
+        Dim L As String = ""
+        For i As Integer = 1 To Grid2.Cols - 1
+            L = L & "," & Grid2.Cell(Ligne, i).Text
+        Next
+        Return L
+    End Function
+
+    '------------------------------------ DOSSIER TEMPORAIRE -------------------------------
+
+    ''' <summary>Crée au besoin le dossier temporaire du programme et rend son chemin.</summary>
+    Private Function Création_CTemp() As String
+        Dim Chemin As String = Path.Combine(Path.GetTempPath(), "HyperArp_" & Process.GetCurrentProcess().Id)
+        Directory.CreateDirectory(Chemin)
+        Return Chemin
+    End Function
+
     Private Sub Effacer_CTemp()
+        Dim Chemin As String = Path.Combine(Path.GetTempPath(), "HyperArp_" & Process.GetCurrentProcess().Id)
+        If Directory.Exists(Chemin) Then Directory.Delete(Chemin, True)
     End Sub
 
 End Class

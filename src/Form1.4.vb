@@ -35,6 +35,12 @@ Partial Public Class Form1
                 LangueIHM = "en"
             End If
         End If
+        ' La langue choisie au menu Languages, gardée à la fermeture (Langue\Langue), prime.
+        Keyvaleur = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\CalquesMIDI\HyperArp\Langue", "Langue", Nothing))
+        If Keyvaleur <> Nothing Then LangueIHM = If(Trim(Keyvaleur) = "fr", "fr", "en")
+        Langue = LangueIHM
+        EnglishToolStripMenuItem.Checked = (Langue = "en")
+        FrançaisToolStripMenuItem.Checked = (Langue = "fr")
         '1)chemin de ouvrir -----------------------------------------
         Keyvaleur = CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\CalquesMIDI\HyperArp\Chemins", "CheminFichierOuvrir", Nothing))
         ' Each path setting follows the same rule: read it, or store My Documents and use that.

@@ -34,12 +34,13 @@ Partial Public Class Form1
             OpenFileDialog1.Filter = "HyperArp Files (*.zic4)|*.zic4"
             FichierOuvrir = ""
 
-            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+            ' A file given at start (FichierEntréSurClic, set for Ouvrir2) is opened without the dialog.
+            If FichierEntréSurClic <> "" OrElse OpenFileDialog1.ShowDialog() = DialogResult.OK Then
                 Cursor.Current = Cursors.WaitCursor
 
-                FichierOuvrir = OpenFileDialog1.FileName 'RECUPERE LE NOM DU FICHIER AVEC SON CHEMIN
+                FichierOuvrir = If(FichierEntréSurClic <> "", FichierEntréSurClic, OpenFileDialog1.FileName) 'RECUPERE LE NOM DU FICHIER AVEC SON CHEMIN
 
-                CheminFichierOuvrir = OpenFileDialog1.FileName   'RECUPERE LE NOM DU FICHIER AVEC SON CHEMIN
+                CheminFichierOuvrir = FichierOuvrir   'RECUPERE LE NOM DU FICHIER AVEC SON CHEMIN
 
                 NomFichier = Dir(FichierOuvrir, FileAttribute.Normal)
 

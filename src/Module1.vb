@@ -8,6 +8,10 @@ Module Module1
     ' Couleurs des onglets Variation 1..7 (remplies par MajTabCoulVariations).
     Public TabCoulMagneto(6) As Color
 
+    ' Couleurs des zones de tessiture TZone(0..12) et hors zone (remplies par MajTabCoulZone).
+    Public TabCoulZone(12) As Color
+    Public TabCoulHorsZone As Color
+
     ' Couleurs des accords des tables.
     Public Couleur_Accord_Majeur As Color = Color.LightSteelBlue
     Public Couleur_Accord_Mineur As Color = Color.Thistle

@@ -1,0 +1,122 @@
+Imports System.IO
+Imports System.Reflection
+
+' Les éditeurs des onglets : piano rolls, mixage, motifs Perso.
+Public Class EditeursTests
+
+    ' Un clic gauche sur la cellule (Ligne, Col) d'une grille, comme la souris le donne.
+    Private Sub Cliquer(ByVal G As FlexCell.Grid, ByVal Ligne As Integer, ByVal Col As Integer)
+        Dim x As Integer = 0, y As Integer = 0
+        For c As Integer = 0 To Col - 1 : x += G.Column(c).Width : Next
+        For r As Integer = 0 To Ligne - 1 : y += G.Row(r).Height : Next
+        Dim OnMouseDown As MethodInfo = GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+        OnMouseDown.Invoke(G, New Object() {New MouseEventArgs(MouseButtons.Left, 1, x + 3, y + 3, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub NotesDuProjetVontAuPianoRoll0()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "editeurs-notes.zic4")
+        File.WriteAllLines(Fichier, {"""EventH,1,1,1.1.1,,C Maj,C,C Maj,0,1,1,1""", """Notes,60;0;4;100,67;16;8;90"""})
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        Try
+            Programme.FixerChamp(f, "FichierEntréSurClic", Fichier)
+            Programme.Appeler(f, "Ouvrir")
+            Dim Roll As HyperArp.PianoRoll = f.listPIANOROLL(0)
+            Assert.Equal(2, Roll.ListCCC.Count)
+            Assert.Equal(67, Roll.ListCCC(1).Hauteur)
+            Assert.Equal(16, Roll.ListCCC(1).Début)
+            Assert.Equal("Notes,60;0;4;100,67;16;8;90", Roll.Det_LigneNotes())
+        Finally
+            f.Close()
+            File.Delete(Fichier)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TranspositionDesNotesDansLesMesuresChoisies()
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        Try
+            Dim Roll As HyperArp.PianoRoll = f.listPIANOROLL(0)
+            ' Une note en mesure 1, une en mesure 2.
+            Roll.Charger_Notes("Notes,120;0;4;100,60;16;4;100")
+            Assert.False(Roll.Pré_VérifTransp(1, 1, 8))
+            Assert.True(Roll.Pré_VérifTransp(2, 2, 8))
+            Roll.ActionTransposer(2, 2, 8)
+            Assert.Equal("Notes,120;0;4;100,68;16;4;100", Roll.Det_LigneNotes())
+            Roll.AnnulerData2()
+            Assert.Equal(60, Roll.ListCCC(1).Hauteur)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub VolumeDuMixageLuParLeMoteur()
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        Try
+            f.Mix.PisteVolume(2).Value = 64
+            Assert.Equal("64", f.Récup_Volume(2))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InterrupteursDuMixage()
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        Try
+            Dim Mix As HyperArp.Mixage = f.Mix
+            Assert.False(Mix.PisteVolume(0).Enabled)
+            Mix.AutorisVol.Checked = True
+            Mix.AutorisVol_MouseClick(Mix.AutorisVol, Nothing)
+            Assert.True(Mix.PisteVolume(0).Enabled)
+            Assert.True(Mix.Send.Enabled)
+            Assert.False(Mix.PisteVolume(6).Enabled)
+            Mix.AutresV.Checked = True
+            Assert.True(Mix.PisteVolume(6).Enabled)
+            ' Retirer l'autorisation décoche AutresV, qui coupe aussi les autres volumes.
+            Mix.AutorisVol.Checked = False
+            Mix.AutorisVol_MouseClick(Mix.AutorisVol, Nothing)
+            Assert.False(Mix.AutresV.Checked)
+            Assert.False(Mix.PisteVolume(6).Enabled)
+            Assert.False(Mix.PisteVolume(0).Enabled)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClicSurUnPasPersoEcritEtoile()
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        Try
+            Dim G As FlexCell.Grid = f.MotifsPerso(0)
+            Cliquer(G, 2, 3)
+            Assert.Equal("*", G.Cell(2, 3).Text)
+            Assert.Equal(HyperArp.Couleur_Notes.ToArgb, G.Cell(2, 3).BackColor.ToArgb)
+            Cliquer(G, 2, 3)
+            Assert.Equal("", G.Cell(2, 3).Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+End Class
+
+Public Class DiagEditeurs
+    <Fact>
+    Public Sub Diag()
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each m In Application.OpenForms.OfType(Of HyperArp.MessageHV)().ToList()
+                                   If m.Visible Then
+                                       Console.Error.WriteLine("MSG: " & m.PContenuMess)
+                                       m.PSortie = "OK"
+                                       m.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        f.Close()
+    End Sub
+End Class

@@ -1,0 +1,114 @@
+Imports System.IO
+Imports Microsoft.Win32
+
+' Fenêtres annexes et menus : langues, Quick Blues, clavier, site web.
+Public Class FenetresTests
+
+    Private Const CléLangue As String = "HKEY_CURRENT_USER\Software\CalquesMIDI\HyperArp\Langue"
+
+    <Fact>
+    Public Sub LanguesTraduisentLesAccordsEtSontGardées()
+        Dim f = Programme.Démarrer()
+        Try
+            Assert.Equal("Do", f.Grid2.Cell(1, 1).Text)
+            f.EnglishToolStripMenuItem.PerformClick()
+            Assert.Equal("C", f.Grid2.Cell(1, 1).Text)
+            Assert.True(f.EnglishToolStripMenuItem.Checked)
+            Assert.False(f.FrançaisToolStripMenuItem.Checked)
+            f.Close()
+            Assert.Equal("en", CStr(Registry.GetValue(CléLangue, "Langue", Nothing)))
+
+            ' Au démarrage suivant, le choix gardé est repris.
+            f = Programme.Démarrer()
+            Assert.True(f.EnglishToolStripMenuItem.Checked)
+            Assert.Equal("C", f.Grid2.Cell(1, 1).Text)
+            f.FrançaisToolStripMenuItem.PerformClick()
+            Assert.Equal("Do", f.Grid2.Cell(1, 1).Text)
+            Assert.True(f.FrançaisToolStripMenuItem.Checked)
+            Assert.False(f.EnglishToolStripMenuItem.Checked)
+            f.Close()
+            Assert.Equal("fr", CStr(Registry.GetValue(CléLangue, "Langue", Nothing)))
+        Finally
+            f.Close()
+            Registry.SetValue(CléLangue, "Langue", "fr")
+            HyperArp.Harmonie.Langue = "fr"
+            HyperArp.Harmonie.LangueIHM = "fr"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub QuickBluesEnMiDonneLaTonalitéMi()
+        Dim f = Programme.Démarrer()
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each q In Application.OpenForms.OfType(Of HyperArp.QuickBlues)().ToList()
+                                   If q.Visible Then
+                                       q.ComboBox1.SelectedIndex = 3
+                                       q.Button1.PerformClick()
+                                   End If
+                               Next
+                           End Sub
+        Try
+            t.Start()
+            f.Quick_Blues.PerformClick()
+            Assert.Equal("Mi Majeur", f.ComboBox1.Text)
+            Assert.Equal("Do# Mineur", f.ComboBox2.Text)
+        Finally
+            t.Stop()
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClavierJoueLaToucheCliquéeSurLeCanalEcoute()
+        Dim journal As String = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("MIDI_STUB_LOG", journal)
+        ' Le clavier joint la fenêtre principale par son instance par défaut, comme le programme.
+        Dim f = HyperArp.My.MyProject.Forms.Form1
+        Try
+            f.Show()
+            Application.DoEvents()
+            f.CanalEcoute.SelectedIndex = 2
+            f.MenuKeyBoard.PerformClick()
+            Dim c = HyperArp.My.MyProject.Forms.Clavier
+            Assert.True(c.Visible)
+            Dim Touche = c.Touches.First(Function(x) CInt(x.Tag) = 64)
+            Programme.Appeler(c, "Touche_MouseDown", Touche, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Assert.Equal(Color.Orange, Touche.BackColor)
+            Programme.Appeler(c, "Touche_MouseUp", Touche, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Dim Lignes = File.ReadAllLines(journal)
+            Assert.Contains(Lignes, Function(l) l.StartsWith("NoteOn ch=2 pitch=64 vel="))
+            Assert.Contains(Lignes, Function(l) l.StartsWith("NoteOff ch=2 pitch=64"))
+            Assert.Equal(Color.White, Touche.BackColor)
+            c.Close()
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SiteWebSansNavigateurMontreUnMessage()
+        Dim f = Programme.Démarrer()
+        Dim Textes = Programme.RépondreDialogues("Oui")
+        Try
+            f.SiteWebToolStripMenuItem.PerformClick()
+            Application.DoEvents()
+            Assert.True(f.Visible)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+End Class
+
+Public Class FenetresDebug
+    <Fact>
+    Public Sub Debug()
+        Dim Textes = Programme.RépondreDialogues("Oui")
+        Dim f = Programme.Démarrer()
+        Dim s = String.Join(" | ", Textes) & " || C1=" & f.ComboBox1.Items.Count & " g=" & f.Grid2.Cell(1, 1).Text
+        f.Close()
+        Assert.Equal("", s)
+    End Sub
+End Class

@@ -1,0 +1,190 @@
+Imports System.IO
+Imports System.Reflection
+
+' Le moteur d'arpèges (MainArp.CalculArp) et l'export MIDI (Fichiers > Export MIDI, Export Modèle MIDI).
+Public Class MoteurTests
+
+    ' Grille de quatre accords, deux mesures chacun : C, A m, F, G 7 ; plage 1..8, tempo 100.
+    Private Function Démarrer4Accords() As HyperArp.Form1
+        Dim f = Programme.Démarrer()
+        Dim Accords() As String = {"C", "A m", "F", "G 7"}
+        For i As Integer = 0 To 3
+            Programme.Appeler(f, "EcritureAccordDsGrid2", Accords(i), 2 * i + 1)
+        Next
+        f.Maj_Répétition()
+        f.Grid2.Cell(3, 7).Text = "2"
+        f.Terme.Value = 8
+        f.Tempo.Value = 100
+        Return f
+    End Function
+
+    ' Notes MIDI de l'accord i de la plage, comme le voicing les donne.
+    Private Function NotesAccord(ByVal f As HyperArp.Form1, ByVal i As Integer) As List(Of Integer)
+        Return Split(Split(f.Récup_notesAcc2, ",")(i), " ").Select(Function(n) HyperArp.Harmonie.ValNoteCubase.IndexOf(UCase(n))).OrderBy(Function(n) n).ToList()
+    End Function
+
+    ' Répond au dialogue d'enregistrement de d : Chemin, ou Annuler si Chemin est Nothing.
+    Private Sub RépondreFichier(ByVal d As FileDialog, ByVal Chemin As String)
+        Dim Champ = Function(Nom As String) GetType(FileDialog).GetField(Nom, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim fo As Form = Champ("form")
+                               If fo Is Nothing OrElse Not fo.Visible Then Exit Sub
+                               t.Stop()
+                               If Chemin Is Nothing Then
+                                   CType(Champ("cancelButton"), Button).PerformClick()
+                               Else
+                                   CType(Champ("fileNameComboBox"), ComboBox).Text = Chemin
+                                   CType(Champ("openSaveButton"), Button).PerformClick()
+                               End If
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' Les pistes d'un fichier MIDI standard : pour chacune, ses messages (tic absolu, octets).
+    Private Function LireMidi(ByVal Chemin As String) As List(Of List(Of Tuple(Of Long, Byte())))
+        Dim b() As Byte = File.ReadAllBytes(Chemin)
+        Dim Pistes As New List(Of List(Of Tuple(Of Long, Byte())))
+        Dim p As Integer = 14
+        Dim Vlq = Function() As Long
+                      Dim v As Long = 0
+                      Do
+                          v = (v << 7) Or (b(p) And 127)
+                          p += 1
+                      Loop While b(p - 1) >= 128
+                      Return v
+                  End Function
+        Assert.Equal("MThd", Text.Encoding.ASCII.GetString(b, 0, 4))
+        For k As Integer = 1 To b(10) * 256 + b(11)
+            Assert.Equal("MTrk", Text.Encoding.ASCII.GetString(b, p, 4))
+            Dim Fin As Integer = p + 8 + ((b(p + 4) * 256 + b(p + 5)) * 256 + b(p + 6)) * 256 + b(p + 7)
+            Dim Msgs As New List(Of Tuple(Of Long, Byte()))
+            Dim Tic As Long = 0
+            p += 8
+            Do While p < Fin
+                Tic += Vlq()
+                Dim Début As Integer = p
+                If b(p) = &HFF Then
+                    p += 2
+                    Dim l As Integer = Vlq()
+                    p += l
+                Else
+                    p += IIf((b(p) And &HF0) = &HC0, 2, 3)
+                End If
+                Msgs.Add(Tuple.Create(Tic, b.Skip(Début).Take(p - Début).ToArray()))
+            Loop
+            Pistes.Add(Msgs)
+        Next
+        Return Pistes
+    End Function
+
+    Private Function NotesOn(ByVal Piste As List(Of Tuple(Of Long, Byte()))) As List(Of Tuple(Of Long, Byte()))
+        Return Piste.Where(Function(m) (m.Item2(0) And &HF0) = &H90).ToList()
+    End Function
+
+    <Fact>
+    Public Sub ExportMidiEcritLesArpègesDesBlocs()
+        Dim f = Démarrer4Accords()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
+        Dim Textes = Programme.RépondreDialogues("Oui")
+        RépondreFichier(f.SaveFileDialog1, Fichier)
+        f.MenuExportsMIDI.PerformClick()
+
+        Dim Pistes = LireMidi(Fichier)
+        ' Piste du tempo, puis une piste par bloc actif de la variation 1 (les six).
+        Assert.Equal(7, Pistes.Count)
+        Assert.Contains(Pistes(0), Function(m) m.Item2(1) = &H51 AndAlso m.Item2(3) * 65536 + m.Item2(4) * 256 + m.Item2(5) = 600000)
+        Dim Bloc1 = Pistes(1)
+        Assert.Contains(Bloc1, Function(m) m.Item2(0) = &HC0 AndAlso m.Item2(1) = 0)
+        Assert.Contains(Bloc1, Function(m) m.Item2(0) = &HB0 AndAlso m.Item2(1) = 10 AndAlso m.Item2(2) = 64)
+        ' ArpMotif 1 en croches (240 tics), transposé de +7, vélocité 95, sur le canal de la piste 1.
+        Dim Notes = NotesOn(Bloc1)
+        Assert.All(Notes, Sub(m) Assert.Equal(&H90 Or HyperArp.MainArp.LesPistes(0).Canal, CInt(m.Item2(0))))
+        Assert.All(Notes, Sub(m) Assert.Equal(95, CInt(m.Item2(2))))
+        Assert.Equal(64, Notes.Count)
+        For i As Integer = 0 To 3
+            Dim Acc = NotesAccord(f, i)
+            For s As Integer = 0 To 15
+                Dim m = Notes(i * 16 + s)
+                Assert.Equal(CLng((i * 16 + s) * 240), m.Item1)
+                Assert.Equal(Acc(s Mod Acc.Count) + 7, CInt(m.Item2(1)))
+            Next
+        Next
+        Assert.Single(Textes)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SansControleursNiProgrammeNiPan()
+        Dim f = Démarrer4Accords()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
+        Programme.RépondreDialogues("Non")
+        RépondreFichier(f.SaveFileDialog1, Fichier)
+        f.MenuExportsMIDI.PerformClick()
+
+        Dim Pistes = LireMidi(Fichier)
+        Assert.Equal(64, NotesOn(Pistes(1)).Count)
+        Assert.DoesNotContain(Pistes.SelectMany(Function(x) x), Function(m) m.Item2(0) >= &HB0 And m.Item2(0) < &HD0)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnnulerLeDialogueNEcritRien()
+        Dim f = Démarrer4Accords()
+        Dim Temp As String = Path.Combine(CStr(Programme.Appeler(f, "Création_CTemp")), "djgbv58147.mid")
+        If File.Exists(Temp) Then File.Delete(Temp)
+        Dim Textes = Programme.RépondreDialogues("Oui")
+        RépondreFichier(f.SaveFileDialog1, Nothing)
+        f.MenuExportsMIDI.PerformClick()
+
+        Assert.False(File.Exists(Temp))
+        Assert.Single(Textes)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LeMotifDuBlocChoisitLesNotes()
+        Dim f = Démarrer4Accords()
+        Dim Motifs As List(Of ComboBox) = Programme.Champ(f, "PisteMotif")
+        Motifs(0).SelectedIndex = 12        ' Full Chord
+        HyperArp.MainArp.CalculArp(False)
+
+        Dim Canal As Byte = HyperArp.MainArp.LesPistes(0).Canal
+        Dim AuDébut = HyperArp.MainArp.Evénements.Where(Function(e) e.Genre = "NoteOn" And e.Canal = Canal And e.Temps = 0).Select(Function(e) e.Donnée1 - 7)
+        Assert.Equal(NotesAccord(f, 0), AuDébut.OrderBy(Function(n) n).ToList())
+        ' Les programmes, pans et volumes viennent avant les notes.
+        Assert.Equal("PRG", HyperArp.MainArp.Evénements(0).Genre)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnBlocMuetNeJouePas()
+        Dim f = Démarrer4Accords()
+        Dim Mutes As List(Of CheckBox) = Programme.Champ(f, "PisteMute")
+        Mutes(1).Checked = False
+        HyperArp.MainArp.CalculArp(False)
+
+        Dim Canaux = HyperArp.MainArp.Evénements.Where(Function(e) e.Genre = "NoteOn").Select(Function(e) e.Canal).Distinct().ToList()
+        Assert.DoesNotContain(HyperArp.MainArp.LesPistes(1).Canal, Canaux)
+        Assert.Contains(HyperArp.MainArp.LesPistes(0).Canal, Canaux)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExportModèleMidiEcritLesCalques()
+        Dim f = Démarrer4Accords()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "calques-" & Guid.NewGuid().ToString() & ".mid")
+        RépondreFichier(f.SaveFileDialog1, Fichier)
+        f.ToolStripMenuItem13.PerformClick()
+
+        Dim Pistes = LireMidi(Fichier)
+        Assert.Equal(3, Pistes.Count)
+        ' Calque des accords : les notes de C (do, mi, sol) dès le début, sur le canal 16.
+        Dim Accords = NotesOn(Pistes(1))
+        Assert.All(Accords, Sub(m) Assert.Equal(&H9F, CInt(m.Item2(0))))
+        Assert.Equal({0, 4, 7}, Accords.Where(Function(m) m.Item1 = 0).Select(Function(m) m.Item2(1) Mod 12).Distinct().OrderBy(Function(n) n).Select(Function(n) CInt(n)).ToArray())
+        Assert.NotEmpty(NotesOn(Pistes(2)))
+        f.Close()
+    End Sub
+
+End Class
