@@ -61,6 +61,8 @@ Public Class DrumEdit
         For i = 1 To Grid1.Cols - 1
             Grid1.Column(i).Width = 18
             If (i - 1) Mod PasParMesure() = 0 Then
+                ' Le premier pas de chaque mesure est assez large pour son accord et son marqueur.
+                Grid1.Column(i).Width = 44
                 Grid1.Cell(0, i).Text = Convert.ToString((i - 1) \ PasParMesure() + 1)
             End If
         Next
@@ -71,6 +73,7 @@ Public Class DrumEdit
         Next
         Grid1.Range(0, 0, Grid1.Rows - 1, Grid1.Cols - 1).Locked = True
         Grid1.ScrollBars = ScrollBarsEnum.Horizontal
+        Grid1.BackColor = Color.White
         Grid1.Dock = DockStyle.Fill
         F2.Controls.Add(Grid1)
         AddHandler Grid1.MouseDown, AddressOf Grid1_MouseDown

@@ -209,6 +209,7 @@ Partial Public Class Form1
 
         If Colonne > 0 And Colonne <= 60 Then
             valeur = Valeur_Drag
+            Valeur_Drag = "" ' un clic suivant sans dépôt ne réécrit pas cet accord
             Flag_EcrDragDrop = True
 
             ' Inserting needs the box ticked, room for one more chord (last chord below 60) and an

@@ -311,11 +311,11 @@ Partial Public Class Form1
             Case "Return"
 
 
-                ' Tab page N drives listPIANOROLL(N - 1). Page 0 and pages above 5 have no piano
+                ' Tab pages 1-3 and 5-6 drive piano rolls 0 to 4. The other pages have no piano
                 ' roll to update.
-                If OngletCours_Edition > 0 And OngletCours_Edition <= 5 Then
+                If Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition) >= 0 Then
 
-                    listPIANOROLL(OngletCours_Edition - 1).PStartMeasure = Convert.ToInt32(Terme.Value)
+                    listPIANOROLL(Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition)).PStartMeasure = Convert.ToInt32(Terme.Value)
 
                 End If
 
@@ -350,9 +350,9 @@ Partial Public Class Form1
             'Return = KeyCode 13, objet KeCode du paramètre de l'évènement
             Case "Return"
 
-                If OngletCours_Edition > 0 And OngletCours_Edition <= 5 Then
+                If Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition) >= 0 Then
 
-                    listPIANOROLL(OngletCours_Edition - 1).PStartMeasure = Convert.ToInt32(Début.Value)
+                    listPIANOROLL(Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition)).PStartMeasure = Convert.ToInt32(Début.Value)
                 End If
 
             Case Else

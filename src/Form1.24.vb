@@ -244,8 +244,12 @@ Partial Public Class Form1
         End Select
 
         ' Tonalité : la majeure en cours ; gamme : la majeure, ou la relative mineure harmonique
-        ' ou mélodique, lue sur ComboBox2 comme pour les cadences.
-        Tona = Det_TonaCours2()
+        ' ou mélodique, lue sur ComboBox2 comme pour les cadences. Les noms sont gardés en anglais
+        ' ("C Maj", "A MinH"), comme ForçageAccordBase.
+        Nom = Trim(ComboBox1.Text)
+        If Langue = "fr" Then Nom = TradAcc_LatAngl(Trim(ComboBox1.Text))
+        DicoModes = Split(Trim(Nom), " ")
+        Tona = DicoModes(0)
         Entrée_Tonalité = Trim(Tona & " Maj")
         If Ligne = 0 Then
             Entrée_Gamme = Entrée_Tonalité
@@ -522,7 +526,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Termes de tempo et leur tempo minimal ; l'infobulle de Tempo montre le terme en cours.
+    ''' Termes de tempo et leur tempo minimal, qui bornent Tempo ; l'infobulle de Tempo montre le
+    ''' terme en cours.
     ''' </summary>
     Private Sub Maj_TMouvements()
         Dim Noms() As String = {"Grave", "Largo", "Adagio", "Andante", "Moderato", "Allegro", "Presto", "Prestissimo"}
@@ -536,6 +541,10 @@ Partial Public Class Form1
             TMouvementsTempo.Add(Tempos(i))
         Next
 
+        ' Le tempo va du plus lent des mouvements à 300.
+        Tempo.Minimum = TMouvementsTempo(0)
+        Tempo.Maximum = 300
+
         Dim Mvt As String = TMouvements(0)
         For i = 0 To TMouvementsTempo.Count - 1
             If Tempo.Value >= TMouvementsTempo(i) Then Mvt = TMouvements(i)
@@ -546,8 +555,8 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Construit Grid2 : ligne 0 les numéros de colonne 1 à 60, ligne 1 marqueur, ligne
-    ''' LigneAccords (2) accord, ligne 3 répétitions, ligne 11 gamme, ligne 12 racine ; les lignes
-    ''' 4 à 10 restent cachées. La colonne 0 porte les titres.
+    ''' LigneAccords (2) accord, ligne 3 répétitions, lignes 4 à 10 variations 1 à 7, ligne 11
+    ''' gamme, ligne 12 racine. La colonne 0 porte les titres.
     ''' </summary>
     Private Sub Construction(ByVal Métrique As String, ByVal LigneAccords As Integer)
         Dim i As Integer
@@ -558,12 +567,12 @@ Partial Public Class Form1
         Grid2.Cols = NbMesuresGrid2 + 1
 
         For i = 0 To Grid2.Rows - 1
-            Grid2.Row(i).Height = 22
+            Grid2.Row(i).Height = 20
         Next
         For i = LigneRépetGrid2 + 1 To LigneGammeGrid2 - 1
-            Grid2.Row(i).Height = 0
+            Grid2.Row(i).Height = 10
         Next
-        Grid2.Row(LigneAccords).Height = 30
+        Grid2.Row(LigneAccords).Height = 28
 
         Grid2.Column(0).Width = 70
         Largeur_ZoomGrid2 = 90
@@ -599,6 +608,12 @@ Partial Public Class Form1
         For i = 1 To Grid2.Rows - 1
             Grid2.Cell(i, 0).BackColor = Color.Beige
             Grid2.Cell(i, 0).Locked = True
+        Next
+        ' Lignes 4 à 10 : variations 1 à 7 (ChoixVariationGrid2 colorie celle de chaque colonne).
+        For i = LigneRépetGrid2 + 1 To LigneGammeGrid2 - 1
+            Grid2.Cell(i, 0).Text = "Var " & Convert.ToString(i - LigneRépetGrid2)
+            Grid2.Cell(i, 0).Font = New Font("Verdana", 6.0!, FontStyle.Regular)
+            Grid2.Cell(i, 0).BackColor = TabCoulMagneto(i - LigneRépetGrid2 - 1)
         Next
 
         ' Ligne des accords en gras et centrée ; répétitions, gammes et racines centrées.
@@ -740,12 +755,18 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Valeurs de départ des 42 blocs : motif ArpMotif 1, croche, sans accent, départ 1, sans
+    ''' Valeurs de départ du tempo (120), des voies 4Notes / Basse -12 et des 42 blocs : motif ArpMotif 1, croche, sans accent, départ 1, sans
     ''' retard ni delay, transposition +7, dynamique 95 (début 90), programme 0, panoramique au
     ''' centre, bloc actif.
     ''' </summary>
     Private Sub INIT_Pistes()
         Dim i As Integer
+
+        ' Voies des options "4Notes" (ComboBox11) et "Basse -12" (ComboBox12) : la 1re note.
+        ComboBox11.SelectedIndex = 0
+        ComboBox12.SelectedIndex = 0
+
+        Tempo.Value = 120
 
         SoloCours2 = False
         PisteSolo = -1

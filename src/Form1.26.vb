@@ -81,7 +81,7 @@ Partial Public Class Form1
                 Case "NomFichier"
                     NomFichier = Trim(C(1))
                 Case "Tempo"
-                    Tempo = Val(C(1))
+                    If Val(C(1)) > 0 Then Tempo = Val(C(1))
                 Case "Métrique"
                     If Val(Split(C(1) & "/", "/")(1)) > 0 Then
                         Num = Val(Split(C(1), "/")(0))

@@ -595,6 +595,9 @@ Partial Public Class Form1
             Grid5.Cell(r, 0).Text = ""
         Next
         Maj_TonsVoisins(Trim(Accord))
+        ' Maj_TonsVoisins a mis TabNotes en majuscules ; la tessiture et les intervalles des
+        ' accords la lisent en minuscules.
+        Maj_TabNotes_Minus("#")
 
         For r = 0 To 3
             LabModulat(r).Text = "---"

@@ -99,6 +99,7 @@ Partial Public Class Form1
             Next
             MotifsPerso(i).Range(0, 0, 8, 16).Locked = True
             MotifsPerso(i).Dock = DockStyle.Fill
+            MotifsPerso(i).BackColor = Color.White
             Onglets(i).Controls.Add(MotifsPerso(i))
             AddHandler MotifsPerso(i).MouseDown, AddressOf MotifsPerso_MouseDown
         Next

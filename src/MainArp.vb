@@ -41,6 +41,7 @@ Module MainArp
         Dim Temps As Double = 4 / IIf(Val(Métrique(1)) > 0, Val(Métrique(1)), 4)
         Dim Mesure As Double = IIf(Val(Métrique(0)) > 0, Val(Métrique(0)), 4) * Temps
         Dim Début As Double = 0
+        Dim NumMesure As Integer = F.PDébut
         Dim DernierPRG(15), DernierPAN(15) As Integer
         Dim VolumeEnvoyé(15) As Boolean
         Dim i, p, m As Integer
@@ -70,8 +71,9 @@ Module MainArp
             Ajouter(Début, "Accord", 0, Col, 0)
             F.Arrangement1.NumAccords.NumAcc.Add(Trim(Str(Col)))
             For m = 0 To NbMesures - 1
-                Ajouter(Début + m * Mesure, "Mesure", 0, Col + m, 0)
-                F.ListNumMes.Add(Trim(Str(Col + m)))
+                Ajouter(Début + m * Mesure, "Mesure", 0, NumMesure, 0)
+                F.ListNumMes.Add(Trim(Str(NumMesure)))
+                NumMesure += 1
             Next
             If Trim(Elément(Marqueurs, i)) <> "" Then LignesMarqueurs.Add("Marqueur;" & Trim(Elément(Marqueurs, i)) & ";" & Txt(Début * 4))
 

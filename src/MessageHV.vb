@@ -33,8 +33,11 @@ Public Class MessageHV
         Close()
     End Sub
 
-    Protected Overrides Sub OnLoad(e As EventArgs)
-        MyBase.OnLoad(e)
+    ' L'instance par défaut (MessageHV.ShowDialog()) resert à chaque message : le texte est repris
+    ' à chaque affichage, pas seulement au premier chargement.
+    Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+        MyBase.OnVisibleChanged(e)
+        If Not Visible Then Exit Sub
         Text = PTitre
         LabelMess.Text = PContenuMess
         PSortie = "Non"

@@ -17,7 +17,7 @@ Public Class Mixage
         Me.BackColor = Color.White
         For i = 0 To NbPistes - 1
             Dim Nom As New Label
-            Nom.Text = "Piste " & Convert.ToString(i + 1)
+            Nom.Text = If(LangueIHM = "fr", "Piste ", "Track ") & Convert.ToString(i + 1)
             Nom.Location = New Point(10 + i * 70, 10)
             Nom.Size = New Size(60, 17)
             Me.Controls.Add(Nom)

@@ -11,14 +11,15 @@ Public Class Splash
         ClientSize = New Size(360, 160)
         BackColor = Color.MidnightBlue
         Dim Titre As New Label With {.Dock = DockStyle.Fill, .ForeColor = Color.White, .TextAlign = ContentAlignment.MiddleCenter,
-            .Font = New Font("Verdana", 20.0!, FontStyle.Bold), .Text = "HyperArp" & vbCrLf & Application.ProductVersion}
+            .Font = New Font("Verdana", 20.0!, FontStyle.Bold), .Text = "HyperArp" & vbCrLf & Application.ProductVersion.Split("+"c)(0)}
         Controls.Add(Titre)
         AddHandler Titre.Click, Sub() Close()
     End Sub
 
-    Protected Overrides Sub OnShown(e As EventArgs)
-        MyBase.OnShown(e)
-        Minuterie.Start()
+    ' Shown ne vient qu'au premier affichage ; l'écran peut être remontré (menu "?" > Splash).
+    Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+        MyBase.OnVisibleChanged(e)
+        If Visible Then Minuterie.Start()
     End Sub
 
     Private Sub Minuterie_Tick(sender As Object, e As EventArgs) Handles Minuterie.Tick

@@ -22,8 +22,6 @@ Public Class Transport
 
     Private Sub Button1_Click(sender As Object, e As EventArgs)
         Form1.PlayHyperArp()
-        ' Play reste grisé tant que la fenêtre principale l'est (FIN réactive les deux).
-        Button1.Enabled = Form1.PlayMidi.Enabled
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs)

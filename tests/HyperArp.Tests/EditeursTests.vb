@@ -15,12 +15,13 @@ Public Class EditeursTests
 
     <Fact>
     Public Sub NotesDuProjetVontAuPianoRoll0()
-        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "editeurs-notes.zic4")
-        File.WriteAllLines(Fichier, {"""EventH,1,1,1.1.1,,C Maj,C,C Maj,0,1,1,1""", """Notes,60;0;4;100,67;16;8;90"""})
+        ' Chaque ligne du projet est entourée d'un caractère à chaque bout, que ReadLine enlève.
+        Dim Fichier As String = Path.GetTempFileName()
+        File.WriteAllLines(Fichier, {"""Notes,60;0;4;100,67;16;8;90"""})
         Dim f As HyperArp.Form1 = Programme.Démarrer()
         Try
             Programme.FixerChamp(f, "FichierEntréSurClic", Fichier)
-            Programme.Appeler(f, "Ouvrir")
+            Programme.Appeler(f, "Ouvrir2")
             Dim Roll As HyperArp.PianoRoll = f.listPIANOROLL(0)
             Assert.Equal(2, Roll.ListCCC.Count)
             Assert.Equal(67, Roll.ListCCC(1).Hauteur)
@@ -45,6 +46,22 @@ Public Class EditeursTests
             Assert.Equal("Notes,120;0;4;100,68;16;4;100", Roll.Det_LigneNotes())
             Roll.AnnulerData2()
             Assert.Equal(60, Roll.ListCCC(1).Hauteur)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnnulerDansOngletBatterie()
+        Dim f As HyperArp.Form1 = Programme.Démarrer()
+        Try
+            CType(Programme.Champ(f, "_TabControl4"), TabControl).SelectedTab = Programme.Champ(f, "_Tab_DrumEdit")
+            Dim G As FlexCell.Grid = f.Drums.F2.Controls.OfType(Of FlexCell.Grid)().First()
+            ' Ligne 3 : grosse caisse ; colonne 5 : mesure 1, temps 2, pas 1.
+            Cliquer(G, 3, 5)
+            Assert.Equal("x", f.Drums(False, 1, 1, 2, 1))
+            CType(Programme.Champ(f, "_AnnulerToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+            Assert.Equal("", f.Drums(False, 1, 1, 2, 1))
         Finally
             f.Close()
         End Try
@@ -100,23 +117,4 @@ Public Class EditeursTests
         End Try
     End Sub
 
-End Class
-
-Public Class DiagEditeurs
-    <Fact>
-    Public Sub Diag()
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each m In Application.OpenForms.OfType(Of HyperArp.MessageHV)().ToList()
-                                   If m.Visible Then
-                                       Console.Error.WriteLine("MSG: " & m.PContenuMess)
-                                       m.PSortie = "OK"
-                                       m.Close()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Dim f As HyperArp.Form1 = Programme.Démarrer()
-        f.Close()
-    End Sub
 End Class

@@ -88,27 +88,48 @@ Public Class FenetresTests
     End Sub
 
     <Fact>
+    Public Sub BarreTransportJoueEtArrête()
+        Dim journal As String = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("MIDI_STUB_LOG", journal)
+        Dim f = HyperArp.My.MyProject.Forms.Form1
+        Try
+            f.Show()
+            Application.DoEvents()
+            f.MenuTransportBar.PerformClick()
+            Dim b = HyperArp.My.MyProject.Forms.Transport
+            Assert.True(b.Visible)
+            b.Button1.PerformClick()
+            Assert.False(b.Button1.Enabled)
+            Dim Fin = Date.Now.AddSeconds(5)
+            While b.Label1.Text = "" And Date.Now < Fin
+                Application.DoEvents()
+            End While
+            Assert.Equal("1", b.Label1.Text)
+            Assert.Contains(File.ReadAllLines(journal), Function(l) l.StartsWith("NoteOn"))
+            b.Button2.PerformClick()
+            Assert.True(b.Button1.Enabled)
+            Assert.Contains(File.ReadAllLines(journal), Function(l) l.StartsWith("SilenceAllNotes"))
+            f.MenuTransportBar.PerformClick()
+            Assert.False(b.Visible)
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SiteWebSansNavigateurMontreUnMessage()
         Dim f = Programme.Démarrer()
         Dim Textes = Programme.RépondreDialogues("Oui")
         Try
+            ' Ici aucun navigateur n'existe : un message, et la fenêtre reste ouverte.
             f.SiteWebToolStripMenuItem.PerformClick()
             Application.DoEvents()
+            Assert.Single(Textes)
             Assert.True(f.Visible)
         Finally
             f.Close()
         End Try
     End Sub
 
-End Class
-
-Public Class FenetresDebug
-    <Fact>
-    Public Sub Debug()
-        Dim Textes = Programme.RépondreDialogues("Oui")
-        Dim f = Programme.Démarrer()
-        Dim s = String.Join(" | ", Textes) & " || C1=" & f.ComboBox1.Items.Count & " g=" & f.Grid2.Cell(1, 1).Text
-        f.Close()
-        Assert.Equal("", s)
-    End Sub
 End Class

@@ -15,7 +15,6 @@ Public Class JeuTests
         Déposer(f, "G 7", 3, 4)
         f.Terme.Value = 3
         f.Répéter.Checked = False
-        f.Tempo.Maximum = 960
         File.WriteAllText(Journal, "")
         Return f
     End Function
@@ -57,17 +56,141 @@ Public Class JeuTests
         Return R
     End Function
 
+    Private Function Horloge(ByVal f As HyperArp.Form1) As Midi.Clock
+        Return f.Horloge1
+    End Function
+
+    ' Pour chaque note (canal, hauteur), autant de NoteOff que de NoteOn.
+    Private Sub ToutesCoupées(ByVal Lignes As List(Of Ligne))
+        For Each Groupe In Lignes.Where(Function(l) l.Genre.StartsWith("Note")).GroupBy(Function(l) l.Canal * 128 + l.Donnée)
+            Assert.Equal(Groupe.Count(Function(l) l.Genre = "NoteOn"), Groupe.Count(Function(l) l.Genre = "NoteOff"))
+        Next
+    End Sub
+
     <Fact>
-    Public Sub Exploration()
+    Public Sub PlayEnvoieProgrammePanVolumePuisLesNotesAuTempoEtFinitSeul()
         Dim Journal = Path.GetTempFileName()
         Dim f = Démarrer(Journal)
         Try
-            f.Tempo.Value = 480
+            f.Tempo.Value = 150
             f.PlayMidi.PerformClick()
-            Attendre(Function() f.PlayMidi.Enabled, 20)
-            File.Copy(Journal, "/tmp/play-explo.txt", True)
-            File.AppendAllText("/tmp/play-explo.txt", "Acc=" & f.Récup_Acc & " Label6=" & f.Label6.Text & " Label16=" & f.Label16.Text & vbLf)
+            Assert.True(Horloge(f).IsRunning)
+            Assert.False(f.PlayMidi.Enabled)
+            Attendre(Function() f.PlayMidi.Enabled, 15)
+            Assert.False(Horloge(f).IsRunning)
+            ' L'affichage a suivi les mesures et les accords jusqu'au dernier.
+            Assert.Equal("3", f.Label6.Text)
+            Assert.Equal(f.Grid2.Cell(2, 3).Text, f.Label16.Text)
+
+            Dim Lignes = Lire(Journal)
+            Dim PremièreNote = Lignes.FindIndex(Function(l) l.Genre = "NoteOn")
+            Assert.InRange(Lignes.FindIndex(Function(l) l.Genre = "ProgramChange" And l.Canal = 0), 0, PremièreNote)
+            Assert.InRange(Lignes.FindIndex(Function(l) l.Genre = "ControlChange" And l.Canal = 0 And l.Donnée = 10), 0, PremièreNote)
+            Assert.InRange(Lignes.FindIndex(Function(l) l.Genre = "ControlChange" And l.Canal = 0 And l.Donnée = 7), 0, PremièreNote)
+            ToutesCoupées(Lignes)
+            ' Motif montant sur l'accord de C : fondamentale, tierce majeure, quinte.
+            Dim Notes = Lignes.Where(Function(l) l.Genre = "NoteOn" And l.Canal = 0).ToList()
+            Assert.Equal(Notes(0).Donnée + 4, Notes(1).Donnée)
+            Assert.Equal(Notes(0).Donnée + 7, Notes(2).Donnée)
+            Dim Durée150 = Notes.Last().T - Notes(0).T
+
+            ' Au double du tempo, les notes sont deux fois plus serrées.
+            File.WriteAllText(Journal, "")
+            f.Tempo.Value = 300
+            f.PlayMidi.PerformClick()
+            Attendre(Function() f.PlayMidi.Enabled, 15)
+            Notes = Lire(Journal).Where(Function(l) l.Genre = "NoteOn" And l.Canal = 0).ToList()
+            Assert.InRange((Notes.Last().T - Notes(0).T) / Durée150, 0.4, 0.6)
         Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub F5RecalculeEnJouantEtF4CoupeToutesLesNotes()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            f.Tempo.Value = 240
+            Programme.Appeler(f, "Form1_KeyUp", f, New KeyEventArgs(Keys.F5))
+            Attendre(Function() False, 0.6)
+            Programme.Appeler(f, "Form1_KeyUp", f, New KeyEventArgs(Keys.F5))
+            Assert.True(Horloge(f).IsRunning)
+            Attendre(Function() False, 0.4)
+            Programme.Appeler(f, "Form1_KeyUp", f, New KeyEventArgs(Keys.F4))
+            Assert.False(Horloge(f).IsRunning)
+            Assert.True(f.PlayMidi.Enabled)
+            Assert.False(Programme.Champ(f, "JeuxActif"))
+
+            Dim Lignes = Lire(Journal)
+            ToutesCoupées(Lignes)
+            ' Le jeu a repris après le recalcul, et plus rien ne part après l'arrêt.
+            Dim Recalcul = Lignes.FindIndex(Function(l) l.Genre = "SilenceAllNotes")
+            Assert.Contains(Lignes.Skip(Recalcul), Function(l) l.Genre = "NoteOn")
+            Dim Arrêt = Lignes.FindLastIndex(Function(l) l.Genre = "SilenceAllNotes")
+            Assert.DoesNotContain(Lignes.Skip(Arrêt), Function(l) l.Genre = "NoteOn")
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FinAvantDébutNeJoueRien()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            f.Début.Value = 3
+            f.Terme.Value = 2
+            Programme.Appeler(f, "Terme_KeyUp", f.Terme, New KeyEventArgs(Keys.Down))
+            Assert.Equal(Color.Red, f.Terme.BackColor)
+            f.PlayMidi.PerformClick()
+            Assert.False(Horloge(f).IsRunning)
+            Assert.DoesNotContain(Lire(Journal), Function(l) l.Genre = "NoteOn")
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EcouteDUnAccordSurLeCanalDEcouteJusquAuRelâchement()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            f.CanalEcoute.SelectedIndex = 3
+            Dim Etiquette As Label = Programme.Champ(f, "TabTons")(0)
+            ' Ctrl + clic gauche sur l'étiquette (TabTons_MouseDown) écoute l'accord.
+            Programme.Appeler(f, "JouerAccord", Trim(Etiquette.Text))
+            Programme.Appeler(f, "TabTons_MouseUp", Etiquette, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Dim Lignes = Lire(Journal)
+            Assert.Equal({"NoteOn 3 60", "NoteOn 3 64", "NoteOn 3 67", "NoteOff 3 60", "NoteOff 3 64", "NoteOff 3 67"},
+                         Lignes.Select(Function(l) l.Genre & " " & l.Canal & " " & l.Donnée).ToArray())
+            Assert.Contains(File.ReadAllLines(Journal), Function(l) l.StartsWith("NoteOn ch=3 pitch=60 vel=90"))
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UneAutreSortieFermeLaPremièreEtResteAuRegistre()
+        Dim Clé As String = "HKEY_CURRENT_USER\Software\CalquesMIDI\HyperArp\Préférences"
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Dim Autre = CType(GetType(Midi.OutputDevice).GetConstructors(Drapeaux)(0).Invoke({"Autre"}), Midi.OutputDevice)
+        Try
+            Dim Première = f.SortieMidi(0)
+            f.SortieMidi.Add(Autre)
+            f.ComboMidiOut.Items.Add(Autre.Name)
+            f.ComboMidiOut.SelectedIndex = 1
+            Assert.False(Première.IsOpen)
+            Assert.True(Autre.IsOpen)
+            Assert.Equal(1, f.ChoixSortieMidi)
+            Assert.Equal("1", My.Computer.Registry.GetValue(Clé, "ChoixSortieMIDI", Nothing))
+        Finally
+            My.Computer.Registry.SetValue(Clé, "ChoixSortieMIDI", "0")
             f.Close()
             Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
         End Try

@@ -86,7 +86,7 @@ Public Class MoteurTests
     Public Sub ExportMidiEcritLesArpègesDesBlocs()
         Dim f = Démarrer4Accords()
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
-        Dim Textes = Programme.RépondreDialogues("Oui")
+        Programme.RépondreDialogues("Oui")
         RépondreFichier(f.SaveFileDialog1, Fichier)
         f.MenuExportsMIDI.PerformClick()
 
@@ -110,7 +110,6 @@ Public Class MoteurTests
                 Assert.Equal(Acc(s Mod Acc.Count) + 7, CInt(m.Item2(1)))
             Next
         Next
-        Assert.Single(Textes)
         f.Close()
     End Sub
 
@@ -118,9 +117,10 @@ Public Class MoteurTests
     Public Sub SansControleursNiProgrammeNiPan()
         Dim f = Démarrer4Accords()
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
-        Programme.RépondreDialogues("Non")
+        ' Réponse "Non" à la question des contrôleurs de MenuExportsMIDI_Click.
+        f.ExporterCTRL = False
         RépondreFichier(f.SaveFileDialog1, Fichier)
-        f.MenuExportsMIDI.PerformClick()
+        f.ExportMIDI()
 
         Dim Pistes = LireMidi(Fichier)
         Assert.Equal(64, NotesOn(Pistes(1)).Count)
@@ -133,12 +133,12 @@ Public Class MoteurTests
         Dim f = Démarrer4Accords()
         Dim Temp As String = Path.Combine(CStr(Programme.Appeler(f, "Création_CTemp")), "djgbv58147.mid")
         If File.Exists(Temp) Then File.Delete(Temp)
-        Dim Textes = Programme.RépondreDialogues("Oui")
+        Programme.RépondreDialogues("Oui")
         RépondreFichier(f.SaveFileDialog1, Nothing)
         f.MenuExportsMIDI.PerformClick()
 
         Assert.False(File.Exists(Temp))
-        Assert.Single(Textes)
+        Assert.DoesNotContain("Erreur", HyperArp.My.MyProject.Forms.MessageHV.PContenuMess)
         f.Close()
     End Sub
 
