@@ -47,9 +47,9 @@ Partial Public Class Form1
             mots = Mode.Split
             If mots(1) = "Maj" Then
                 mots = Trim(Tona).Split
-                ' The tonic is passed as a MinH key, so Det_RelativeMajeure returns the major key
-                ' that has this note as its relative minor.
-                commentaire = Trim(mots(0)) & " MinH"
+                ' The relative substitute stays in the chord's major key, which Det_RelativeMajeure
+                ' returns as it is (translated to English).
+                commentaire = Trim(Tona)
                 EventhSubsti(0).Tonalité = Det_RelativeMajeure(commentaire)
                 EventhSubsti(0).Mode = Trim(EventhSubsti(0).Tonalité)
                 ' Mode index 3 is a column that Ind_Modes never returns. Only this relative

@@ -219,7 +219,7 @@ Partial Public Class Form1
                 ' Transposer.
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
                 TableEventH(c, 1, 1).Accord = Trim(Join(Yacc, " "))
-                Grid2.Cell(2, c).Text = TradAcc_AnglLat(TableEventH(c, 1, 1).Accord)
+                Grid2.Cell(2, c).Text = TradEventHLat(TableEventH(c, 1, 1).Accord)
 
                 Yacc = TableEventH(c, 1, 1).Mode.Split(" ")
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
@@ -378,7 +378,7 @@ Partial Public Class Form1
         mélodie = TableEventH(m, 1, 1).Accord.Split(" ")
         mélodie(0) = TradDB(mélodie(0), alteration)
         TableEventH(m, 1, 1).Accord = Join(mélodie, " ")
-        Grid2.Cell(2, m).Text = TradAcc_AnglLat(Trim(TableEventH(m, 1, 1).Accord))
+        Grid2.Cell(2, m).Text = TradEventHLat(Trim(TableEventH(m, 1, 1).Accord))
 
         mélodie = TableEventH(m, 1, 1).Gamme.Split(" ")
         mélodie(0) = TradDB(mélodie(0), alteration)

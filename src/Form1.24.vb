@@ -482,7 +482,6 @@ Partial Public Class Form1
         CAD_Maj_TableCoursAccInit()
         ComboBox6.SelectedIndex = 0
         ComboBox3.SelectedIndex = 0
-        If Trim(Label28.Text) = "Gaston" Then Label28.Text = Trim(ComboBox3.Text)
 
     End Sub
 

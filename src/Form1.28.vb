@@ -31,7 +31,6 @@ Partial Public Class Form1
     '**********************************************************************************
     Private Sub EcritureAccordDsGrid2(ByVal Accord As String, ByVal Colonne As Integer)
         Dim Acc As String
-        Dim Racine() As String
         Dim Degré As Integer
         Dim Nouveau As Boolean
 
@@ -51,8 +50,6 @@ Partial Public Class Form1
             Degré = LabelCours
         End If
 
-        Racine = Split(Acc, " ")
-
         TableEventH(Colonne, 1, 1).Ligne = 1
         TableEventH(Colonne, 1, 1).Position = Trim(Str(Colonne)) & ".1.1"
         TableEventH(Colonne, 1, 1).NumAcc = Colonne
@@ -61,8 +58,8 @@ Partial Public Class Form1
         TableEventH(Colonne, 1, 1).Mode = Trim(Entrée_Mode)
         TableEventH(Colonne, 1, 1).Gamme = Trim(Entrée_Gamme)
         TableEventH(Colonne, 1, 1).Degré = Degré
-        ' La racine de la voix part de la fondamentale de l'accord, octave 3 (ex. "g3").
-        TableEventH(Colonne, 1, 1).Racine = LCase(TradD(Racine(0))) & "3"
+        ' Racine de la voix : renversement et octave choisis pour l'accord source (ex. "g3").
+        TableEventH(Colonne, 1, 1).Racine = Det_RacineChoisie(Acc)
         TableEventH(Colonne, 1, 1).Marqueur = Trim(Grid2.Cell(1, Colonne).Text)
         If Nouveau Then
             ' Une nouvelle colonne prend la variation 1 ; un accord remplacé garde la sienne.
@@ -172,7 +169,7 @@ Partial Public Class Form1
                 Liste.Add(Trim(Str(c)) & ".1.1," & Trim(TableEventH(c, 1, 1).Accord))
             End If
         Next
-        Return Join(Liste.ToArray, ";")
+        Return String.Join(";", Liste)
     End Function
     Private Function Det_ListGam() As String
         Dim c As Integer
@@ -182,7 +179,7 @@ Partial Public Class Form1
                 Liste.Add(Trim(Str(c)) & ".1.1," & Trim(TableEventH(c, 1, 1).Gamme))
             End If
         Next
-        Return Join(Liste.ToArray, ";")
+        Return String.Join(";", Liste)
     End Function
     Private Function Det_ListMarq() As String
         Dim c As Integer
@@ -193,7 +190,7 @@ Partial Public Class Form1
                 Liste.Add(Trim(Str(c)) & ".1.1," & Trim(Grid2.Cell(1, c).Text))
             End If
         Next
-        Return Join(Liste.ToArray, ";")
+        Return String.Join(";", Liste)
     End Function
     Private Function Det_ListTon() As String
         Dim c As Integer
@@ -203,7 +200,7 @@ Partial Public Class Form1
                 Liste.Add(Trim(Str(c)) & ".1.1," & Trim(TableEventH(c, 1, 1).Tonalité))
             End If
         Next
-        Return Join(Liste.ToArray, ";")
+        Return String.Join(";", Liste)
     End Function
 
     ''' <summary>

@@ -29,8 +29,13 @@ Partial Public Class Form1
         EnglishToolStripMenuItem.Checked = (Langue = "en")
         FrançaisToolStripMenuItem.Checked = (Langue = "fr")
 
-        ' Grille des accords (ligne 1)
-        If Langue = "en" Then TradGrid2_Angl() Else TradGrid2_Latin()
+        ' Grille : lignes Accord (2) et Gamme (11) réécrites depuis TableEventH (noms anglais).
+        For I = 1 To Grid2.Cols - 1
+            If TableEventH(I, 1, 1).Ligne <> -1 Then
+                Grid2.Cell(2, I).Text = TradEventHLat(Trim(TableEventH(I, 1, 1).Accord))
+                Grid2.Cell(11, I).Text = TradEventHLat(Trim(TableEventH(I, 1, 1).Gamme))
+            End If
+        Next
 
         ' Table des tonalités et accords de cadence : la copie traduite S_ est restituée aux
         ' étiquettes par Restit_CoursAcc.

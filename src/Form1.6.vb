@@ -481,8 +481,8 @@ Partial Public Class Form1
                 Grid2.Cell(2, I).Alignment = AlignmentEnum.CenterCenter
                 Grid2.Cell(11, I).Alignment = AlignmentEnum.CenterCenter
 
-                Grid2.Cell(2, I).Text = TradAcc_AnglLat(Trim(TableEventH(I, j, K).Accord))
-                Grid2.Cell(11, I).Text = TradAcc_AnglLat(Trim(TableEventH(I, j, K).Gamme))
+                Grid2.Cell(2, I).Text = TradEventHLat(Trim(TableEventH(I, j, K).Accord))
+                Grid2.Cell(11, I).Text = TradEventHLat(Trim(TableEventH(I, j, K).Gamme))
 
                 'Traitement de la tonalité
                 Grid2.AutoRedraw = False

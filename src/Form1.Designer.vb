@@ -927,7 +927,7 @@ Partial Class Form1
         Me.Grid2.Rows = 12
         Me.Grid2.ScrollBars = FlexCell.ScrollBarsEnum.Horizontal
         Me.Grid2.SelectionBorderColor = System.Drawing.Color.Transparent
-        Me.Grid2.SelectionMode = FlexCell.SelectionModeEnum.Block
+        Me.Grid2.SelectionMode = FlexCell.SelectionModeEnum.ByColumn
         Me.Grid2.Size = New System.Drawing.Size(972, 316)
         Me.Grid2.TabIndex = 267
         Me.Grid2.UncheckedImage = CType(resources.GetObject("Grid2.UncheckedImage"), System.Drawing.Bitmap)

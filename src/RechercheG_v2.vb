@@ -81,7 +81,7 @@ Public Class RechercheG_v2
             Next
         Next
 
-        Return Join(Résultat.ToArray, "-")
+        Return String.Join("-", Résultat)
     End Function
 
 End Class

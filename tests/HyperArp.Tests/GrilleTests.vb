@@ -184,7 +184,6 @@ Public Class GrilleTests
         Try
             Déposer(f, "E 7", 2, 4)
             Déposer(f, "A m", 3, 5)
-            f.Grid2.SelectionMode = FlexCell.SelectionModeEnum.ByColumn
             Sélectionner(f.Grid2, 2, 3)
             f.Button25.PerformClick()
             Assert.Contains("A MinH", Proposées)

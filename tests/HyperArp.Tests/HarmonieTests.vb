@@ -197,8 +197,8 @@ Public Class HarmonieTabsTests
 
             ' Les tonalités voisines qui contiennent Do, sans Do majeur lui-même.
             Assert.Equal("C", f.Label33.Text)
-            Dim Tons = Enumerable.Range(2, 6).Select(Function(r) f.Grid5.Cell(r, 0).Text)
-            Assert.Equal("F Maj|G Maj|E MinH|F MinH|F MinM|G MinM", String.Join("|", Tons))
+            Dim Clés = Enumerable.Range(2, 6).Select(Function(r) f.Grid5.Cell(r, 0).Text)
+            Assert.Equal("F Maj|G Maj|E MinH|F MinH|F MinM|G MinM", String.Join("|", Clés))
             Assert.Equal("G|A m|B m|C|D|E m|F# mb5", String.Join("|", Enumerable.Range(1, 7).Select(Function(c) f.Grid5.Cell(3, c).Text)))
 
             ' Do pris dans Sol majeur : pivot Do, puis la cadence Ré 7 - Sol.
@@ -217,12 +217,23 @@ Public Class HarmonieTabsTests
             Assert.Equal("E", f.Label33.Text)
             Assert.Equal("A MinH", f.Label32.Text)
 
-            ' Accord du tableau des tonalités : Ré m (II de Do).
+            ' La m de Sol majeur posé dans la grille puis cliqué : relative Fa# (et non Solb).
             f.TabControl2.SelectedIndex = 0
-            Appuyer(f, "TabTons_MouseDown", Labels(f, "TabTons")(1), MouseButtons.Right)
+            f.ComboBox1.SelectedIndex = 6
+            Dim Tons = Labels(f, "TabTons")
+            Appuyer(f, "TabTons_MouseDown", Tons(1), MouseButtons.Right)
             f.ContextMenuStrip1.Close()
-            Assert.Equal("D m", f.Label67.Text)
-            Assert.Equal("B mb5|B mb5|F|A", Textes(Subst))
+            Déposer(f, Tons(1).Text, 2)
+            Cliquer(f.Grid2, 2, 2)
+            Assert.Equal("A m", f.Label67.Text)
+            Assert.Equal("F# mb5|F# mb5|C|E", Textes(Subst))
+            Assert.Equal("G Maj", f.Label32.Text)
+
+            ' Un clic dans le tableau des tonalités suffit : Si m (III de Sol).
+            Appuyer(f, "TabTons_MouseDown", Tons(2), MouseButtons.Right)
+            f.ContextMenuStrip1.Close()
+            Assert.Equal("B m", f.Label67.Text)
+            Assert.Equal("G|G|D|F#", Textes(Subst))
         Finally
             f.Close()
         End Try

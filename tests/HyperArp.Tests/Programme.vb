@@ -1,5 +1,8 @@
 Imports System.Reflection
 
+' Les fenêtres partagent l'état des modules et MIDI_STUB_LOG : les tests passent un par un.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' Aide des tests : démarre la fenêtre principale comme le programme, appelle ses membres privés,
 ' et répond aux boîtes MessageHV.
 Public Module Programme
