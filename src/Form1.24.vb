@@ -266,6 +266,7 @@ Partial Public Class Form1
         Entrée_Mode = Entrée_Gamme
 
         If Trim(TabTons(i).Text) = "" Then Exit Sub
+        Maj_AccordTons(i)
 
         If e.Button = MouseButtons.Right Then
             ' L'étiquette marquée en rouge est celle que traitent les menus Octave et Etendre.
@@ -659,11 +660,6 @@ Partial Public Class Form1
     ''' Etat "nouveau fichier" : aucun projet enregistré, table des événements harmoniques vide.
     ''' </summary>
     Private Sub Init_Fichier()
-        IndicateurEnreg = False
-        FichierEnreg = ""
-        FichierOuvrir = ""
-        NomFichier = ""
-        Me.Text = "HyperArp"
         EffacerTableEventH()
     End Sub
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports FlexCell
 
 Partial Public Class Form1
 
@@ -48,7 +47,6 @@ Partial Public Class Form1
     End Function
 
     Private Sub NouveauProjet()
-        Cacher_FormTransparents()
         Retour = "OK"
         Select Case NouveauConfirm()
             Case MsgBoxResult.Yes

@@ -89,9 +89,9 @@ Partial Public Class Form1
 
         Grid2.Cell(2, Colonne).Alignment = AlignmentEnum.CenterCenter
         Grid2.Cell(11, Colonne).Alignment = AlignmentEnum.CenterCenter
-        Grid2.Cell(2, Colonne).Text = TradAcc_AnglLat(Trim(TableEventH(Colonne, 1, 1).Accord))
+        Grid2.Cell(2, Colonne).Text = TradEventHLat(Trim(TableEventH(Colonne, 1, 1).Accord))
         Grid2.Cell(3, Colonne).Text = Trim(Convert.ToString(TableEventH(Colonne, 1, 1).Répet))
-        Grid2.Cell(11, Colonne).Text = TradAcc_AnglLat(Trim(TableEventH(Colonne, 1, 1).Gamme))
+        Grid2.Cell(11, Colonne).Text = TradEventHLat(Trim(TableEventH(Colonne, 1, 1).Gamme))
         Grid2.Cell(12, Colonne).Text = Trim(TableEventH(Colonne, 1, 1).Racine)
 
         ' Même coloriage que Maj_Grilles : la colonne 1 (mode forcé) en rouge et jaune.

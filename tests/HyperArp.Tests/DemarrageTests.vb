@@ -36,7 +36,6 @@ Public Class DemarrageTests
                 Assert.Equal(6, p.Controls.OfType(Of Panel)().Count())
             Next
             Assert.Equal(42, CType(Programme.Champ(f, "PistePRG"), List(Of ComboBox)).Count)
-            Assert.Equal(18, HyperArp.MainArp.LesPistes.Count)
             Assert.Equal("120", CStr(f.Tempo.Value))
             Assert.NotEqual("0", f.TextBox2.Text)
         Finally

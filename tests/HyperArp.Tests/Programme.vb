@@ -29,10 +29,14 @@ Public Module Programme
         f.GetType().GetField(Nom, Drapeaux).SetValue(f, Valeur)
     End Sub
 
+    Private Répondeur As Timer
+
     ' Ferme chaque MessageHV qui s'ouvre en donnant la réponse ; rend la liste des textes montrés.
     Public Function RépondreDialogues(ByVal Réponse As String) As List(Of String)
         Dim Textes As New List(Of String)
+        If Répondeur IsNot Nothing Then Répondeur.Dispose()
         Dim t As New Timer With {.Interval = 50}
+        Répondeur = t
         AddHandler t.Tick, Sub()
                                For Each m In Application.OpenForms.OfType(Of HyperArp.MessageHV)().ToList()
                                    If m.Visible Then
