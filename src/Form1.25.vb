@@ -74,6 +74,13 @@ Partial Public Class Form1
     Private Sub Ouvrir2()
         Ouvrir()
         FichierEntréSurClic = ""
+        ' Le fichier ne garde pas la racine des accords (ligne 12) : elle est recalculée.
+        For c As Integer = 1 To 60
+            If TableEventH(c, 1, 1).Ligne <> -1 Then
+                TableEventH(c, 1, 1).Racine = Det_RacineChoisie(TableEventH(c, 1, 1).Accord)
+                Grid2.Cell(12, c).Text = TableEventH(c, 1, 1).Racine
+            End If
+        Next
         If FichierOuvrir <> "" Then ProjetEnregistré = Det_TexteProjet()
     End Sub
 

@@ -29,6 +29,10 @@ Public Class FichiersTests
         f.IndicateurEnreg = True
         f.Enregistrer()
         f.Close()
+        ' Comme après un redémarrage : aucune racine d'accord en mémoire.
+        For c As Integer = 0 To 60
+            HyperArp.Harmonie.TableEventH(c, 1, 1).Racine = ""
+        Next
 
         f = Programme.Démarrer()
         Assert.Equal("", f.Grid2.Cell(2, 3).Text)
@@ -36,6 +40,7 @@ Public Class FichiersTests
         Programme.Appeler(f, "Ouvrir2")
         Assert.Equal(Accord, f.Grid2.Cell(2, 3).Text)
         Assert.Equal("Pont", f.Grid2.Cell(1, 3).Text)
+        Assert.Equal("g3", HyperArp.Harmonie.TableEventH(3, 1, 1).Racine)
         Assert.Equal("3", f.Grid2.Cell(3, 3).Text)
         Assert.Equal(97D, f.Tempo.Value)
         Assert.False(Programme.Champ(f, "PisteMute")(4).Checked)

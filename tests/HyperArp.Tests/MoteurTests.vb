@@ -117,10 +117,9 @@ Public Class MoteurTests
     Public Sub SansControleursNiProgrammeNiPan()
         Dim f = Démarrer4Accords()
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
-        ' Réponse "Non" à la question des contrôleurs de MenuExportsMIDI_Click.
-        f.ExporterCTRL = False
+        Programme.RépondreDialogues("Non")
         RépondreFichier(f.SaveFileDialog1, Fichier)
-        f.ExportMIDI()
+        f.MenuExportsMIDI.PerformClick()
 
         Dim Pistes = LireMidi(Fichier)
         Assert.Equal(64, NotesOn(Pistes(1)).Count)
