@@ -114,7 +114,9 @@ Partial Public Class Form1
         RadioModulat = New List(Of RadioButton)
         Transitions = New List(Of Transit)
         DicPiano = New Dictionary(Of String, Boolean)
-        TRacine2 = New List(Of String)
+        ' Racines possibles d'un accord (ligne 12 de Grid2) : les notes de c-2 à g8, dans l'ordre.
+        TRacine2 = New List(Of String)(Harmonie.ListNotesd)
+        TRacine.Items.AddRange(TRacine2.ToArray())
 
         TAccents = New List(Of String)
         TMouvements = New List(Of String)

@@ -267,4 +267,19 @@ Public Class GrilleTests
         End Try
     End Sub
 
+    ' Touche + du pavé numérique sur la ligne 12 : la racine de l'accord monte d'un demi-ton.
+    <Fact>
+    Public Sub PlusMonteLaRacineDUnDemiTon()
+        Dim f = Programme.Démarrer()
+        Try
+            f.Grid2.Cell(12, 1).SetFocus()
+            Programme.Appeler(f, "Grid2_KeyUp", f.Grid2, New KeyEventArgs(Keys.Add))
+            Programme.Appeler(f, "Grid2_KeyDown", f.Grid2, New KeyEventArgs(Keys.Add))
+            Assert.Equal("c#3", f.Grid2.Cell(12, 1).Text)
+            Assert.Equal("c#3", HyperArp.Harmonie.TableEventH(1, 1, 1).Racine)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
 End Class
