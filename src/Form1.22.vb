@@ -248,7 +248,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub TabControl4_Deselected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControl4.Deselected
         ' Fires when a user deselects a tab.
-        PIANOROLLNPréced = Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, e.TabPageIndex)
+        PIANOROLLNPréced = Det_PianoRollOnglet(e.TabPageIndex)
     End Sub
 
     Private Sub TabControl4_Selected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControl4.Selected
@@ -266,7 +266,7 @@ Partial Public Class Form1
         Dim nb_pistes As Integer = 5
 
         B = PIANOROLLNPréced
-        C = Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, e.TabPageIndex)
+        C = Det_PianoRollOnglet(e.TabPageIndex)
 
         If B >= 0 And B < nb_pistes And C >= 0 And C < nb_pistes Then
 
@@ -313,9 +313,9 @@ Partial Public Class Form1
 
                 ' Tab pages 1-3 and 5-6 drive piano rolls 0 to 4. The other pages have no piano
                 ' roll to update.
-                If Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition) >= 0 Then
+                If Det_PianoRollOnglet(OngletCours_Edition) >= 0 Then
 
-                    listPIANOROLL(Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition)).PStartMeasure = Convert.ToInt32(Terme.Value)
+                    listPIANOROLL(Det_PianoRollOnglet(OngletCours_Edition)).PStartMeasure = Convert.ToInt32(Terme.Value)
 
                 End If
 
@@ -350,9 +350,9 @@ Partial Public Class Form1
             'Return = KeyCode 13, objet KeCode du paramètre de l'évènement
             Case "Return"
 
-                If Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition) >= 0 Then
+                If Det_PianoRollOnglet(OngletCours_Edition) >= 0 Then
 
-                    listPIANOROLL(Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, OngletCours_Edition)).PStartMeasure = Convert.ToInt32(Début.Value)
+                    listPIANOROLL(Det_PianoRollOnglet(OngletCours_Edition)).PStartMeasure = Convert.ToInt32(Début.Value)
                 End If
 
             Case Else

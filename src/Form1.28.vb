@@ -161,46 +161,27 @@ Partial Public Class Form1
     ' Une entrée par colonne, dans l'ordre des colonnes : "position,valeur" séparées par ";",
     ' la position étant "colonne.1.1". Ex. Det_ListAcc = "1.1.1,C;5.1.1,G 7".
     '**********************************************************************************
-    Private Function Det_ListAcc() As String
-        Dim c As Integer
+    Private Function Det_ListeColonnes(ByVal Ligne As Integer, ByVal Valeur As Func(Of Integer, String)) As String
         Dim Liste As New List(Of String)
-        For c = 1 To 60
-            If Trim(Grid2.Cell(2, c).Text) <> "" Then
-                Liste.Add(Trim(Str(c)) & ".1.1," & Trim(TableEventH(c, 1, 1).Accord))
+        For c As Integer = 1 To 60
+            If Trim(Grid2.Cell(Ligne, c).Text) <> "" Then
+                Liste.Add(Trim(Str(c)) & ".1.1," & Trim(Valeur(c)))
             End If
         Next
         Return String.Join(";", Liste)
+    End Function
+    Private Function Det_ListAcc() As String
+        Return Det_ListeColonnes(2, Function(c) TableEventH(c, 1, 1).Accord)
     End Function
     Private Function Det_ListGam() As String
-        Dim c As Integer
-        Dim Liste As New List(Of String)
-        For c = 1 To 60
-            If Trim(Grid2.Cell(2, c).Text) <> "" Then
-                Liste.Add(Trim(Str(c)) & ".1.1," & Trim(TableEventH(c, 1, 1).Gamme))
-            End If
-        Next
-        Return String.Join(";", Liste)
+        Return Det_ListeColonnes(2, Function(c) TableEventH(c, 1, 1).Gamme)
     End Function
     Private Function Det_ListMarq() As String
-        Dim c As Integer
-        Dim Liste As New List(Of String)
         ' Un marqueur peut se trouver dans une colonne sans accord.
-        For c = 1 To 60
-            If Trim(Grid2.Cell(1, c).Text) <> "" Then
-                Liste.Add(Trim(Str(c)) & ".1.1," & Trim(Grid2.Cell(1, c).Text))
-            End If
-        Next
-        Return String.Join(";", Liste)
+        Return Det_ListeColonnes(1, Function(c) Grid2.Cell(1, c).Text)
     End Function
     Private Function Det_ListTon() As String
-        Dim c As Integer
-        Dim Liste As New List(Of String)
-        For c = 1 To 60
-            If Trim(Grid2.Cell(2, c).Text) <> "" Then
-                Liste.Add(Trim(Str(c)) & ".1.1," & Trim(TableEventH(c, 1, 1).Tonalité))
-            End If
-        Next
-        Return String.Join(";", Liste)
+        Return Det_ListeColonnes(2, Function(c) TableEventH(c, 1, 1).Tonalité)
     End Function
 
     ''' <summary>

@@ -6,190 +6,57 @@ Partial Public Class Form1
 
 #Region "Cadences"
 
-    ' Cadences majeures : les degrés sont ceux de la tonalité majeure (ComboBox1).
-    '----------------------------------------------------------------------------
-    Public Sub Cad_AnatoleMaj()
+    ' Montre une cadence : un label de degré et un label d'accord par degré donné, puis les accords.
+    Private Sub Cad_Degrés(ByVal ParamArray Degrés() As String)
 
         If EnChargement = True Then Exit Sub
 
         CAD_Init_Aff()
 
-        TabCadDegrés(0).Text = "I"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "VI"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "II"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        TabCadDegrés(3).Text = "V"
-        TabCadDegrés(3).Visible = True
-        TabCad(3).Visible = True
+        For i As Integer = 0 To UBound(Degrés)
+            TabCadDegrés(i).Text = Degrés(i)
+            TabCadDegrés(i).Visible = True
+            TabCad(i).Visible = True
+        Next
 
         CAD_Maj_TableGlobalAcc()
 
+    End Sub
+
+    ' Cadences majeures : les degrés sont ceux de la tonalité majeure (ComboBox1).
+    '----------------------------------------------------------------------------
+    Public Sub Cad_AnatoleMaj()
+        Cad_Degrés("I", "VI", "II", "V")
     End Sub
 
     ' Anatole dont le I est remplacé par son substitut diatonique III.
     Public Sub Cad_Forme2()
-
-        If EnChargement = True Then Exit Sub
-
-        CAD_Init_Aff()
-
-        TabCadDegrés(0).Text = "III"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "VI"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "II"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        TabCadDegrés(3).Text = "V"
-        TabCadDegrés(3).Visible = True
-        TabCad(3).Visible = True
-
-        CAD_Maj_TableGlobalAcc()
-
+        Cad_Degrés("III", "VI", "II", "V")
     End Sub
 
     ' Anatole dont le II est remplacé par son substitut diatonique IV.
     Public Sub Cad_Forme3()
-
-        If EnChargement = True Then Exit Sub
-
-        CAD_Init_Aff()
-
-        TabCadDegrés(0).Text = "I"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "VI"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "IV"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        TabCadDegrés(3).Text = "V"
-        TabCadDegrés(3).Visible = True
-        TabCad(3).Visible = True
-
-        CAD_Maj_TableGlobalAcc()
-
+        Cad_Degrés("I", "VI", "IV", "V")
     End Sub
 
     ' Cadences mineures : les degrés sont écrits dans la relative majeure, Det_IndexDegréMin les
     ' ramène à la mineure harmonique (VI = i, VII = ii, II = iv, III = V, IV = VI).
     '----------------------------------------------------------------------------
     Public Sub Cad_AnatoleMin()
-
-        If EnChargement = True Then Exit Sub
-
-        CAD_Init_Aff()
-
-        TabCadDegrés(0).Text = "VI"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "IV"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "VII"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        TabCadDegrés(3).Text = "III"
-        TabCadDegrés(3).Visible = True
-        TabCad(3).Visible = True
-
-        CAD_Maj_TableGlobalAcc()
-
+        Cad_Degrés("VI", "IV", "VII", "III")
     End Sub
 
     Public Sub Cad_Pseudo251Min()
-
-        If EnChargement = True Then Exit Sub
-
-        CAD_Init_Aff()
-
-        TabCadDegrés(0).Text = "VI"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "VII"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "III"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        TabCadDegrés(3).Text = "VI"
-        TabCadDegrés(3).Visible = True
-        TabCad(3).Visible = True
-
-        CAD_Maj_TableGlobalAcc()
-
+        Cad_Degrés("VI", "VII", "III", "VI")
     End Sub
 
     Public Sub Cad_PLagalMin()
-
-        If EnChargement = True Then Exit Sub
-
-        CAD_Init_Aff()
-
-        TabCadDegrés(0).Text = "VI"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "II"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "VI"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        CAD_Maj_TableGlobalAcc()
-
+        Cad_Degrés("VI", "II", "VI")
     End Sub
 
     ' Cadence hispanique (mixte) : VI et III de la mineure harmonique, V et IV de la majeure.
     Public Sub Cad_HispaniqueMixte()
-
-        If EnChargement = True Then Exit Sub
-
-        CAD_Init_Aff()
-
-        TabCadDegrés(0).Text = "VI"
-        TabCadDegrés(0).Visible = True
-        TabCad(0).Visible = True
-
-        TabCadDegrés(1).Text = "V"
-        TabCadDegrés(1).Visible = True
-        TabCad(1).Visible = True
-
-        TabCadDegrés(2).Text = "IV"
-        TabCadDegrés(2).Visible = True
-        TabCad(2).Visible = True
-
-        TabCadDegrés(3).Text = "III"
-        TabCadDegrés(3).Visible = True
-        TabCad(3).Visible = True
-
-        CAD_Maj_TableGlobalAcc()
-
+        Cad_Degrés("VI", "V", "IV", "III")
     End Sub
 
     ''' <summary>

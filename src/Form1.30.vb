@@ -122,4 +122,9 @@ Partial Public Class Form1
         End With
     End Sub
 
+    ' Piano roll (0 à 4) d'une page de TabControl4 : pages 1-3 et 5-6 ; -1 pour les autres pages.
+    Private Function Det_PianoRollOnglet(ByVal Page As Integer) As Integer
+        Return Array.IndexOf(New Integer() {1, 2, 3, 5, 6}, Page)
+    End Function
+
 End Class

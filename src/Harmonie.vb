@@ -1203,10 +1203,18 @@ Public Module Harmonie
     ''' first word is not a chord root comes back trimmed.
     ''' </summary>
     Public Function TradAcc_AnglLat(ByVal a As String) As String
+        Return TraduireAccord(a, True)
+    End Function
+
+    ''' <summary>
+    ''' Chord, key or scale with its first word translated by TraduireMotAccord: "" for empty text,
+    ''' the trimmed text when the first word does not start with a root.
+    ''' </summary>
+    Private Function TraduireAccord(ByVal a As String, ByVal versLatin As Boolean) As String
         Dim reste As String = ""
         Dim mot As String = PremierMot(a, reste)
         If mot = "" Then Return ""
-        Dim traduit As String = TraduireMotAccord(mot, True)
+        Dim traduit As String = TraduireMotAccord(mot, versLatin)
         If traduit Is Nothing Then Return Trim(a)
         Return If(reste = "", traduit, traduit & " " & reste)
     End Function
@@ -1240,12 +1248,7 @@ Public Module Harmonie
     ''' "Fa# m" "F# m", "Ré Maj" "D Maj". English or other text comes back trimmed.
     ''' </summary>
     Public Function TradAcc_LatAngl(ByVal a As String) As String
-        Dim reste As String = ""
-        Dim mot As String = PremierMot(a, reste)
-        If mot = "" Then Return ""
-        Dim traduit As String = TraduireMotAccord(mot, False)
-        If traduit Is Nothing Then Return Trim(a)
-        Return If(reste = "", traduit, traduit & " " & reste)
+        Return TraduireAccord(a, False)
     End Function
 
     ''' <summary>

@@ -1,20 +1,9 @@
 ' Fenêtre Quick Blues (Outils > Quick Blues) : rien n'en est lu, une boîte avec Fermer.
 Public Class QBlues2
-    Inherits Form
-
-    Public Button1 As New Button With {.Text = "Fermer", .Location = New Point(80, 40), .Size = New Size(80, 26), .DialogResult = DialogResult.OK}
+    Inherits BoiteFermer
 
     Public Sub New()
-        Text = "Quick Blues"
-        FormBorderStyle = FormBorderStyle.FixedDialog
-        StartPosition = FormStartPosition.CenterScreen
-        MaximizeBox = False
-        MinimizeBox = False
-        ShowInTaskbar = False
-        ClientSize = New Size(240, 80)
-        Controls.Add(Button1)
-        AcceptButton = Button1
-        CancelButton = Button1
+        MyBase.New("Quick Blues")
     End Sub
 
 End Class
