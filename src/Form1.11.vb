@@ -871,13 +871,9 @@ Partial Public Class Form1
         End If
 
         If e.Button = MouseButtons.Left And My.Computer.Keyboard.CtrlKeyDown = False And My.Computer.Keyboard.AltKeyDown = False And My.Computer.Keyboard.ShiftKeyDown = False Then
-            ' A plain left click both marks the slot (above) and starts a drag. DoDragDrop returns
-            ' only when the drag ends, so Valeur_Drag is checked afterwards.
+            ' A plain left click both marks the slot (above) and starts a drag. Grid2_DragDrop
+            ' writes the chord where it is dropped.
             TabCad(indice).DoDragDrop(TabCad(indice).Text, DragDropEffects.Copy Or DragDropEffects.Move)
-
-            If Trim(Valeur_Drag) <> "" Then
-                Maj_DragDrop()
-            End If
 
         End If
 

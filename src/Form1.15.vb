@@ -180,8 +180,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Only records where and what was dropped. The chord is written later by Maj_DragDrop, which
-    ''' reads Valeur_Drag.
+    ''' Records where and what was dropped, then Maj_DragDrop writes the chord. The drop is written
+    ''' here and not after the source's DoDragDrop, because Mono raises it after DoDragDrop returns.
     ''' </summary>
     Private Sub Grid2_DragDrop(sender As Object, e As DragEventArgs) Handles Grid2.DragDrop
         Colonne_Drag = Grid2.MouseCol
@@ -189,6 +189,7 @@ Partial Public Class Form1
         Valeur_Drag = e.Data.GetData(DataFormats.Text)
 
         Flag_EcrDragDrop = True
+        Maj_DragDrop()
     End Sub
 
     ''' <summary>

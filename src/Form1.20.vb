@@ -283,6 +283,8 @@ Partial Public Class Form1
         NB_Répet = CShort(sep(0))
         If NB_Répet > 16 Then
             TMarqueur2.Text = 16
+            NB_Répet = 16
+            sep(0) = "16"
         End If
 
         index = Det_NumDerAccord()

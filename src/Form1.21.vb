@@ -228,7 +228,7 @@ Partial Public Class Form1
                 Yacc = TableEventH(c, 1, 1).Gamme.Split(" ")
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
                 TableEventH(c, 1, 1).Gamme = Join(Yacc, " ")
-                Grid2.Cell(11, c).Text = Trim(TableEventH(c, 1, 1).Gamme)
+                Grid2.Cell(11, c).Text = TradEventHLat(Trim(TableEventH(c, 1, 1).Gamme))
 
                 Yacc = TableEventH(c, 1, 1).Tonalité.Split(" ")
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
@@ -250,6 +250,10 @@ Partial Public Class Form1
                 If TableEventH(c, 1, 1).Tonalité <> "C Maj" Then
                     Call Det_Alter(c)
                 End If
+
+                ' La racine de la voix (ligne 12) monte ou descend du même intervalle.
+                TableEventH(c, 1, 1).Racine = TRacine2(TRacine2.IndexOf(Trim(TableEventH(c, 1, 1).Racine)) + Num)
+                Grid2.Cell(12, c).Text = TableEventH(c, 1, 1).Racine
             End If
         Next c
 
@@ -383,7 +387,7 @@ Partial Public Class Form1
         mélodie = TableEventH(m, 1, 1).Gamme.Split(" ")
         mélodie(0) = TradDB(mélodie(0), alteration)
         TableEventH(m, 1, 1).Gamme = Join(mélodie)
-        Grid2.Cell(11, m).Text = Trim(TableEventH(m, 1, 1).Gamme)
+        Grid2.Cell(11, m).Text = TradEventHLat(Trim(TableEventH(m, 1, 1).Gamme))
 
     End Sub
     Private Sub GamesPRO_Click(sender As Object, e As EventArgs) Handles GammesPRO.Click
@@ -564,7 +568,7 @@ Partial Public Class Form1
                     For col = c To i
                         ' Columns without a chord keep their scale.
                         If Trim(Grid2.Cell(2, col).Text) <> "" Then
-                            Grid2.Cell(11, col).Text = Trim(AccSelect)
+                            Grid2.Cell(11, col).Text = TradEventHLat(Trim(AccSelect))
                             TableEventH(col, 1, 1).Gamme = Trim(AccSelect)
                         End If
                     Next

@@ -267,7 +267,7 @@ Partial Public Class Form1
         End If
         Entrée_Mode = Entrée_Gamme
 
-        If Trim(TabTons(i).Text) = "" Then Exit Sub
+        If Trim(TabTons(i).Text) = "" Or Trim(TabTons(i).Text) = "___" Then Exit Sub
         Maj_AccordTons(i)
 
         If e.Button = MouseButtons.Right Then
@@ -300,9 +300,6 @@ Partial Public Class Form1
             Maj_Sélection(i)
             Entrée_Accord = Trim(TabTons(i).Text)
             TabTons(i).DoDragDrop(TabTons(i).Text, DragDropEffects.Copy Or DragDropEffects.Move)
-            If Trim(Valeur_Drag) <> "" Then
-                Maj_DragDrop()
-            End If
         End If
 
     End Sub

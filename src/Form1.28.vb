@@ -463,6 +463,12 @@ Partial Public Class Form1
             Case 3
                 ' Répétition : validée par Entrée (TMarqueur2_KeyPress → EcritureMarqueur2).
                 If Trim(Grid2.Cell(2, Col).Text) <> "" Then Aff_EditeurGrid2(TMarqueur2, Lig, Col)
+            Case 4 To 10
+                ' Variation 1 à 7 de l'accord de la colonne.
+                If Trim(Grid2.Cell(2, Col).Text) <> "" Then
+                    SAUV_Annuler(Col, Col)
+                    ChoixVariationGrid2(Col, Col, Lig)
+                End If
         End Select
     End Sub
 

@@ -419,14 +419,43 @@ Partial Public Class Form1
         Entrée_Accord = Accord
         LabelCours = EventhSubsti(i).Degré
 
-        Valeur_Drag = ""
         Lab.DoDragDrop(Lab.Text, DragDropEffects.Copy Or DragDropEffects.Move)
-        If Trim(Valeur_Drag) <> "" Then
-            Maj_DragDrop()
-        End If
     End Sub
 
-    Private Sub LabSubsti_MouseUp(sender As Object, e As MouseEventArgs) Handles Label46.MouseUp, Label47.MouseUp, Label49.MouseUp, Label39.MouseUp
+    ''' <summary>
+    ''' Le chemin de modulation se glisse dans Grid2 comme une substitution ; Ctrl + clic l'écoute.
+    ''' Le pivot est dans la tonalité de Label32, les trois autres accords dans la nouvelle
+    ''' tonalité (Label79) ; le degré est la place de l'accord parmi ceux de sa tonalité.
+    ''' </summary>
+    Private Sub LabModulat_MouseDown(sender As Object, e As MouseEventArgs) Handles Label4.MouseDown, Label34.MouseDown, Label7.MouseDown, Label200.MouseDown
+        Dim Lab As Label = sender
+        Dim Accord As String = Trim(Lab.Text)
+        Dim Tonalité As String = Trim(If(Val(Lab.Tag) = 0, Label32.Text, Label79.Text))
+        Dim Mots() As String = Split(Tonalité, " ")
+
+        If Accord = "" Or Accord = "---" Then Exit Sub
+        If e.Button <> MouseButtons.Left Then Exit Sub
+
+        If My.Computer.Keyboard.CtrlKeyDown = True Then
+            If Me.ComboMidiOut.Items.Count > 0 Then
+                JouerAccord(Accord)
+            End If
+            Exit Sub
+        End If
+
+        Entrée_Tonalité = Det_RelativeMajeure2(Tonalité)
+        Entrée_Gamme = Tonalité
+        Entrée_Mode = Tonalité
+        LabelCours = 0
+        For Typ As Integer = 3 To 4
+            Dim Accords() As String = Split(Mode3(Mots(0), Mots(UBound(Mots)), Typ, False), "-")
+            If Array.IndexOf(Accords, Accord) >= 0 Then LabelCours = Array.IndexOf(Accords, Accord)
+        Next
+
+        Lab.DoDragDrop(Lab.Text, DragDropEffects.Copy Or DragDropEffects.Move)
+    End Sub
+
+    Private Sub LabSubsti_MouseUp(sender As Object, e As MouseEventArgs) Handles Label46.MouseUp, Label47.MouseUp, Label49.MouseUp, Label39.MouseUp, Label4.MouseUp, Label34.MouseUp, Label7.MouseUp, Label200.MouseUp
         If AccordAEtéJoué Then
             CouperJouerAccord2()
             AccordAEtéJoué = False

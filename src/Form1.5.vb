@@ -292,6 +292,8 @@ Partial Public Class Form1
             Me.Text = FichierOuvrir
             Maj_Grilles()
             Maj_Répétition()
+            ' Lignes 4 à 10 : la variation de chaque accord, aucune pour une colonne vide.
+            CtrlConsistVar()
 
             EnChargement = False
 

@@ -912,6 +912,7 @@ Partial Class Form1
         '
         'Grid2
         '
+        Me.Grid2.AllowDrop = True
         Me.Grid2.AllowUserResizing = FlexCell.ResizeEnum.Rows
         Me.Grid2.BackColorSel = System.Drawing.Color.Gainsboro
         Me.Grid2.CheckedImage = CType(resources.GetObject("Grid2.CheckedImage"), System.Drawing.Bitmap)

@@ -343,7 +343,7 @@ Partial Public Class Form1
     Public Grid22 As Grid
     Dim TRacine2 As List(Of String)
 
-    Private OK_KeyDown As Boolean
+    Private OK_KeyDown As Boolean = True
 
     Public indicDelay As Boolean
     Public indicVariation As Integer, indicPiste As Integer

@@ -46,6 +46,9 @@ Public Class Transposition
 
     Private Sub BoutOK_Click(sender As Object, e As EventArgs)
         Bout_Val = "OK"
+        ' Sous Mono, un nombre tapé puis Entrée n'est pas encore dans Value : le texte est relu,
+        ' ramené entre Minimum et Maximum.
+        Valeur.Value = Math.Max(Valeur.Minimum, Math.Min(Valeur.Maximum, CDec(Val(Valeur.Text))))
         Transp_Val = CInt(Valeur.Value)
         TraiterPianoR = CasePianoR.Checked
     End Sub

@@ -6,31 +6,18 @@ Public Class GrilleTests
 
     Private Const Drapeaux As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
-    ' Centre de la cellule (Lig, Col) de Grid2, en coordonnées de la grille.
-    Private Function CentreCellule(ByVal g As FlexCell.Grid, ByVal Lig As Integer, ByVal Col As Integer) As Point
-        Dim x As Integer = g.Column(0).Width
-        For i = g.LeftCol To Col - 1 : x += g.Column(i).Width : Next
-        Dim y As Integer = 0
-        For i = 0 To Lig - 1 : y += g.Row(i).Height : Next
-        Return New Point(x + g.Column(Col).Width \ 2, y + g.Row(Lig).Height \ 2)
-    End Function
-
     ' Clic de souris sur une cellule, comme le reçoit la grille.
     Private Sub Cliquer(ByVal g As FlexCell.Grid, ByVal Lig As Integer, ByVal Col As Integer, ByVal Bouton As MouseButtons)
-        Dim p = CentreCellule(g, Lig, Col)
+        Dim p = Programme.CentreCellule(g, Lig, Col)
         Dim e As New MouseEventArgs(Bouton, 1, p.X, p.Y, 0)
         GetType(Control).GetMethod("OnMouseDown", Drapeaux).Invoke(g, {e})
         GetType(Control).GetMethod("OnMouseUp", Drapeaux).Invoke(g, {e})
     End Sub
 
-    ' Dépose un accord d'un onglet (texte glissé) sur la colonne, puis l'écrit comme le fait
-    ' l'étiquette source après DoDragDrop.
+    ' Dépose un accord d'un onglet, de degré Degré, sur la colonne.
     Private Sub Déposer(ByVal f As HyperArp.Form1, ByVal Accord As String, ByVal Col As Integer, ByVal Degré As Integer)
         Programme.FixerChamp(f, "LabelCours", Degré)
-        Dim p = f.Grid2.PointToScreen(CentreCellule(f.Grid2, 2, Col))
-        Dim e As New DragEventArgs(New DataObject(DataFormats.Text, Accord), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy)
-        GetType(Control).GetMethod("OnDragDrop", Drapeaux).Invoke(f.Grid2, {e})
-        Programme.Appeler(f, "Maj_DragDrop")
+        Programme.Déposer(f, Accord, Col)
     End Sub
 
     Private Sub Sélectionner(ByVal g As FlexCell.Grid, ByVal Col1 As Integer, ByVal Col2 As Integer)
@@ -79,6 +66,46 @@ Public Class GrilleTests
             Assert.Equal(3, Ev(2).Degré)
         Finally
             f.Close()
+        End Try
+    End Sub
+
+    ' Un clic gauche en ligne « Var 1..7 » d'une colonne qui a un accord choisit sa variation,
+    ' qu'Annuler rend ; ses blocs jouent cette mesure, et le projet rouvert la montre.
+    <Fact>
+    Public Sub ClicEnLigneVarChoisitLaVariationDeLAccord()
+        Dim Fichier As String = IO.Path.GetTempFileName()
+        Dim f = Programme.Démarrer()
+        Try
+            Déposer(f, "F", 2, 3)
+            f.Terme.Value = 2
+            Cliquer(f.Grid2, 6, 2, MouseButtons.Left)
+            Cliquer(f.Grid2, 6, 3, MouseButtons.Left)
+            Assert.Equal(2, Ev(2).NumMagnéto)
+            Assert.Equal(HyperArp.Module1.TabCoulMagneto(2), f.Grid2.Cell(6, 2).BackColor)
+            Assert.Equal(Color.White, f.Grid2.Cell(6, 3).BackColor)
+
+            ' Le premier bloc de la variation 3 muet : son canal ne joue que la mesure 1.
+            Programme.Champ(f, "PisteMute")(12).Checked = False
+            HyperArp.MainArp.CalculArp(False)
+            Dim Canal = HyperArp.MainArp.LesPistes(0).Canal
+            Dim Notes = HyperArp.MainArp.Evénements.Where(Function(e) e.Genre = "NoteOn" And e.Canal = Canal).ToList()
+            Assert.NotEmpty(Notes)
+            Assert.All(Notes, Sub(e) Assert.True(e.Temps < 1920, CStr(e.Temps)))
+
+            f.FichierEnreg = Fichier
+            f.IndicateurEnreg = True
+            f.Enregistrer()
+            f.AnnulerToolStripMenuItem.PerformClick()
+            Assert.Equal(0, Ev(2).NumMagnéto)
+            Programme.FixerChamp(f, "FichierEntréSurClic", Fichier)
+            Programme.Appeler(f, "Ouvrir2")
+            Assert.Equal(2, Ev(2).NumMagnéto)
+            Assert.Equal(HyperArp.Module1.TabCoulMagneto(2), f.Grid2.Cell(6, 2).BackColor)
+            Assert.Equal(Color.White, f.Grid2.Cell(4, 2).BackColor)
+            Assert.Equal(Color.White, f.Grid2.Cell(4, 3).BackColor)
+        Finally
+            f.Close()
+            IO.File.Delete(Fichier)
         End Try
     End Sub
 
@@ -149,23 +176,39 @@ Public Class GrilleTests
         End Try
     End Sub
 
+    ' Un nombre tapé dans la boîte de transposition puis Entrée (au clavier de Xvfb) : accord,
+    ' gamme, tonalité et racine bougent de ce nombre, ramené entre -11 et +11 ; la grille les
+    ' montre en français.
     <Fact>
-    Public Sub TransposerDeDeuxDemiTonsDonneRéEtSaGamme()
+    Public Sub TransposerDuNombreTapéAvecSaRacine()
         Dim f = Programme.Démarrer()
-        Dim tm = Répondre(Of HyperArp.Transposition)(Sub(d)
-                                                         d.Valeur.Value = 2
-                                                         d.BoutOK.PerformClick()
-                                                     End Sub)
+        ' Clic dans la case du nombre, puis les touches, une fois par ouverture de la boîte.
+        Dim Taper = Function(Touches As String) Répondre(Of HyperArp.Transposition)(Sub(d)
+                                                                                      Dim p = d.Valeur.PointToScreen(New Point(10, d.Valeur.Height \ 2))
+                                                                                      If Touches <> "" Then Process.Start("xdotool", String.Format("mousemove {0} {1} click 1 key ctrl+a {2} Return", p.X, p.Y, Touches))
+                                                                                      Touches = ""
+                                                                                  End Sub)
+        Dim tm = Taper("minus 3")
         Try
             Sélectionner(f.Grid2, 1, 1)
             f.Transpo.PerformClick()
-            Assert.Equal("D", Ev(1).Accord)
-            Assert.Equal("D Maj", Ev(1).Gamme)
-            Assert.Equal("D Maj", Ev(1).Tonalité)
+            tm.Stop()
+            Assert.Equal("A", Ev(1).Accord)
+            Assert.Equal("A Maj", Ev(1).Gamme)
+            Assert.Equal("A Maj", Ev(1).Tonalité)
+            Assert.Equal("a2", Ev(1).Racine)
+            Assert.Equal("La", f.Grid2.Cell(2, 1).Text)
+            Assert.Equal("La Maj", f.Grid2.Cell(11, 1).Text)
+            Assert.Equal("a2", f.Grid2.Cell(12, 1).Text)
+
+            tm = Taper("2 0")
+            f.Transpo.PerformClick()
+            Assert.Equal("Ab", Ev(1).Accord)
+            Assert.Equal("g#3", Ev(1).Racine)
 
             f.AnnulerToolStripMenuItem.PerformClick()
-            Assert.Equal("C", Ev(1).Accord)
-            Assert.Equal("C Maj", Ev(1).Gamme)
+            Assert.Equal("A", Ev(1).Accord)
+            Assert.Equal("a2", Ev(1).Racine)
         Finally
             tm.Stop()
             f.Close()
@@ -189,7 +232,7 @@ Public Class GrilleTests
             Assert.Contains("A MinH", Proposées)
             Assert.DoesNotContain("C Maj", Proposées)
             Assert.Equal("A MinH", Ev(3).Gamme)
-            Assert.Equal("A MinH", f.Grid2.Cell(11, 2).Text)
+            Assert.Equal("La MinH", f.Grid2.Cell(11, 2).Text)
         Finally
             tm.Stop()
             f.Close()
@@ -205,7 +248,7 @@ Public Class GrilleTests
     End Sub
 
     <Fact>
-    Public Sub MarqueurTapéEnLigne1()
+    Public Sub MarqueurEtRépétitionTapésDansLaGrille()
         Dim f = Programme.Démarrer()
         Try
             Cliquer(f.Grid2, 1, 2, MouseButtons.Left)
@@ -216,6 +259,14 @@ Public Class GrilleTests
             Assert.Equal("Intro", f.Grid2.Cell(1, 2).Text)
             Assert.Equal("2.1.1,Intro", Programme.Appeler(f, "Det_ListMarq"))
             Assert.Equal("2.1.1,Intro", f.Drums.PListMarq)
+
+            ' Répétition tapée en ligne 3 : au-delà de 16, 16 est écrit.
+            Cliquer(f.Grid2, 3, 1, MouseButtons.Left)
+            Assert.True(f.TMarqueur2.Visible)
+            f.TMarqueur2.Text = "20"
+            Programme.Appeler(f, "TMarqueur2_KeyPress", f.TMarqueur2, New KeyPressEventArgs(ChrW(13)))
+            Assert.Equal("16", f.Grid2.Cell(3, 1).Text)
+            Assert.Equal("16", Ev(1).Répet)
         Finally
             f.Close()
         End Try
@@ -267,13 +318,13 @@ Public Class GrilleTests
         End Try
     End Sub
 
-    ' Touche + du pavé numérique sur la ligne 12 : la racine de l'accord monte d'un demi-ton.
+    ' Touche + du pavé numérique sur la ligne 12, dès le démarrage : la racine de l'accord monte
+    ' d'un demi-ton.
     <Fact>
     Public Sub PlusMonteLaRacineDUnDemiTon()
         Dim f = Programme.Démarrer()
         Try
             f.Grid2.Cell(12, 1).SetFocus()
-            Programme.Appeler(f, "Grid2_KeyUp", f.Grid2, New KeyEventArgs(Keys.Add))
             Programme.Appeler(f, "Grid2_KeyDown", f.Grid2, New KeyEventArgs(Keys.Add))
             Assert.Equal("c#3", f.Grid2.Cell(12, 1).Text)
             Assert.Equal("c#3", HyperArp.Harmonie.TableEventH(1, 1, 1).Racine)

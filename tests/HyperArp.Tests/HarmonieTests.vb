@@ -19,31 +19,96 @@ Public Class HarmonieTabsTests
         Programme.Appeler(f, Gestionnaire, Lab, New MouseEventArgs(Bouton, 1, 5, 5, 0))
     End Sub
 
-    ' Centre de la cellule (Lig, Col) d'une grille, en coordonnées de la grille.
-    Private Function CentreCellule(ByVal g As FlexCell.Grid, ByVal Lig As Integer, ByVal Col As Integer) As Point
-        Dim x As Integer = g.Column(0).Width
-        For i = g.LeftCol To Col - 1 : x += g.Column(i).Width : Next
-        Dim y As Integer = 0
-        For i = 0 To Lig - 1 : y += g.Row(i).Height : Next
-        Return New Point(x + g.Column(Col).Width \ 2, y + g.Row(Lig).Height \ 2)
-    End Function
-
     ' Clic gauche sur une cellule : MouseDown (la grille retient la cellule), MouseUp puis Click.
     Private Sub Cliquer(ByVal g As FlexCell.Grid, ByVal Lig As Integer, ByVal Col As Integer)
-        Dim p = CentreCellule(g, Lig, Col)
+        Dim p = Programme.CentreCellule(g, Lig, Col)
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0)
         GetType(Control).GetMethod("OnMouseDown", Drapeaux).Invoke(g, {e})
         GetType(Control).GetMethod("OnMouseUp", Drapeaux).Invoke(g, {e})
         GetType(Control).GetMethod("OnClick", Drapeaux).Invoke(g, {EventArgs.Empty})
     End Sub
 
-    ' Le texte glissé depuis une étiquette est lâché sur Grid2, colonne Col ; l'étiquette écrit
-    ' ensuite l'accord (Maj_DragDrop) comme après son DoDragDrop.
-    Private Sub Déposer(ByVal f As HyperArp.Form1, ByVal Accord As String, ByVal Col As Integer)
-        Dim p = f.Grid2.PointToScreen(CentreCellule(f.Grid2, 2, Col))
-        Dim e As New DragEventArgs(New DataObject(DataFormats.Text, Accord), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy)
-        GetType(Control).GetMethod("OnDragDrop", Drapeaux).Invoke(f.Grid2, {e})
-        Programme.Appeler(f, "Maj_DragDrop")
+    ' Un accord glissé à la souris (Xvfb) depuis chaque onglet s'écrit une fois, dans la colonne
+    ' où il tombe, avec son degré ; les éditeurs reçoivent la nouvelle liste. La case « ___ »
+    ' du tableau ne se glisse pas.
+    <Fact>
+    Public Sub ChaqueOngletGlisseSonAccordUneFoisLàOùIlTombe()
+        Dim f = Programme.Démarrer()
+        Try
+            Dim Pile = CType(Programme.Champ(f, "PileAnnulation"), IList)
+            Dim n = Pile.Count
+            Dim Tons = Labels(f, "TabTons")
+            Programme.Glisser(Tons(3), f.Grid2, 2, 2)
+            Assert.Equal("F", TableEventH(2, 1, 1).Accord)
+            Assert.Equal(3, TableEventH(2, 1, 1).Degré)
+            Assert.Equal("Fa", f.Grid2.Cell(2, 2).Text)
+            Assert.Equal("", f.Grid2.Cell(2, 3).Text)
+            Assert.Equal(n + 1, Pile.Count)
+            Assert.Equal("1.1.1,C;2.1.1,F", f.Drums.PListAcc)
+
+            f.TabControl2.SelectedIndex = 1
+            Programme.Glisser(Labels(f, "TabCad")(3), f.Grid2, 2, 3)
+            Assert.Equal("G", TableEventH(3, 1, 1).Accord)
+            Assert.Equal(4, TableEventH(3, 1, 1).Degré)
+            Assert.Equal(n + 2, Pile.Count)
+
+            ' Sol cliqué dans les cadences : sa substitution « ton mineur » est Mi m.
+            f.TabControl2.SelectedIndex = 2
+            Programme.Glisser(Labels(f, "LabSubsti")(0), f.Grid2, 2, 4)
+            Assert.Equal("E m", TableEventH(4, 1, 1).Accord)
+            Assert.Equal(n + 3, Pile.Count)
+            Assert.Equal("1.1.1,C;2.1.1,F;3.1.1,G;4.1.1,E m", f.listPIANOROLL(0).PListAcc)
+
+            f.TabControl2.SelectedIndex = 0
+            f.ComboBox23.SelectedIndex = 3
+            Programme.Glisser(Tons.First(Function(l) l.Text = "___"), f.Grid2, 2, 5)
+            Assert.Equal("", f.Grid2.Cell(2, 5).Text)
+            Assert.Equal(n + 3, Pile.Count)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' Le chemin de modulation (pivot, 2e accord, V7, I) se glisse dans Grid2 avec la tonalité de
+    ' chaque accord ; Ctrl + clic l'écoute.
+    <Fact>
+    Public Sub LeCheminDeModulationSeGlisseEtSÉcoute()
+        Dim Journal As String = IO.Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Journal)
+        Dim f = Programme.Démarrer()
+        Try
+            Dim Modul = Labels(f, "LabModulat")
+            f.TabControl2.SelectedIndex = 3
+            Cliquer(f.Grid2, 2, 1)
+            Cliquer(f.Grid5, 3, 4)
+            Assert.Equal("C|C|D 7|G", Textes(Modul))
+            IO.File.WriteAllText(Journal, "")
+            Dim p = Modul(2).PointToScreen(New Point(5, 5))
+            Programme.Geste(String.Format("mousemove {0} {1} keydown ctrl click 1 keyup ctrl", p.X, p.Y))
+            Assert.Contains("NoteOn ch=0 pitch=66", IO.File.ReadAllText(Journal))
+
+            Programme.Glisser(Modul(2), f.Grid2, 2, 2)
+            Assert.Equal("D 7", TableEventH(2, 1, 1).Accord)
+            Assert.Equal("G Maj", TableEventH(2, 1, 1).Gamme)
+            Assert.Equal("G Maj", TableEventH(2, 1, 1).Tonalité)
+            Assert.Equal(4, TableEventH(2, 1, 1).Degré)
+
+            ' Do pris comme VI de Mi mineur harmonique ; le pivot reste dans Do majeur.
+            Cliquer(f.Grid2, 2, 1)
+            Cliquer(f.Grid5, 4, 6)
+            Programme.Glisser(Modul(1), f.Grid2, 2, 3)
+            Assert.Equal("E MinH", TableEventH(3, 1, 1).Gamme)
+            Assert.Equal("G Maj", TableEventH(3, 1, 1).Tonalité)
+            Assert.Equal(5, TableEventH(3, 1, 1).Degré)
+            Cliquer(f.Grid2, 2, 1)
+            Cliquer(f.Grid5, 4, 6)
+            Programme.Glisser(Modul(0), f.Grid2, 2, 4)
+            Assert.Equal("C Maj", TableEventH(4, 1, 1).Gamme)
+            Assert.Equal(0, TableEventH(4, 1, 1).Degré)
+        Finally
+            f.Close()
+            IO.File.Delete(Journal)
+        End Try
     End Sub
 
     <Fact>
@@ -94,7 +159,7 @@ Public Class HarmonieTabsTests
             f.ContextMenuStrip1.Close()
 
             ' Sol déposé : la voix part de sa tierce (1er renversement), une octave plus haut.
-            Déposer(f, Tons(4).Text, 2)
+            Programme.Déposer(f, Tons(4).Text, 2)
             Assert.Equal("G", TableEventH(2, 1, 1).Accord)
             Assert.Equal("b4", TableEventH(2, 1, 1).Racine)
             Assert.Equal("b4", f.Grid2.Cell(12, 2).Text)
@@ -125,7 +190,7 @@ Public Class HarmonieTabsTests
                         Assert.True((Deg(k).Text = "") = (Cad(k).Text = ""), Nom)
                         Assert.NotEqual("___", Cad(k).Text)
                     Next
-                    Déposer(f, Cad(1).Text, 2)
+                    Programme.Déposer(f, Cad(1).Text, 2)
                     Assert.Equal(TradAcc_LatAngl(Cad(1).Text), TableEventH(2, 1, 1).Accord)
                     Assert.Equal(Cad(1).Text, f.Grid2.Cell(2, 2).Text)
                 Next
@@ -175,7 +240,7 @@ Public Class HarmonieTabsTests
             f.ContextMenuStrip4.Close()
 
             ' Sol déposé : la voix part de sa quinte (2e renversement), une octave plus bas.
-            Déposer(f, Cad(2).Text, 3)
+            Programme.Déposer(f, Cad(2).Text, 3)
             Assert.Equal("d2", TableEventH(3, 1, 1).Racine)
         Finally
             CAD_TableCoursAcc(4) = New CoursAcc
@@ -223,7 +288,7 @@ Public Class HarmonieTabsTests
             Dim Tons = Labels(f, "TabTons")
             Appuyer(f, "TabTons_MouseDown", Tons(1), MouseButtons.Right)
             f.ContextMenuStrip1.Close()
-            Déposer(f, Tons(1).Text, 2)
+            Programme.Déposer(f, Tons(1).Text, 2)
             Cliquer(f.Grid2, 2, 2)
             Assert.Equal("A m", f.Label67.Text)
             Assert.Equal("F# mb5|F# mb5|C|E", Textes(Subst))

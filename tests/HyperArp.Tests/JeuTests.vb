@@ -21,14 +21,7 @@ Public Class JeuTests
 
     Private Sub Déposer(ByVal f As HyperArp.Form1, ByVal Accord As String, ByVal Col As Integer, ByVal Degré As Integer)
         Programme.FixerChamp(f, "LabelCours", Degré)
-        Dim g = f.Grid2
-        Dim x As Integer = g.Column(0).Width
-        For i = g.LeftCol To Col - 1 : x += g.Column(i).Width : Next
-        Dim y As Integer = g.Row(0).Height + g.Row(1).Height
-        Dim p = g.PointToScreen(New Point(x + g.Column(Col).Width \ 2, y + g.Row(2).Height \ 2))
-        Dim e As New DragEventArgs(New DataObject(DataFormats.Text, Accord), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy)
-        GetType(Control).GetMethod("OnDragDrop", Drapeaux).Invoke(g, {e})
-        Programme.Appeler(f, "Maj_DragDrop")
+        Programme.Déposer(f, Accord, Col)
     End Sub
 
     ' Laisse tourner la fenêtre jusqu'à ce que Fini soit vrai (au plus Secondes).

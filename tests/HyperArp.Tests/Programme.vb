@@ -29,6 +29,49 @@ Public Module Programme
         f.GetType().GetField(Nom, Drapeaux).SetValue(f, Valeur)
     End Sub
 
+    ' Centre de la cellule (Lig, Col) d'une grille, en coordonnées de la grille.
+    Public Function CentreCellule(ByVal g As FlexCell.Grid, ByVal Lig As Integer, ByVal Col As Integer) As Point
+        Dim x As Integer = g.Column(0).Width
+        For i = g.LeftCol To Col - 1 : x += g.Column(i).Width : Next
+        Dim y As Integer = 0
+        For i = 0 To Lig - 1 : y += g.Row(i).Height : Next
+        Return New Point(x + g.Column(Col).Width \ 2, y + g.Row(Lig).Height \ 2)
+    End Function
+
+    ' Le texte d'un accord glissé est lâché sur la ligne 2 de Grid2, colonne Col, comme Grid2
+    ' reçoit le dépôt.
+    Public Sub Déposer(ByVal f As HyperArp.Form1, ByVal Accord As String, ByVal Col As Integer)
+        Dim p = f.Grid2.PointToScreen(CentreCellule(f.Grid2, 2, Col))
+        Dim e As New DragEventArgs(New DataObject(DataFormats.Text, Accord), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+        GetType(Control).GetMethod("OnDragDrop", Drapeaux).Invoke(f.Grid2, {e})
+    End Sub
+
+    ' Geste réel de la souris et du clavier (xdotool) sur l'écran de Xvfb : la fenêtre le reçoit
+    ' comme d'un utilisateur, glisser-déposer de Mono compris. Rend la main une fois tout reçu.
+    Public Sub Geste(ByVal Commandes As String)
+        Using p As Process = Process.Start("xdotool", Commandes)
+            Do Until p.HasExited
+                Application.DoEvents()
+                Threading.Thread.Sleep(5)
+            Loop
+        End Using
+        For i = 1 To 60
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Next
+    End Sub
+
+    ' Glisse l'étiquette Source, bouton gauche tenu, jusqu'à la cellule (Lig, Col) de la grille.
+    Public Sub Glisser(ByVal Source As Control, ByVal g As FlexCell.Grid, ByVal Lig As Integer, ByVal Col As Integer)
+        Dim a = Source.PointToScreen(New Point(Source.Width \ 2, Source.Height \ 2))
+        Dim b = g.PointToScreen(CentreCellule(g, Lig, Col))
+        Dim Commandes = String.Format("mousemove {0} {1} sleep 0.2 mousedown 1 sleep 0.2", a.X, a.Y)
+        For i = 1 To 8
+            Commandes &= String.Format(" mousemove {0} {1} sleep 0.1", a.X + (b.X - a.X) * i \ 8, a.Y + (b.Y - a.Y) * i \ 8)
+        Next
+        Geste(Commandes & " sleep 0.2 mouseup 1")
+    End Sub
+
     Private Répondeur As Timer
 
     ' Ferme chaque MessageHV qui s'ouvre en donnant la réponse ; rend la liste des textes montrés.
