@@ -196,6 +196,22 @@ Partial Public Class Form1
 
             CanalEcoute.SelectedIndex = 0
 
+            ' Loops : la plage est jouée 1 à 99 fois.
+            For indexxX = 1 To 99
+                Me.NbBoucles.Items.Add(Convert.ToString(indexxX))
+            Next
+            NbBoucles.SelectedIndex = 0
+
+            ' Copie de Variations : Variation 1 à 7 (le même nom en français et en anglais, comme
+            ' dans les messages de ButCopy_Click). Les deux listes partent sur la même variation,
+            ' que ButCopy_Click refuse de copier sur elle-même.
+            For indexxX = 1 To 7
+                ComboCopy1.Items.Add("Variation " & Convert.ToString(indexxX))
+                ComboCopy2.Items.Add("Variation " & Convert.ToString(indexxX))
+            Next
+            ComboCopy1.SelectedIndex = 0
+            ComboCopy2.SelectedIndex = 0
+
             Init_Dicpiano()
 
             AffTona()

@@ -346,6 +346,8 @@ Partial Public Class Form1
 
     Private Sub Répéter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Répéter.CheckedChanged
 
+        ' Sans reprise (Nouveau, projet ouvert), Loops montre le passage unique qui sera joué.
+        If Not Répéter.Checked Then NbBoucles.SelectedIndex = 0
 
     End Sub
 

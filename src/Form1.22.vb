@@ -862,6 +862,8 @@ Partial Public Class Form1
 
     Private Sub NbBoucles_SelectedIndexChanged(sender As Object, e As EventArgs) Handles NbBoucles.SelectedIndexChanged
 
+        ' Plus d'un passage demande la reprise de la plage (Répéter), qui lit ce nombre au jeu.
+        Répéter.Checked = NbBoucles.SelectedIndex > 0
 
     End Sub
 

@@ -6,12 +6,13 @@ Partial Public Class Form1
     Private Exist_MIDIout As Boolean
     Private messa As String = ""
 
-    ' Le jeu en cours : copie des événements de MainArp.CalculArp(False), reprise de la plage
-    ' (Répéter), temps de Horloge1 (en noires) où le passage en cours a commencé, et notes qui
-    ' sonnent (canal * 128 + note). Les rappels de Horloge1 tournent sur son propre thread :
+    ' Le jeu en cours : copie des événements de MainArp.CalculArp(False), passages de la plage qui
+    ' restent à jouer (Loops si Répéter est coché, sinon un ; F5 n'y touche pas), temps de
+    ' Horloge1 (en noires) où le passage en cours a commencé, et notes qui sonnent
+    ' (canal * 128 + note). Les rappels de Horloge1 tournent sur son propre thread :
     ' VerrouJeu protège la sortie et NotesEnCours.
     Private ListeJeu As New List(Of MainArp.EvtArp)
-    Private BouclerJeu As Boolean
+    Private PassagesJeu As Integer
     Private DébutPassage As Double
     Private NotesEnCours As New List(Of Integer)
     Private ReadOnly VerrouJeu As New Object
@@ -19,8 +20,8 @@ Partial Public Class Form1
     ''' <summary>
     ''' Joue sur SortieMidi(ChoixSortieMidi), au tempo de Tempo, ce que MainArp.CalculArp(False) a
     ''' préparé : programme, pan et volume d'abord, puis les notes. Les accords et les mesures
-    ''' s'affichent par Tempo_Aff_EventH_Tick ; à la fin de la plage le jeu s'arrête (CallB_Aff_FIN),
-    ''' ou reprend au début si Répéter est coché.
+    ''' s'affichent par Tempo_Aff_EventH_Tick ; la plage est jouée autant de fois que Loops
+    ''' (NbBoucles) l'indique si Répéter est coché, sinon une fois, puis le jeu s'arrête (CallB_Aff_FIN).
     ''' </summary>
     Private Sub PlayArp()
         Horloge1.Stop()
@@ -29,7 +30,7 @@ Partial Public Class Form1
         Horloge1.BeatsPerMinute = CSng(Tempo.Value)
 
         ListeJeu = New List(Of MainArp.EvtArp)(MainArp.Evénements)
-        BouclerJeu = MainArp.Boucler
+        PassagesJeu = If(MainArp.Boucler, CInt(Val(NbBoucles.Text)), 1)
         AffNumMes = 0
         PointAffAccord = 0
         CallB_Aff_Acc = False
@@ -92,7 +93,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub FinPassage(ByVal Temps As Double)
-        If BouclerJeu Then
+        PassagesJeu -= 1
+        If PassagesJeu > 0 Then
             Programmer(Temps, 0)
         Else
             CallB_Aff_FIN = True
@@ -134,7 +136,6 @@ Partial Public Class Form1
         Calcul_AutoVoicingZ()
         MainArp.CalculArp(False)
         ListeJeu = New List(Of MainArp.EvtArp)(MainArp.Evénements)
-        BouclerJeu = MainArp.Boucler
 
         ' L'horloge repart de 0 : le passage est placé pour que Position tombe à 0.
         Programmer(-Position, Position)

@@ -21,11 +21,13 @@ Module MainArp
     ' Les événements du dernier CalculArp, triés par temps ; à temps égal PRG et CTRL d'abord,
     ' puis NoteOff, puis NoteOn.
     Public Evénements As New List(Of EvtArp)
-    ' Récup_Répéter : le jeu reprend la plage en boucle.
+    ' Récup_Répéter : le jeu reprend la plage, autant de fois que Loops (NbBoucles) l'indique.
     Public Boucler As Boolean
 
     ' Lignes Note / PRG / CTRL du fichier texte de l'export, par piste (0..5).
     Private LignesPiste(5) As List(Of String)
+    ' Notes de l'accord en cours, mises au jeu et à l'export par Ajouter_NotesAccord.
+    Private NotesAccord As New List(Of (Bloc As Integer, Canal As Byte, Note As Integer, Début As Double, Fin As Double, Vélo As Integer))
 
     Public Sub CalculArp(ByVal Export As Boolean)
         Dim F As Form1 = Application.OpenForms.OfType(Of Form1)().Last()
@@ -105,6 +107,7 @@ Module MainArp
 
                 Arpège(F, p, Variation, Canal, NotesAcc, Fondamentale, Début, Longueur, Mesure, Temps)
             Next
+            Ajouter_NotesAccord(F.FiltreUni.Checked)
 
             Début += Longueur
         Next
@@ -278,9 +281,23 @@ Module MainArp
     End Function
 
     Private Sub AjouterNote(ByVal p As Integer, ByVal Canal As Byte, ByVal N As Integer, ByVal Début As Double, ByVal Fin As Double, ByVal Vélo As Integer)
-        Ajouter(Début, "NoteOn", Canal, N, Vélo)
-        Ajouter(Fin, "NoteOff", Canal, N, 0)
-        LignesPiste(p).Add("Note;" & p & ";" & (Canal + 1) & ";" & N & ";" & Txt(Début * 4) & ";" & Txt((Fin - Début) * 4) & ";" & Vélo)
+        NotesAccord.Add((p, Canal, N, Début, Fin, Vélo))
+    End Sub
+
+    ' Met les notes de l'accord au jeu et à l'export. Filtre Unisson : une note qu'un autre bloc
+    ' fait déjà sonner à la même hauteur n'est pas rejouée.
+    Private Sub Ajouter_NotesAccord(ByVal Filtre As Boolean)
+        Dim Gardées As New HashSet(Of (Bloc As Integer, Canal As Byte, Note As Integer, Début As Double, Fin As Double, Vélo As Integer))
+        For Each n In NotesAccord.OrderBy(Function(x) x.Début)
+            If Filtre AndAlso Gardées.Any(Function(g) g.Bloc <> n.Bloc And g.Note = n.Note And g.Début <= n.Début And n.Début < g.Fin) Then Continue For
+            Gardées.Add(n)
+        Next
+        For Each n In NotesAccord.Where(Function(x) Gardées.Contains(x))
+            Ajouter(n.Début, "NoteOn", n.Canal, n.Note, n.Vélo)
+            Ajouter(n.Fin, "NoteOff", n.Canal, n.Note, 0)
+            LignesPiste(n.Bloc).Add("Note;" & n.Bloc & ";" & (n.Canal + 1) & ";" & n.Note & ";" & Txt(n.Début * 4) & ";" & Txt((n.Fin - n.Début) * 4) & ";" & n.Vélo)
+        Next
+        NotesAccord.Clear()
     End Sub
 
     Private Sub Ajouter(ByVal Temps As Double, ByVal Genre As String, ByVal Canal As Byte, ByVal Donnée1 As Integer, ByVal Donnée2 As Integer)

@@ -7,14 +7,14 @@ Public Class JeuTests
 
     Private Const Drapeaux As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
-    ' Trois accords C, F, G 7 dans les colonnes 1 à 3, joués de Début 1 à Fin 3, sans reprise.
+    ' Trois accords C, F, G 7 dans les colonnes 1 à 3, joués de Début 1 à Fin 3 autant de fois
+    ' que Loops le montre au démarrage (une).
     Private Function Démarrer(ByVal Journal As String) As HyperArp.Form1
         Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Journal)
         Dim f = Programme.Démarrer()
         Déposer(f, "F", 2, 3)
         Déposer(f, "G 7", 3, 4)
         f.Terme.Value = 3
-        f.Répéter.Checked = False
         File.WriteAllText(Journal, "")
         Return f
     End Function
@@ -101,6 +101,71 @@ Public Class JeuTests
             Attendre(Function() f.PlayMidi.Enabled, 15)
             Notes = Lire(Journal).Where(Function(l) l.Genre = "NoteOn" And l.Canal = 0).ToList()
             Assert.InRange((Notes.Last().T - Notes(0).T) / Durée150, 0.4, 0.6)
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LoopsJoueLaPlageAutantDeFoisPuisSArrête()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            f.Terme.Value = 1
+            f.Tempo.Value = 300
+            f.NbBoucles.SelectedIndex = 2
+            Assert.Equal("3", f.NbBoucles.Text)
+            f.PlayMidi.PerformClick()
+            Attendre(Function() f.PlayMidi.Enabled, 15)
+            Assert.False(Horloge(f).IsRunning)
+            Dim Lignes = Lire(Journal)
+            ToutesCoupées(Lignes)
+            ' Une mesure de croches (0,8 s à 300) jouée trois fois, chaque passage après le précédent.
+            Dim Notes = Lignes.Where(Function(l) l.Genre = "NoteOn" And l.Canal = 0).ToList()
+            Assert.Equal(24, Notes.Count)
+            Assert.Equal(Notes.Take(8).Select(Function(l) l.Donnée), Notes.Skip(16).Select(Function(l) l.Donnée))
+            Assert.InRange(Notes(16).T - Notes(0).T, 1300, 2200)
+
+            ' Répéter décoché (Nouveau, projet ouvert) : Loops revient à 1, la plage est jouée une fois.
+            File.WriteAllText(Journal, "")
+            f.Répéter.Checked = False
+            Assert.Equal("1", f.NbBoucles.Text)
+            f.PlayMidi.PerformClick()
+            Attendre(Function() f.PlayMidi.Enabled, 15)
+            Assert.Equal(8, Lire(Journal).Where(Function(l) l.Genre = "NoteOn" And l.Canal = 0).Count())
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CopieDeVariationsPuisPlayJoueLesRéglagesCopiés()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            Dim Variations = Enumerable.Range(1, 7).Select(Function(i) "Variation " & i).ToArray()
+            Assert.Equal(Variations, f.ComboCopy1.Items.Cast(Of String)().ToArray())
+            Assert.Equal(Variations, f.ComboCopy2.Items.Cast(Of String)().ToArray())
+            ' Le bloc 1 de la variation 2 (transposé de -12 au lieu de +7) est copié sur la
+            ' variation 1, celle des accords de la grille.
+            Dim Octaves As List(Of ComboBox) = Programme.Champ(f, "PisteOctave")
+            Octaves(6).SelectedIndex = 5
+            f.ComboCopy1.SelectedIndex = 1
+            f.ComboCopy2.SelectedIndex = 0
+            Programme.RépondreDialogues("Oui")
+            f.ButCopy.PerformClick()
+            Assert.Equal("-12", Octaves(0).Text)
+
+            f.Terme.Value = 1
+            f.Tempo.Value = 300
+            f.PlayMidi.PerformClick()
+            Attendre(Function() f.PlayMidi.Enabled, 15)
+            Dim Notes = Lire(Journal).Where(Function(l) l.Genre = "NoteOn").ToList()
+            Dim Bloc1 = Notes.Where(Function(l) l.Canal = 0).Select(Function(l) l.Donnée).ToList()
+            Assert.Equal(8, Bloc1.Count)
+            Assert.Equal(Notes.Where(Function(l) l.Canal = 1).Select(Function(l) l.Donnée - 19), Bloc1)
         Finally
             f.Close()
             Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)

@@ -170,6 +170,47 @@ Public Class MoteurTests
     End Sub
 
     <Fact>
+    Public Sub FiltreUnissonNeRejouePasUneNoteQuiSonneDéjà()
+        Dim Journal = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Journal)
+        Dim f = Démarrer4Accords()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
+        Try
+            ' Les blocs 3 à 6 doublent le bloc 1 ; le bloc 2, transposé de 0 au lieu de +7, ne joue
+            ' jamais au même moment une hauteur du bloc 1.
+            Dim Octaves As List(Of ComboBox) = Programme.Champ(f, "PisteOctave")
+            Octaves(1).SelectedIndex = 3
+            f.FiltreUni.Checked = True
+            Programme.RépondreDialogues("Non")
+            RépondreFichier(f.SaveFileDialog1, Fichier)
+            f.MenuExportsMIDI.PerformClick()
+            Dim Pistes = LireMidi(Fichier)
+            Assert.Equal(3, Pistes.Count)
+            Assert.Equal(64, NotesOn(Pistes(1)).Count)
+            Assert.Equal(64, NotesOn(Pistes(2)).Count)
+
+            ' Au jeu aussi ; sans le filtre, les six blocs jouent.
+            Dim Canaux = Function() File.ReadAllLines(Journal).Where(Function(l) l.StartsWith("NoteOn")).Select(Function(l) Split(Split(l, "ch=")(1), " ")(0)).Distinct().OrderBy(Function(c) c).ToArray()
+            f.Terme.Value = 1
+            f.Tempo.Value = 300
+            For Each Filtre In {True, False}
+                File.WriteAllText(Journal, "")
+                f.FiltreUni.Checked = Filtre
+                f.PlayMidi.PerformClick()
+                Dim Limite = DateTime.Now.AddSeconds(15)
+                Do Until f.PlayMidi.Enabled OrElse DateTime.Now > Limite
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(5)
+                Loop
+                Assert.Equal(If(Filtre, {"0", "1"}, {"0", "1", "2", "3", "4", "5"}), Canaux())
+            Next
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExportModèleMidiEcritLesCalques()
         Dim f = Démarrer4Accords()
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "calques-" & Guid.NewGuid().ToString() & ".mid")
