@@ -549,6 +549,7 @@ Partial Public Class Form1
         ' above.
         If ColAncienDerAcc = Det_NumDerAccord() Then
             Grid2.Cell(3, ColAncienDerAcc).Text = Trim(ReptAncienDerAcc)
+            Harmonie.TableEventH(ColAncienDerAcc, 1, 1).Répet = Trim(ReptAncienDerAcc)
         End If
 
     End Sub

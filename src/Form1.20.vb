@@ -194,8 +194,7 @@ Partial Public Class Form1
             For j = 0 To UBound(TableEventH, 2)
                 For c = 0 To UBound(TableEventH, 3)
 
-                    ' Ligne = -1 marks an entry as empty. Only the fields written here are reset;
-                    ' the others keep their values.
+                    ' Ligne = -1 marks an entry as empty; every field of the chord is reset.
                     TableEventH(i, j, c).Ligne = -1
                     TableEventH(i, j, c).Position = ""
                     TableEventH(i, j, c).Position = ""
@@ -203,6 +202,13 @@ Partial Public Class Form1
                     TableEventH(i, j, c).Tonalité = ""
                     TableEventH(i, j, c).Accord = ""
                     TableEventH(i, j, c).Gamme = ""
+                    TableEventH(i, j, c).Mode = ""
+                    TableEventH(i, j, c).Degré = 0
+                    TableEventH(i, j, c).Détails = ""
+                    TableEventH(i, j, c).Racine = ""
+                    TableEventH(i, j, c).Répet = ""
+                    TableEventH(i, j, c).NumAcc = 0
+                    TableEventH(i, j, c).NumMagnéto = 0
 
                 Next
             Next

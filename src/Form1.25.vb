@@ -21,12 +21,29 @@ Partial Public Class Form1
 
     Private Sub Quick_Blues_Click(sender As Object, e As EventArgs) Handles Quick_Blues.Click
         NouveauProjet()
-        If Retour = "OK" Then QuickBluesToolStripMenuItem1_Click(sender, e)
+        If Retour <> "OK" Then Exit Sub
+        ' OK : le blues dans la tonalité choisie ; Annuler laisse le projet tel que Nouveau l'a laissé.
+        Cacher_FormTransparents()
+        If QuickBlues.ShowDialog() = DialogResult.OK Then
+            ComboBox1.SelectedIndex = QuickBlues.ComboBox1.SelectedIndex
+            EcritureBlues()
+        End If
     End Sub
 
     Private Sub QuitterToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuitterToolStripMenuItem.Click
-        ' Form1_FormClosed écrit le registre, ferme le MIDI et efface le dossier temporaire.
+        ' Form1_FormClosing pose la question d'enregistrement ; Form1_FormClosed écrit le registre,
+        ' ferme le MIDI et efface le dossier temporaire.
         Me.Close()
+    End Sub
+
+    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Comme Nouveau et Ouvrir : Oui enregistre puis quitte, Non quitte, Annuler reste.
+        Select Case NouveauConfirm()
+            Case MsgBoxResult.Yes
+                Enregistrer()
+            Case MsgBoxResult.Cancel
+                e.Cancel = True
+        End Select
     End Sub
 
     Private Sub Form1_Shown_Projet(sender As Object, e As EventArgs) Handles Me.Shown
@@ -65,6 +82,33 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Douze mesures de blues dans la tonalité de ComboBox1, écrites comme ForçageAccordBase écrit
+    ''' l'accord de départ : I7 quatre mesures, IV7 deux, I7 deux, puis V7, IV7, I7 et V7 une
+    ''' chacune. Les répétitions (ligne 3) suivent l'écart entre les accords ; la plage couvre les
+    ''' douze mesures.
+    ''' </summary>
+    Private Sub EcritureBlues()
+        Dim Degrés() As Integer = {0, 3, 0, 4, 3, 0, 4}
+        Dim Colonnes() As Integer = {1, 5, 7, 9, 10, 11, 12}
+        Dim Nom As String = Trim(ComboBox1.Text)
+
+        If Langue = "fr" Then Nom = TradAcc_LatAngl(Nom)
+        Entrée_Tonalité = Trim(Split(Nom, " ")(0) & " Maj")
+        Entrée_Gamme = Entrée_Tonalité
+        Entrée_Mode = Entrée_Gamme
+        TabControl2.SelectedIndex = 0
+        Flag_EcrDragDrop = True
+
+        For i As Integer = 0 To 6
+            LabelCours = Degrés(i)
+            ' L'accord de trois sons du degré (majeur pour I, IV et V) avec sa septième mineure.
+            EcritureAccordDsGrid2(TableGlobalAcc(0, 0, Degrés(i)) & " 7", Colonnes(i))
+        Next
+        Maj_CopieAcc(1)
+        Terme.Value = 12
+    End Sub
+
     '------------------------------------ OUVRIR -------------------------------------------
 
     ''' <summary>
@@ -74,11 +118,12 @@ Partial Public Class Form1
     Private Sub Ouvrir2()
         Ouvrir()
         FichierEntréSurClic = ""
-        ' Le fichier ne garde pas la racine des accords (ligne 12) : elle est recalculée.
+        ' La racine des accords (ligne 12) vient de ListRacines ; elle est recalculée quand le
+        ' fichier ne la donne pas.
         For c As Integer = 1 To 60
             If TableEventH(c, 1, 1).Ligne <> -1 Then
-                TableEventH(c, 1, 1).Racine = Det_RacineChoisie(TableEventH(c, 1, 1).Accord)
-                Grid2.Cell(12, c).Text = TableEventH(c, 1, 1).Racine
+                If Trim(Grid2.Cell(12, c).Text) = "" Then Grid2.Cell(12, c).Text = Det_RacineChoisie(TableEventH(c, 1, 1).Accord)
+                TableEventH(c, 1, 1).Racine = Trim(Grid2.Cell(12, c).Text)
             End If
         Next
         If FichierOuvrir <> "" Then ProjetEnregistré = Det_TexteProjet()
@@ -132,7 +177,7 @@ Partial Public Class Form1
                    & ",Repeter " & Répéter.Checked & ",TopRow " & listPIANOROLL(0).PTopRow & ",Accent " & RadioButton4.Checked)
 
         ' Lignes 1 (marqueurs), 2 (accords) et 3 (répétitions) de Grid2, puis la variation de
-        ' chaque colonne.
+        ' chaque colonne et la ligne 12 (racines).
         Lignes.Add("ListMarq" & Det_LigneGrid2(1))
         Lignes.Add("ListChiffAcc" & Det_LigneGrid2(2))
         Lignes.Add("ListRepet" & Det_LigneGrid2(3))
@@ -141,6 +186,7 @@ Partial Public Class Form1
             L = L & "," & IdentVariation(i)
         Next
         Lignes.Add(L)
+        Lignes.Add("ListRacines" & Det_LigneGrid2(12))
 
         ' Les 42 blocs.
         Lignes.Add("ListMute" & Join(PisteMute.Select(Function(o) "," & o.Checked).ToArray, ""))

@@ -143,6 +143,11 @@ Partial Public Class Form1
                                     ChoixVariationGrid2(i, i, CInt(LineComp(i) + 4))
                                 Next i
 
+                            Case "ListRacines"
+                                For i = 1 To UBound(LineComp)
+                                    Grid2.Cell(12, i).Text = LineComp(i)
+                                Next i
+
                             Case "ListMute"
                                 For i = 1 To UBound(LineComp)
                                     ' Convert.ToBoolean accepts only "True" or "False", in any
@@ -291,6 +296,9 @@ Partial Public Class Form1
             ' empty, so the title becomes empty.
             Me.Text = FichierOuvrir
             Maj_Grilles()
+            ' Le dernier accord garde la répétition lue : Maj_Répétition la remet.
+            ColAncienDerAcc = Det_NumDerAccord()
+            ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
             Maj_Répétition()
 
             EnChargement = False

@@ -182,6 +182,14 @@ Partial Public Class Form1
 
             ForçageAccordBase()
 
+            ' Rien de l'ancien projet : plage sur l'accord de départ, répétition de son dernier
+            ' accord et annulations.
+            Début.Value = 1
+            Terme.Value = 1
+            ColAncienDerAcc = Det_NumDerAccord()
+            ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
+            PileAnnulation.Clear()
+
             VoicingView_Clear()
 
             ' The grid width is tied to the splitter distance. Init_IHM sets the same 578 again.

@@ -38,15 +38,18 @@ Public Class FenetresTests
         End Try
     End Sub
 
+    ' Nouveau > Quick Blues, OK en Mi : douze mesures de blues en Mi, lues par le moteur sur la
+    ' plage 1 à 12 ; Annuler (après un autre choix) laisse le projet tel que Nouveau l'a laissé.
     <Fact>
-    Public Sub QuickBluesEnMiDonneLaTonalitéMi()
+    Public Sub QuickBluesEnMiEcritLeBlues()
         Dim f = Programme.Démarrer()
+        Dim Valider As Boolean = True
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each q In Application.OpenForms.OfType(Of HyperArp.QuickBlues)().ToList()
                                    If q.Visible Then
-                                       q.ComboBox1.SelectedIndex = 3
-                                       q.Button1.PerformClick()
+                                       q.ComboBox1.SelectedIndex = If(Valider, 3, 8)
+                                       If Valider Then q.Button1.PerformClick() Else q.Button2.PerformClick()
                                    End If
                                Next
                            End Sub
@@ -55,6 +58,18 @@ Public Class FenetresTests
             f.Quick_Blues.PerformClick()
             Assert.Equal("Mi Majeur", f.ComboBox1.Text)
             Assert.Equal("Do# Mineur", f.ComboBox2.Text)
+            Assert.Equal({"Mi 7", "", "", "", "La 7", "", "Mi 7", "", "Si 7", "La 7", "Mi 7", "Si 7", ""},
+                         Enumerable.Range(1, 13).Select(Function(c) f.Grid2.Cell(2, c).Text).ToArray())
+            Assert.Equal("4", f.Grid2.Cell(3, 1).Text)
+            Assert.Equal(12D, f.Terme.Value)
+            Assert.Equal("4,2,2,1,1,1,1", f.Récup_Répet2)
+
+            Valider = False
+            f.Quick_Blues.PerformClick()
+            Assert.Equal("Do Majeur", f.ComboBox1.Text)
+            Assert.Equal("Do", f.Grid2.Cell(2, 1).Text)
+            Assert.Equal(1, f.Det_NumDerAccord())
+            Assert.Equal(1D, f.Terme.Value)
         Finally
             t.Stop()
             f.Close()

@@ -4,7 +4,8 @@ Imports System.IO
 Public Class FichiersTests
 
     ' Un projet enregistré puis rouvert après redémarrage revient tel quel : accords, marqueur,
-    ' répétitions, réglages de blocs, tempo et motif Perso.
+    ' répétitions (celle du dernier accord comprise), racine choisie, réglages de blocs, tempo et
+    ' motif Perso.
     <Fact>
     Public Sub EnregistrerPuisOuvrir_RendLeProjet()
         Dim Fichier As String = Path.GetTempFileName()
@@ -15,6 +16,11 @@ Public Class FichiersTests
         f.Grid2.Cell(1, 3).SetFocus()
         f.TMarqueur.Text = "Pont"
         f.EcritureMarqueur()
+        f.Grid2.Cell(3, 6).SetFocus()
+        f.TMarqueur2.Text = "3"
+        f.EcritureMarqueur2()
+        f.Grid2.Cell(12, 3).SetFocus()
+        f.TRacine.SelectedIndex = f.TRacine.Items.IndexOf("b2")
         f.Tempo.Value = 97
         Programme.Champ(f, "PisteMute")(4).Checked = False
         Programme.Champ(f, "PisteMotif")(9).SelectedIndex = 7
@@ -40,8 +46,10 @@ Public Class FichiersTests
         Programme.Appeler(f, "Ouvrir2")
         Assert.Equal(Accord, f.Grid2.Cell(2, 3).Text)
         Assert.Equal("Pont", f.Grid2.Cell(1, 3).Text)
-        Assert.Equal("g3", HyperArp.Harmonie.TableEventH(3, 1, 1).Racine)
+        Assert.Equal("b2", HyperArp.Harmonie.TableEventH(3, 1, 1).Racine)
+        Assert.Equal("b2", f.Grid2.Cell(12, 3).Text)
         Assert.Equal("3", f.Grid2.Cell(3, 3).Text)
+        Assert.Equal("3", f.Grid2.Cell(3, 6).Text)
         Assert.Equal(97D, f.Tempo.Value)
         Assert.False(Programme.Champ(f, "PisteMute")(4).Checked)
         Assert.Equal(7, Programme.Champ(f, "PisteMotif")(9).SelectedIndex)
@@ -50,6 +58,64 @@ Public Class FichiersTests
         Assert.Equal(Avant, Programme.Appeler(f, "Det_TexteProjet"))
         f.Close()
         File.Delete(Fichier)
+    End Sub
+
+    ' Nouveau > Standard après un projet : plus rien de ses accords (variation, racine, annulation),
+    ' ni de sa plage ; le fichier enregistré ensuite ne garde aucune variation de l'ancien projet.
+    <Fact>
+    Public Sub NouveauNeGardeRienDeLAncienProjet()
+        Dim f = Programme.Démarrer()
+        Try
+            Programme.Appeler(f, "EcritureAccordDsGrid2", "G 7", 3)
+            Programme.Appeler(f, "ChoixVariationGrid2", 3, 3, 7)
+            Programme.Appeler(f, "Maj_Répétition")
+            f.Grid2.Cell(3, 3).SetFocus()
+            f.TMarqueur2.Text = "2"
+            f.EcritureMarqueur2()
+            f.Terme.Value = 4
+            f.Début.Value = 3
+
+            f.Standard.PerformClick()
+            Assert.Equal(1, f.Det_NumDerAccord())
+            Assert.Equal(1D, f.Début.Value)
+            Assert.Equal(1D, f.Terme.Value)
+            Assert.Equal(New HyperArp.Harmonie.EventH With {.Ligne = -1, .Position = "", .Marqueur = "", .Tonalité = "", .Accord = "", .Gamme = "",
+                                                            .Mode = "", .Détails = "", .Racine = "", .Répet = ""}, HyperArp.Harmonie.TableEventH(3, 1, 1))
+            Assert.Contains("ListMagnetos" & String.Concat(Enumerable.Repeat(",0", 60)), CStr(Programme.Appeler(f, "Det_TexteProjet")))
+            f.AnnulerToolStripMenuItem.PerformClick()
+            Assert.Equal("", f.Grid2.Cell(2, 3).Text)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ' Quitter (Ctrl+Q) après un changement de racine pose la question de Nouveau et d'Ouvrir :
+    ' Annuler reste, Oui enregistre puis quitte ; fermer la fenêtre la pose aussi, Non quitte sans
+    ' enregistrer.
+    <Fact>
+    Public Sub QuitterDemandeDEnregistrer()
+        Dim Fichier As String = Path.GetTempFileName()
+        Dim f As HyperArp.Form1 = Nothing
+        Try
+            For Each Réponse As String In {"Cancel", "Yes", "No"}
+                If f Is Nothing OrElse f.IsDisposed Then f = Programme.Démarrer()
+                f.Grid2.Cell(12, 1).SetFocus()
+                f.TRacine.SelectedIndex = f.TRacine.Items.IndexOf(If(Réponse = "No", "d3", "e3"))
+                f.FichierEnreg = Fichier
+                f.IndicateurEnreg = True
+                Programme.QuestionsEnregistrer = 0
+                Programme.RéponseEnregistrer = Réponse
+                If Réponse = "No" Then f.Close() Else f.QuitterToolStripMenuItem.PerformClick()
+                Assert.Equal(1, Programme.QuestionsEnregistrer)
+                Assert.Equal(Réponse = "Cancel", f.Visible)
+                If Réponse = "Cancel" Then Assert.Equal("", File.ReadAllText(Fichier))
+            Next
+            Assert.Contains("ListRacines,e3,", File.ReadAllText(Fichier))
+        Finally
+            Programme.RéponseEnregistrer = "No"
+            If f IsNot Nothing Then f.Close()
+            File.Delete(Fichier)
+        End Try
     End Sub
 
     ' Un fichier qui n'est pas un projet (ici une ligne vide, que ReadLine ne peut pas couper) :

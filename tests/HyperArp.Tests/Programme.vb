@@ -10,6 +10,7 @@ Public Module Programme
     Private Const Drapeaux As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Public Function Démarrer() As HyperArp.Form1
+        RépondreEnregistrer()
         Dim f As New HyperArp.Form1()
         f.Show()
         Application.DoEvents()
@@ -27,6 +28,28 @@ Public Module Programme
 
     Public Sub FixerChamp(ByVal f As Object, ByVal Nom As String, ByVal Valeur As Object)
         f.GetType().GetField(Nom, Drapeaux).SetValue(f, Valeur)
+    End Sub
+
+    ' Réponse ("Yes", "No" ou "Cancel") à la question d'enregistrement (NouveauConfirm, une
+    ' MsgBox) : "No" par défaut, pour qu'un projet modifié se ferme sans attendre. Chaque question
+    ' posée est comptée dans QuestionsEnregistrer.
+    Public RéponseEnregistrer As String = "No"
+    Public QuestionsEnregistrer As Integer
+    Private RépondeurEnregistrer As Timer
+
+    Private Sub RépondreEnregistrer()
+        If RépondeurEnregistrer IsNot Nothing Then RépondeurEnregistrer.Dispose()
+        RépondeurEnregistrer = New Timer With {.Interval = 50}
+        AddHandler RépondeurEnregistrer.Tick,
+            Sub()
+                For Each m In Application.OpenForms.OfType(Of Form)().Where(Function(x) x.Visible And x.GetType().Name = "MessageBoxForm").ToList()
+                    If m.GetType().GetFields(Drapeaux).Any(Function(c) c.FieldType Is GetType(String) AndAlso {"*Voulez-vous l'enregistrer ?*", "*Do you want to save it?*"}.Any(Function(q) CStr(c.GetValue(m)) Like q)) Then
+                        QuestionsEnregistrer += 1
+                        m.GetType().GetMethod(RéponseEnregistrer & "Click", Drapeaux).Invoke(m, {m, EventArgs.Empty})
+                    End If
+                Next
+            End Sub
+        RépondeurEnregistrer.Start()
     End Sub
 
     Private Répondeur As Timer
