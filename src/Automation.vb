@@ -1,5 +1,6 @@
 ' Onglet Automation : courbes de contrôleurs sur les mesures de Grid2.
-' Sept courbes ; TabCourbes(i) choisit le contrôleur de la courbe i (index 0 : aucun).
+' Sept courbes ; TabCourbes(i) choisit le contrôleur de la courbe i (index 0 : aucun), que le
+' jeu envoie sur la piste i + 1, montrée dans sa bande.
 ' Un clic dans la bande d'une courbe fixe sa valeur (0 à 127, selon la hauteur) pour la mesure
 ' cliquée. L'en-tête montre les mesures avec leurs marqueurs et leurs accords (PListMarq, PListAcc).
 Public Class Automation
@@ -10,7 +11,8 @@ Public Class Automation
     Public PListAcc As String = ""
     Public PListMarq As String = ""
 
-    Private ReadOnly Courbes As New List(Of SortedDictionary(Of Integer, Integer))
+    ' Valeur de chaque courbe par mesure, lue par MainArp.CalculArp.
+    Public ReadOnly Courbes As New List(Of SortedDictionary(Of Integer, Integer))
     Private ReadOnly Toile As New PanneauDessin
     Private ReadOnly Défil As New HScrollBar
     Private Const LargMesure As Integer = 48
@@ -42,6 +44,12 @@ Public Class Automation
             Toile.Controls.Add(TabCourbes(i))
         Next
     End Sub
+
+    ' Numéro du contrôleur de la courbe i, entre parenthèses dans sa liste ; -1 pour "---".
+    Public Function Contrôleur(ByVal i As Integer) As Integer
+        If TabCourbes(i).SelectedIndex <= 0 Then Return -1
+        Return Val(Split(TabCourbes(i).Text, "(")(1))
+    End Function
 
     Public Sub Clear_Courbes()
         For Each c In Courbes
@@ -90,6 +98,7 @@ Public Class Automation
         For i As Integer = 0 To NbCourbes - 1
             Dim Haut As Integer = HautEntête + i * HautBande
             g.DrawLine(Pens.Silver, 0, Haut, Toile.Width, Haut)
+            g.DrawString(If(LangueIHM = "fr", "Piste ", "Track ") & (i + 1), Police, Brushes.Silver, LargGauche + 2, Haut + 1)
             Dim Précédent As Point = Point.Empty
             For Each p In Courbes(i)
                 If p.Key < Défil.Value Then Continue For

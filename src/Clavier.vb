@@ -45,10 +45,13 @@ Public Class Clavier
             Touches.Add(t)
             Controls.Add(t)
         Next
-        ' Les touches noires passent au-dessus des blanches.
-        For Each t In Noires
-            t.BringToFront()
-        Next
+        ' Les touches noires passent au-dessus des blanches, une fois la fenêtre chargée : Mono ne
+        ' change pas l'ordre des touches avant.
+        AddHandler Load, Sub()
+                             For Each t In Noires
+                                 t.BringToFront()
+                             Next
+                         End Sub
     End Sub
 
     Private Function Noire(ByVal Note As Integer) As Boolean

@@ -15,13 +15,16 @@ Public Class DrumEdit
     Public PMétrique As String = "4/4"
     Public PNbMesures As Integer = 60
     Public PnbRépétitionMax As Integer = 16
-    Private ReadOnly Canal As Integer
+    ' Canal MIDI des coups (1 à 16), lu par MainArp.CalculArp.
+    Public ReadOnly Canal As Integer
 
     Private Grid1 As Grid
     Private ClipAnnuler(,) As String
     Private Const LigneInstr As Integer = 3
     Private ReadOnly NomsFr() As String = {"Grosse caisse", "Caisse claire", "Charley fermé", "Charley ouvert", "Tom basse", "Tom médium", "Crash", "Ride", "Claps"}
     Private ReadOnly NomsEn() As String = {"Kick", "Snare", "Closed hi-hat", "Open hi-hat", "Low tom", "Mid tom", "Crash", "Ride", "Claps"}
+    ' Note General MIDI de chaque instrument, ligne pour ligne.
+    Public ReadOnly NotesBatterie() As Integer = {36, 38, 42, 46, 45, 47, 49, 51, 39}
 
     Public Sub New(ByVal Canal As Integer)
         Me.Canal = Canal
@@ -40,7 +43,7 @@ Public Class DrumEdit
         End Get
     End Property
 
-    Private Function PasParMesure() As Integer
+    Public Function PasParMesure() As Integer
         ' 4/4 : 16 doubles croches, 3/4 : 12, 6/8 : 12.
         Dim Sép() As String = PMétrique.Split("/"c)
         Return 16 * CInt(Sép(0)) \ CInt(Sép(1))
@@ -124,6 +127,27 @@ Public Class DrumEdit
         Grid1.AutoRedraw = True
         ClipAnnuler = Nothing
     End Sub
+
+    ' Ligne "Drums" du fichier projet : "Drums,instrument;colonne,…" pour chaque pas marqué
+    ' (instrument 1 = première ligne d'instrument).
+    Public Sub Charger_Coups(ByVal Ligne As String)
+        Dim Champs() As String = Ligne.Split(","c)
+        For i As Integer = 1 To UBound(Champs)
+            Dim v() As String = Champs(i).Split(";"c)
+            Grid1.Cell(LigneInstr + CInt(v(0)) - 1, CInt(v(1))).Text = "x"
+            Grid1.Cell(LigneInstr + CInt(v(0)) - 1, CInt(v(1))).BackColor = Couleur_Notes
+        Next
+    End Sub
+
+    Public Function Det_LigneCoups() As String
+        Dim Ligne As String = "Drums"
+        For r As Integer = LigneInstr To Grid1.Rows - 1
+            For c As Integer = 1 To Grid1.Cols - 1
+                If Grid1.Cell(r, c).Text = "x" Then Ligne = Ligne & "," & (r - LigneInstr + 1) & ";" & c
+            Next
+        Next
+        Return Ligne
+    End Function
 
     Private Sub Grid1_MouseDown(sender As Object, e As MouseEventArgs)
         Dim r As Integer = Grid1.MouseRow

@@ -228,6 +228,7 @@ Partial Public Class Form1
             TabControl5.SelectedTab = TabControl5.TabPages(0)
 
             Me.RafraichissementOnglets()
+            Traduire_IHM()
 
             OngletCours_Edition = 0
             OngletCours_HyperARP = 0

@@ -271,7 +271,7 @@ Partial Public Class Form1
         If B >= 0 And B < nb_pistes And C >= 0 And C < nb_pistes Then
 
             ' The target list is cleared first, so it ends up holding exactly the previous tab's
-            ' notes.
+            ' cut / copy / paste buffer (each roll keeps its own notes in ListNotes).
             listPIANOROLL(C).ListCCC.Clear()
 
             For Each o As PianoRoll.NotesCCC In listPIANOROLL(B).ListCCC

@@ -189,7 +189,11 @@ Partial Public Class Form1
             End With
         Next
 
-        Lignes.Add(listPIANOROLL(0).Det_LigneNotes())
+        ' Une ligne Notes par piano roll (0 à 4), puis les coups de la batterie.
+        For i = 0 To 4
+            Lignes.Add(listPIANOROLL(i).Det_LigneNotes())
+        Next
+        Lignes.Add(Drums.Det_LigneCoups())
 
         Return Lignes
     End Function

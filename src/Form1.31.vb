@@ -69,7 +69,52 @@ Partial Public Class Form1
             If Langue = "en" Then ComboBox2.Items(I) = TonsMinEn(I) Else ComboBox2.Items(I) = TonsMinFr(I)
         Next
 
+        Traduire_IHM()
         Refresh()
+    End Sub
+
+    ' Textes français du designer des menus, onglets, cadres, boutons et étiquettes que
+    ' Traduire_IHM change, gardés à son premier appel (au démarrage).
+    Private TextesFr As Dictionary(Of Object, String)
+
+    ' Textes de l'interface dans la langue LangueIHM : au démarrage et à chaque choix de langue.
+    Private Sub Traduire_IHM()
+        Dim En As New Dictionary(Of Object, String) From {
+            {FichierToolStripMenuItem, " Files"}, {NouveauToolStripMenuItem, "New"}, {OuvrirToolStripMenuItem, "Open"},
+            {EnregistrerToolStripMenuItem, "Save"}, {EnregistrerSousToolStripMenuItem, "Save as"}, {QuitterToolStripMenuItem, "Quit"},
+            {EditionToolStripMenuItem, "Edit"}, {AnnulerToolStripMenuItem, "Undo"}, {CouperToolStripMenuItem, "Cut"},
+            {CopierToolStripMenuItem, "Copy"}, {CollerToolStripMenuItem, "Paste"}, {EffacerToolStripMenuItem, "Delete"},
+            {CouperToolStripMenuItem1, "Cut"}, {CopierToolStripMenuItem1, "Copy"}, {CollerToolStripMenuItem1, "Paste"},
+            {OutilsMenuItem, "Debug tools"}, {AideToolStripMenuItem, "Help"}, {SiteWebToolStripMenuItem, "Web Site"},
+            {AuSujetDeToolStripMenuItem, "About "}, {TabPage1, "Chord Scales"}, {TabPage3, "Notes View"},
+            {GroupBox5, "  Bass-12                4Notes Voice"}, {GroupBox3, "Chord Listening"}, {GroupBox2, "MIDI Output Choice"},
+            {GroupBox1, "Copy of Variations"}, {RadioButton4, "On beats 1 and 3"}, {RadioButton3, "On beat 1"},
+            {Bassemoins1, "Bass -12"}, {FiltreUni, "Unison Filter"}, {Label14, "Velocity"}, {Label13, "Channel"},
+            {Label12, "Copy"}, {Label9, "Start"}, {Label10, "End"}, {Label48, "Key"}, {Label3, "seconds"},
+            {Label2, "Pivot chord"}, {Label80, "New key"}, {Label24, "2nd Chord"}, {Label65, "Substitution"},
+            {Label70, "Minor key"}, {Label71, "Diatonic"}, {Label72, "V of Tonic"}, {Label35, "Start mode"},
+            {Label36, "Pivot chords"}, {Label40, "Optional"}}
+        Dim Fr As Boolean = (LangueIHM = "fr")
+        Dim Titres() As String = If(Fr, {"Majeur", "Mineur H", "Mineur M"}, {"Major", "Minor H", "Minor M"})
+        Dim i As Integer
+
+        If TextesFr Is Nothing Then TextesFr = En.Keys.ToDictionary(Function(o) o, Function(o) CStr(o.Text))
+        For Each o As Object In En.Keys
+            o.Text = If(Fr, TextesFr(o), En(o))
+        Next
+
+        ' Etiquettes que TONS_Création et BLOCS_création font dans la langue du démarrage.
+        For i = 0 To 2
+            TabTonsTitreMode(i).Text = Titres(i)
+        Next
+        For i = 0 To labelNPiste.Count - 1
+            labelNPiste(i).Text = If(Fr, "Piste ", "Track ") & Convert.ToString(Det_IndexPisteMidi(i) + 1)
+            labelDurée(i).Text = If(Fr, "Durée", "Length")
+            labelSouche(i).Text = If(Fr, "Départ", "Start")
+            labelRetard(i).Text = If(Fr, "Retard", "Delay")
+            PisteRadio1(i).Text = If(Fr, "G", "L")
+            PisteRadio3(i).Text = If(Fr, "D", "R")
+        Next
     End Sub
 
     ' Nom d'accord traduit vers la langue en cours (un texte vide reste vide).

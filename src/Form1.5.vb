@@ -13,6 +13,7 @@ Partial Public Class Form1
         Dim Index_STR_Dyn, LigneInstr As Integer
         Dim Num_Acc, i, j As Integer
         Dim NumeroZoneEvenH, NumZone As Integer
+        Dim NumRoll As Integer = 0
         Dim Line As String
         Dim LineComp() As String
         Dim Acc() As String
@@ -276,7 +277,12 @@ Partial Public Class Form1
                                 Next i
 
                             Case "Notes"
-                                listPIANOROLL(0).Charger_Notes(Line)
+                                ' Une ligne par piano roll, dans l'ordre 0 à 4.
+                                listPIANOROLL(NumRoll).Charger_Notes(Line)
+                                NumRoll += 1
+
+                            Case "Drums"
+                                Drums.Charger_Coups(Line)
 
 
                         End Select

@@ -24,8 +24,8 @@ Module MainArp
     ' Récup_Répéter : le jeu reprend la plage en boucle.
     Public Boucler As Boolean
 
-    ' Lignes Note / PRG / CTRL du fichier texte de l'export, par piste (0..5).
-    Private LignesPiste(5) As List(Of String)
+    ' Lignes Note / PRG / CTRL du fichier texte de l'export, par piste (0..17).
+    Private LignesPiste(17) As List(Of String)
 
     Public Sub CalculArp(ByVal Export As Boolean)
         Dim F As Form1 = Application.OpenForms.OfType(Of Form1)().Last()
@@ -48,7 +48,7 @@ Module MainArp
 
         Boucler = F.Récup_Répéter
         Evénements.Clear()
-        For p = 0 To 5
+        For p = 0 To UBound(LignesPiste)
             LignesPiste(p) = New List(Of String)
         Next
         For i = 0 To 15
@@ -108,6 +108,7 @@ Module MainArp
 
             Début += Longueur
         Next
+        Editeurs(F, Mesure, Début, AvecCTRL)
         Ajouter(Début, "Fin", 0, 0, 0)
 
         ' Tri stable : par temps, puis PRG/CTRL, NoteOff, NoteOn, le reste.
@@ -125,7 +126,7 @@ Module MainArp
                 For Each Ligne As String In LignesMarqueurs
                     Ecr.WriteLine(Ligne)
                 Next
-                For p = 0 To 5
+                For p = 0 To UBound(LignesPiste)
                     If LignesPiste(p).Count = 0 Then Continue For
                     Ecr.WriteLine("NomPiste;" & NbPistes & ";" & LesPistes(p).Nom)
                     For Each Ligne As String In LignesPiste(p)
@@ -139,6 +140,50 @@ Module MainArp
             End Using
             F.Création_MidiFile(Texte, NbPistes)
         End If
+    End Sub
+
+    ' Ce que les éditeurs ajoutent à la plage (de 0 à Fin, en noires ; la mesure Début au temps 0) :
+    ' les notes des piano rolls 1 à 5 sur les pistes 7, 8, 9, 11 et 12, les coups de la batterie
+    ' sur la piste 10 (au canal de la batterie), et les courbes d'automation (avec les
+    ' contrôleurs), la courbe i sur la piste i + 1.
+    Private Sub Editeurs(ByVal F As Form1, ByVal Mesure As Double, ByVal Fin As Double, ByVal AvecCTRL As Boolean)
+        Dim PistesRolls() As Integer = {6, 7, 8, 10, 11}
+        Dim Origine As Double = (F.PDébut - 1) * Mesure
+        ' Temps d'un pas (double croche) d'un éditeur qui a PasMesure pas par mesure.
+        Dim Position = Function(Pas As Integer, PasMesure As Integer) (Pas \ PasMesure) * Mesure + (Pas Mod PasMesure) / 4 - Origine
+        Dim p As Integer
+        Dim t As Double
+
+        ' Piano rolls : 16 doubles croches par mesure.
+        For r As Integer = 0 To 4
+            p = PistesRolls(r)
+            For Each n As PianoRoll.NotesCCC In F.listPIANOROLL(r).ListNotes
+                t = Position(n.Début, 16)
+                If t >= 0 And t < Fin Then AjouterNote(p, LesPistes(p).Canal, n.Hauteur, t, Math.Min(t + n.Durée / 4, Fin), n.Vélo)
+            Next
+        Next
+
+        ' Batterie : une colonne par double croche, la note de l'instrument de la ligne.
+        p = 9
+        For Ligne As Integer = 1 To F.Drums.NotesBatterie.Length
+            For Col As Integer = 1 To F.Drums.PNbMesures * F.Drums.PasParMesure()
+                If F.Drums(False, Ligne, 1, 1, Col) <> "x" Then Continue For
+                t = Position(Col - 1, F.Drums.PasParMesure())
+                If t >= 0 And t < Fin Then AjouterNote(p, F.Drums.Canal - 1, F.Drums.NotesBatterie(Ligne - 1), t, Math.Min(t + 0.25, Fin), 100)
+            Next
+        Next
+
+        ' Automation : la valeur de chaque mesure, au début de la mesure.
+        For p = 0 To F.Automation1.Courbes.Count - 1
+            Dim Ctrl As Integer = F.Automation1.Contrôleur(p)
+            If Ctrl < 0 Or Not AvecCTRL Then Continue For
+            For Each v In F.Automation1.Courbes(p)
+                t = (v.Key - F.PDébut) * Mesure
+                If t < 0 Or t >= Fin Then Continue For
+                Ajouter(t, "CTRL", LesPistes(p).Canal, Ctrl, v.Value)
+                LignesPiste(p).Add("CTRL;" & p & ";" & (LesPistes(p).Canal + 1) & ";" & Ctrl & ";" & v.Value & ";" & Txt(t * 4))
+            Next
+        Next
     End Sub
 
     ' Joue le motif du bloc (p, Variation) sur les notes de l'accord, de Début à Début + Longueur.

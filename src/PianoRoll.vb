@@ -43,6 +43,9 @@ Public Class PianoRoll
     End Structure
 
     Public F1 As New Form
+    ' Les notes du roll ; ListCCC est le tampon couper / copier / coller, que TabControl4_Selected
+    ' passe du roll quitté au roll choisi.
+    Public ListNotes As New List(Of NotesCCC)
     Public ListCCC As New List(Of NotesCCC)
     Public Orig_PianoR As P_OrigPianoR
     Public flagAssist2_Z As Boolean
@@ -204,7 +207,7 @@ Public Class PianoRoll
     End Sub
 
     Public Sub Clear_Notes()
-        ListCCC.Clear()
+        ListNotes.Clear()
         Annulation = Nothing
         Toile.Invalidate()
     End Sub
@@ -219,8 +222,8 @@ Public Class PianoRoll
 
     ' Courbe de vélocité des notes : remise à la valeur de départ.
     Public Sub Clear_Courbes()
-        For i As Integer = 0 To ListCCC.Count - 1
-            ListCCC(i) = New NotesCCC(ListCCC(i).Hauteur, ListCCC(i).Début, ListCCC(i).Durée, 100)
+        For i As Integer = 0 To ListNotes.Count - 1
+            ListNotes(i) = New NotesCCC(ListNotes(i).Hauteur, ListNotes(i).Début, ListNotes(i).Durée, 100)
         Next
     End Sub
 
@@ -263,25 +266,25 @@ Public Class PianoRoll
 
     Public Sub AnnulerData2()
         If Annulation Is Nothing Then Exit Sub
-        ListCCC.Clear()
-        ListCCC.AddRange(Annulation)
+        ListNotes.Clear()
+        ListNotes.AddRange(Annulation)
         Annulation = Nothing
         Toile.Invalidate()
     End Sub
 
     Private Sub SauvAnnulation()
-        Annulation = New List(Of NotesCCC)(ListCCC)
+        Annulation = New List(Of NotesCCC)(ListNotes)
         Orig_PianoR.Orig1 = OrigPianoCourbe.Piano
     End Sub
 
     ' Ligne "Notes" du fichier projet : "Notes,hauteur;début;durée;vélocité,…".
     Public Sub Charger_Notes(ByVal Ligne As String)
         Dim Champs() As String = Ligne.Split(","c)
-        ListCCC.Clear()
+        ListNotes.Clear()
         For i As Integer = 1 To UBound(Champs)
             Dim v() As String = Champs(i).Split(";"c)
             If UBound(v) >= 3 Then
-                ListCCC.Add(New NotesCCC(CInt(v(0)), CInt(v(1)), CInt(v(2)), CInt(v(3))))
+                ListNotes.Add(New NotesCCC(CInt(v(0)), CInt(v(1)), CInt(v(2)), CInt(v(3))))
             End If
         Next
         Toile.Invalidate()
@@ -289,7 +292,7 @@ Public Class PianoRoll
 
     Public Function Det_LigneNotes() As String
         Dim Ligne As String = "Notes"
-        For Each n As NotesCCC In ListCCC
+        For Each n As NotesCCC In ListNotes
             Ligne = Ligne & "," & n.Hauteur & ";" & n.Début & ";" & n.Durée & ";" & n.Vélo
         Next
         Return Ligne
@@ -319,7 +322,7 @@ Public Class PianoRoll
 
     ' Les notes des mesures Col1 à Col2 doivent rester dans 0..127 une fois transposées.
     Public Function Pré_VérifTransp(ByVal Col1 As Integer, ByVal Col2 As Integer, ByVal Valeur As Integer) As Boolean
-        For Each n As NotesCCC In ListCCC
+        For Each n As NotesCCC In ListNotes
             Dim m As Integer = n.Début \ PasMesure + 1
             If m >= Col1 And m <= Col2 And (n.Hauteur + Valeur < 0 Or n.Hauteur + Valeur > 127) Then Return False
         Next
@@ -328,11 +331,11 @@ Public Class PianoRoll
 
     Public Sub ActionTransposer(ByVal Col1 As Integer, ByVal Col2 As Integer, ByVal Valeur As Integer)
         SauvAnnulation()
-        For i As Integer = 0 To ListCCC.Count - 1
-            Dim n As NotesCCC = ListCCC(i)
+        For i As Integer = 0 To ListNotes.Count - 1
+            Dim n As NotesCCC = ListNotes(i)
             Dim m As Integer = n.Début \ PasMesure + 1
             If m >= Col1 And m <= Col2 Then
-                ListCCC(i) = New NotesCCC(n.Hauteur + Valeur, n.Début, n.Durée, n.Vélo)
+                ListNotes(i) = New NotesCCC(n.Hauteur + Valeur, n.Début, n.Durée, n.Vélo)
             End If
         Next
         Toile.Invalidate()
@@ -346,25 +349,25 @@ Public Class PianoRoll
         Dim Hauteur As Integer = 127 - (_TopRow + (e.Y - Entête) \ HautLigne)
         If Hauteur < 0 Then Exit Sub
         SauvAnnulation()
-        For i As Integer = 0 To ListCCC.Count - 1
-            If ListCCC(i).Hauteur = Hauteur And Pas >= ListCCC(i).Début And Pas < ListCCC(i).Début + ListCCC(i).Durée Then
-                ListCCC.RemoveAt(i)
+        For i As Integer = 0 To ListNotes.Count - 1
+            If ListNotes(i).Hauteur = Hauteur And Pas >= ListNotes(i).Début And Pas < ListNotes(i).Début + ListNotes(i).Durée Then
+                ListNotes.RemoveAt(i)
                 Toile.Invalidate()
                 Exit Sub
             End If
         Next
-        ListCCC.Add(New NotesCCC(Hauteur, Pas - Pas Mod Magnétisme, Magnétisme, 100))
-        NoteEnCours = ListCCC.Count - 1
+        ListNotes.Add(New NotesCCC(Hauteur, Pas - Pas Mod Magnétisme, Magnétisme, 100))
+        NoteEnCours = ListNotes.Count - 1
         Toile.Invalidate()
     End Sub
 
     Private Sub Toile_MouseMove(sender As Object, e As MouseEventArgs)
         If NoteEnCours < 0 Or e.Button <> MouseButtons.Left Then Exit Sub
         Dim Pas As Integer = (_StartMeasure - 1) * PasMesure + Math.Max(0, e.X - Gauche) \ LargPas
-        Dim n As NotesCCC = ListCCC(NoteEnCours)
+        Dim n As NotesCCC = ListNotes(NoteEnCours)
         Dim Durée As Integer = Math.Max(Magnétisme, ((Pas - n.Début) \ Magnétisme + 1) * Magnétisme)
         If Durée <> n.Durée Then
-            ListCCC(NoteEnCours) = New NotesCCC(n.Hauteur, n.Début, Durée, n.Vélo)
+            ListNotes(NoteEnCours) = New NotesCCC(n.Hauteur, n.Début, Durée, n.Vélo)
             Toile.Invalidate()
         End If
     End Sub
@@ -417,7 +420,7 @@ Public Class PianoRoll
 
         ' Notes.
         Dim Couleur As New SolidBrush(Couleur_Notes)
-        For Each n As NotesCCC In ListCCC
+        For Each n As NotesCCC In ListNotes
             Dim x As Integer = Gauche + (n.Début - (_StartMeasure - 1) * PasMesure) * LargPas
             Dim y As Integer = Entête + (127 - n.Hauteur - _TopRow) * HautLigne
             If y < Entête Or x + n.Durée * LargPas < Gauche Then Continue For

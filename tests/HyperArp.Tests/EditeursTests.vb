@@ -5,7 +5,7 @@ Imports System.Reflection
 Public Class EditeursTests
 
     ' Un clic gauche sur la cellule (Ligne, Col) d'une grille, comme la souris le donne.
-    Private Sub Cliquer(ByVal G As FlexCell.Grid, ByVal Ligne As Integer, ByVal Col As Integer)
+    Friend Shared Sub Cliquer(ByVal G As FlexCell.Grid, ByVal Ligne As Integer, ByVal Col As Integer)
         Dim x As Integer = 0, y As Integer = 0
         For c As Integer = 0 To Col - 1 : x += G.Column(c).Width : Next
         For r As Integer = 0 To Ligne - 1 : y += G.Row(r).Height : Next
@@ -23,9 +23,9 @@ Public Class EditeursTests
             Programme.FixerChamp(f, "FichierEntréSurClic", Fichier)
             Programme.Appeler(f, "Ouvrir2")
             Dim Roll As HyperArp.PianoRoll = f.listPIANOROLL(0)
-            Assert.Equal(2, Roll.ListCCC.Count)
-            Assert.Equal(67, Roll.ListCCC(1).Hauteur)
-            Assert.Equal(16, Roll.ListCCC(1).Début)
+            Assert.Equal(2, Roll.ListNotes.Count)
+            Assert.Equal(67, Roll.ListNotes(1).Hauteur)
+            Assert.Equal(16, Roll.ListNotes(1).Début)
             Assert.Equal("Notes,60;0;4;100,67;16;8;90", Roll.Det_LigneNotes())
         Finally
             f.Close()
@@ -45,7 +45,7 @@ Public Class EditeursTests
             Roll.ActionTransposer(2, 2, 8)
             Assert.Equal("Notes,120;0;4;100,68;16;4;100", Roll.Det_LigneNotes())
             Roll.AnnulerData2()
-            Assert.Equal(60, Roll.ListCCC(1).Hauteur)
+            Assert.Equal(60, Roll.ListNotes(1).Hauteur)
         Finally
             f.Close()
         End Try

@@ -6,6 +6,14 @@ Public Class FenetresTests
 
     Private Const CléLangue As String = "HKEY_CURRENT_USER\Software\CalquesMIDI\HyperArp\Langue"
 
+    ' Textes de l'interface : menu Fichiers, Ouvrir, onglet des gammes, cadre d'écoute, filtre
+    ' unisson, étiquette Début et étiquette de durée du premier bloc.
+    Private Function Textes(ByVal f As HyperArp.Form1) As String()
+        Return {f.FichierToolStripMenuItem.Text, f.OuvrirToolStripMenuItem.Text, f.TabPage1.Text,
+                f.GroupBox3.Text, f.FiltreUni.Text, f.Label9.Text,
+                CType(Programme.Champ(f, "labelDurée"), List(Of Label))(0).Text}
+    End Function
+
     <Fact>
     Public Sub LanguesTraduisentLesAccordsEtSontGardées()
         Dim f = Programme.Démarrer()
@@ -15,6 +23,8 @@ Public Class FenetresTests
             Assert.Equal("C", f.Grid2.Cell(2, 1).Text)
             Assert.Equal("C", CType(Programme.Champ(f, "TabTons"), List(Of Label))(0).Text)
             Assert.Equal("C Major", f.ComboBox1.Text)
+            ' Menus, onglets, cadres, cases et étiquettes passent à l'anglais.
+            Assert.Equal({" Files", "Open", "Chord Scales", "Chord Listening", "Unison Filter", "Start", "Length"}, Textes(f))
             Assert.True(f.EnglishToolStripMenuItem.Checked)
             Assert.False(f.FrançaisToolStripMenuItem.Checked)
             f.Close()
@@ -24,8 +34,10 @@ Public Class FenetresTests
             f = Programme.Démarrer()
             Assert.True(f.EnglishToolStripMenuItem.Checked)
             Assert.Equal("C", f.Grid2.Cell(2, 1).Text)
+            Assert.Equal({" Files", "Open", "Chord Scales", "Chord Listening", "Unison Filter", "Start", "Length"}, Textes(f))
             f.FrançaisToolStripMenuItem.PerformClick()
             Assert.Equal("Do", f.Grid2.Cell(2, 1).Text)
+            Assert.Equal({" Fichiers", "Ouvrir", "Gammes d'Accords", "Ecoute des Accords", "Filtre Unisson", "Début", "Durée"}, Textes(f))
             Assert.True(f.FrançaisToolStripMenuItem.Checked)
             Assert.False(f.EnglishToolStripMenuItem.Checked)
             f.Close()
@@ -74,14 +86,28 @@ Public Class FenetresTests
             f.MenuKeyBoard.PerformClick()
             Dim c = HyperArp.My.MyProject.Forms.Clavier
             Assert.True(c.Visible)
-            Dim Touche = c.Touches.First(Function(x) CInt(x.Tag) = 64)
-            Programme.Appeler(c, "Touche_MouseDown", Touche, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            ' Do#4 (61) se voit à l'écran au-dessus des touches blanches, et c'est elle qui est
+            ' sous la souris.
+            Dim Touche = c.Touches.First(Function(x) CInt(x.Tag) = 61)
+            Dim Centre As Point = Touche.PointToScreen(New Point(Touche.Width \ 2, Touche.Height \ 2))
+            Dim Pixel As New Bitmap(1, 1)
+            Dim Fin = Date.Now.AddSeconds(3)
+            Do
+                Application.DoEvents()
+                Using g = Graphics.FromImage(Pixel)
+                    g.CopyFromScreen(Centre, Point.Empty, New Size(1, 1))
+                End Using
+            Loop Until Pixel.GetPixel(0, 0).ToArgb = Color.Black.ToArgb Or Date.Now > Fin
+            Assert.Equal(Color.Black.ToArgb, Pixel.GetPixel(0, 0).ToArgb)
+            Dim Cliquée As Label = c.GetChildAtPoint(c.PointToClient(Centre))
+            Assert.Same(Touche, Cliquée)
+            Programme.Appeler(c, "Touche_MouseDown", Cliquée, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
             Assert.Equal(Color.Orange, Touche.BackColor)
-            Programme.Appeler(c, "Touche_MouseUp", Touche, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+            Programme.Appeler(c, "Touche_MouseUp", Cliquée, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
             Dim Lignes = File.ReadAllLines(journal)
-            Assert.Contains(Lignes, Function(l) l.StartsWith("NoteOn ch=2 pitch=64 vel="))
-            Assert.Contains(Lignes, Function(l) l.StartsWith("NoteOff ch=2 pitch=64"))
-            Assert.Equal(Color.White, Touche.BackColor)
+            Assert.Contains(Lignes, Function(l) l.StartsWith("NoteOn ch=2 pitch=61 vel="))
+            Assert.Contains(Lignes, Function(l) l.StartsWith("NoteOff ch=2 pitch=61"))
+            Assert.Equal(Color.Black, Touche.BackColor)
             c.Close()
         Finally
             f.Close()

@@ -21,7 +21,7 @@ Public Class FichiersTests
         Programme.Champ(f, "PisteOctave")(20).SelectedIndex = 5
         f.MotifsPerso(1).Cell(2, 3).Text = "*"
         f.MotifsPerso(1).Cell(2, 3).BackColor = HyperArp.Module1.Couleur_Notes
-        f.listPIANOROLL(0).ListCCC.Add(New HyperArp.PianoRoll.NotesCCC(60, 16, 8, 100))
+        f.listPIANOROLL(0).ListNotes.Add(New HyperArp.PianoRoll.NotesCCC(60, 16, 8, 100))
         Dim Avant As String = Programme.Appeler(f, "Det_TexteProjet")
         Dim Accord As String = f.Grid2.Cell(2, 3).Text
         ' Enregistrer d'un projet qui a déjà son fichier : pas de boîte de dialogue.
@@ -46,7 +46,7 @@ Public Class FichiersTests
         Assert.False(Programme.Champ(f, "PisteMute")(4).Checked)
         Assert.Equal(7, Programme.Champ(f, "PisteMotif")(9).SelectedIndex)
         Assert.Equal("*", f.MotifsPerso(1).Cell(2, 3).Text)
-        Assert.Equal(1, f.listPIANOROLL(0).ListCCC.Count)
+        Assert.Equal(1, f.listPIANOROLL(0).ListNotes.Count)
         Assert.Equal(Avant, Programme.Appeler(f, "Det_TexteProjet"))
         f.Close()
         File.Delete(Fichier)

@@ -137,6 +137,35 @@ Public Class JeuTests
     End Sub
 
     <Fact>
+    Public Sub LaCourbeDAutomationJoueSonContrôleurAuDébutDeSesMesures()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            ' Courbe 2 (piste 2, canal 2) : Pan (10), tracée à la souris à 127 en mesure 2, à 63 en
+            ' mesure 3 et à 0 en mesure 5, après Fin.
+            f.Automation1.TabCourbes(1).SelectedIndex = 3
+            Dim Toile As Control = Programme.Champ(f.Automation1, "Toile")
+            For Each Point In {New Point(110 + 48 + 10, 66 + 2), New Point(110 + 2 * 48 + 10, 66 + 15), New Point(110 + 4 * 48 + 10, 66 + 28)}
+                GetType(Control).GetMethod("OnMouseDown", Drapeaux).Invoke(Toile, {New MouseEventArgs(MouseButtons.Left, 1, Point.X, Point.Y, 0)})
+            Next
+            f.Tempo.Value = 300
+            f.PlayMidi.PerformClick()
+            Attendre(Function() f.PlayMidi.Enabled, 15)
+
+            ' Le pan du bloc au début, puis la courbe au début des mesures 2 et 3 (0,8 s par mesure) ;
+            ' la remise à zéro de la fin du jeu suit.
+            Dim Pans = File.ReadAllLines(Journal).Where(Function(l) l.StartsWith("ControlChange ch=1 ctl=10 ")).ToList()
+            Assert.Equal({"val=64", "val=127", "val=63"}, Pans.Take(3).Select(Function(l) Split(l, " ")(3)).ToArray())
+            Dim T = Lire(Journal).Where(Function(l) l.Genre = "ControlChange" And l.Canal = 1 And l.Donnée = 10).Select(Function(l) l.T).ToList()
+            Assert.InRange(T(1) - T(0), 650, 1000)
+            Assert.InRange(T(2) - T(1), 650, 1000)
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FinAvantDébutNeJoueRien()
         Dim Journal = Path.GetTempFileName()
         Dim f = Démarrer(Journal)

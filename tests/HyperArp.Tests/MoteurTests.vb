@@ -169,6 +169,90 @@ Public Class MoteurTests
         f.Close()
     End Sub
 
+    ' Un clic sur la toile d'un piano roll au pas Pas (depuis la mesure 1), sur la ligne de la note
+    ' Hauteur mise en haut : une note d'une double croche.
+    Private Sub Tracer(ByVal Roll As HyperArp.PianoRoll, ByVal Pas As Integer, ByVal Hauteur As Integer)
+        Roll.PTopRow = 127 - Hauteur
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Programme.Champ(Roll, "Toile"), {New MouseEventArgs(MouseButtons.Left, 1, 70 + Pas * 8 + 2, 75 + 2, 0)})
+        GetType(Control).GetMethod("OnMouseUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Programme.Champ(Roll, "Toile"), {New MouseEventArgs(MouseButtons.Left, 1, 70 + Pas * 8 + 2, 75 + 2, 0)})
+    End Sub
+
+    ' Export MIDI (réponse Oui) dans un fichier temporaire ; rend ses notes jouées, piste par
+    ' piste : "tic statut note".
+    Private Function Exporter(ByVal f As HyperArp.Form1) As List(Of String())
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "moteur-" & Guid.NewGuid().ToString() & ".mid")
+        Programme.RépondreDialogues("Oui")
+        RépondreFichier(f.SaveFileDialog1, Fichier)
+        f.MenuExportsMIDI.PerformClick()
+        Dim Pistes = LireMidi(Fichier)
+        File.Delete(Fichier)
+        Return Pistes.Select(Function(p) NotesOn(p).Select(Function(m) m.Item1 & " " & m.Item2(0) & " " & m.Item2(1)).ToArray()).ToList()
+    End Function
+
+    ' Enregistre le projet, ferme la fenêtre et rouvre le projet dans une nouvelle.
+    Private Function EnregistrerPuisOuvrir(ByVal f As HyperArp.Form1) As HyperArp.Form1
+        Dim Projet As String = Path.GetTempFileName()
+        f.FichierEnreg = Projet
+        f.IndicateurEnreg = True
+        f.Enregistrer()
+        f.Close()
+        f = Programme.Démarrer()
+        Programme.FixerChamp(f, "FichierEntréSurClic", Projet)
+        Programme.Appeler(f, "Ouvrir2")
+        File.Delete(Projet)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub LesNotesDesPianoRollsPartentSurLeursPistesEtSontGardées()
+        Dim f = Démarrer4Accords()
+        Dim Onglets As TabControl = f.TabControl4
+        ' Piano roll 1 (onglet 7) : do 4 au temps 2 de la mesure 3, et ré 4 à la mesure 9, après
+        ' Fin ; piano roll 4 (onglet 11) : mi 4 au début.
+        Onglets.SelectedTab = f.Tab_PianoRoll1
+        Tracer(f.listPIANOROLL(0), 36, 60)
+        Tracer(f.listPIANOROLL(0), 128, 62)
+        Onglets.SelectedTab = f.Tab_PianoRoll4
+        Tracer(f.listPIANOROLL(3), 0, 64)
+        ' Passer d'un onglet de piano roll à l'autre ne change les notes d'aucun.
+        Onglets.SelectedTab = f.Tab_PianoRoll1
+        Onglets.SelectedTab = f.Tab_PianoRoll2
+        Assert.Equal("Notes,60;36;1;100,62;128;1;100", f.listPIANOROLL(0).Det_LigneNotes())
+        Assert.Equal("Notes", f.listPIANOROLL(1).Det_LigneNotes())
+        Assert.Equal("Notes,64;0;1;100", f.listPIANOROLL(3).Det_LigneNotes())
+
+        ' Après le tempo et les six blocs : la piste 7 (canal 7) et la piste 11 (canal 11).
+        Dim Pistes = Exporter(f)
+        Assert.Equal(9, Pistes.Count)
+        Assert.Equal({"4320 150 60"}, Pistes(7))
+        Assert.Equal({"0 154 64"}, Pistes(8))
+
+        f = EnregistrerPuisOuvrir(f)
+        Assert.Equal("Notes,60;36;1;100,62;128;1;100", f.listPIANOROLL(0).Det_LigneNotes())
+        Assert.Equal("Notes,64;0;1;100", f.listPIANOROLL(3).Det_LigneNotes())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LesCoupsDeBatteriePartentSurLeCanal10EtSontGardés()
+        Dim f = Démarrer4Accords()
+        f.TabControl4.SelectedTab = f.Tab_DrumEdit
+        Dim G As FlexCell.Grid = f.Drums.F2.Controls.OfType(Of FlexCell.Grid)().First()
+        ' Grosse caisse (ligne 3) au premier pas ; caisse claire (ligne 4) au temps 2 de la mesure 2.
+        EditeursTests.Cliquer(G, 3, 1)
+        EditeursTests.Cliquer(G, 4, 21)
+
+        ' Après le tempo et les six blocs, la piste 10 : notes 36 et 38 sur le canal 10.
+        Dim Pistes = Exporter(f)
+        Assert.Equal(8, Pistes.Count)
+        Assert.Equal({"0 153 36", "2400 153 38"}, Pistes(7))
+
+        f = EnregistrerPuisOuvrir(f)
+        Assert.Equal("x", f.Drums(False, 1, 1, 1, 1))
+        Assert.Equal("x", f.Drums(False, 2, 2, 2, 1))
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub ExportModèleMidiEcritLesCalques()
         Dim f = Démarrer4Accords()
