@@ -22,6 +22,7 @@ Partial Public Class Form1
     ' dans le registre (Langue\Langue).
     Private Sub Choix_Langue(ByVal NouvLangue As String)
         Dim I, J, K As Integer
+        Dim Inchangé As Boolean = (Det_TexteProjet() = ProjetEnregistré)
 
         If Langue = NouvLangue Then Exit Sub
         Langue = NouvLangue
@@ -70,6 +71,8 @@ Partial Public Class Form1
         Next
 
         Traduire_IHM()
+        ' Changer de langue ne modifie pas le projet : pas de question d'enregistrement pour cela.
+        If Inchangé Then ProjetEnregistré = Det_TexteProjet()
         Refresh()
     End Sub
 

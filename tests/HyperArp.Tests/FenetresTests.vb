@@ -27,7 +27,10 @@ Public Class FenetresTests
             Assert.Equal({" Files", "Open", "Chord Scales", "Chord Listening", "Unison Filter", "Start", "Length"}, Textes(f))
             Assert.True(f.EnglishToolStripMenuItem.Checked)
             Assert.False(f.FrançaisToolStripMenuItem.Checked)
+            ' Changer de langue ne modifie pas le projet : fermer ne demande pas d'enregistrer.
+            Dim Questions = Programme.QuestionsEnregistrer
             f.Close()
+            Assert.Equal(Questions, Programme.QuestionsEnregistrer)
             Assert.Equal("en", CStr(Registry.GetValue(CléLangue, "Langue", Nothing)))
 
             ' Au démarrage suivant, le choix gardé est repris.
