@@ -395,10 +395,13 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Une substitution se glisse dans Grid2 comme un accord des tableaux ; Ctrl + clic l'écoute.
-    ''' Tonalité, gamme et degré sont ceux de EventhSubsti, posés par Maj_Substitutions.
+    ''' Une substitution, ou un accord du chemin de modulation, se glisse dans Grid2 comme un accord
+    ''' des tableaux ; Ctrl + clic l'écoute. Tonalité, gamme et degré d'une substitution sont ceux
+    ''' de EventhSubsti, posés par Maj_Substitutions. Le pivot de la modulation est dans la
+    ''' tonalité de Label32, les trois autres accords dans la nouvelle tonalité (Label79) ; leur
+    ''' degré est leur place parmi les accords de cette tonalité.
     ''' </summary>
-    Private Sub LabSubsti_MouseDown(sender As Object, e As MouseEventArgs) Handles Label46.MouseDown, Label47.MouseDown, Label49.MouseDown, Label39.MouseDown
+    Private Sub LabSubsti_MouseDown(sender As Object, e As MouseEventArgs) Handles Label46.MouseDown, Label47.MouseDown, Label49.MouseDown, Label39.MouseDown, Label4.MouseDown, Label34.MouseDown, Label7.MouseDown, Label200.MouseDown
         Dim Lab As Label = sender
         Dim i As Integer = Val(Lab.Tag)
         Dim Accord As String = Trim(Lab.Text)
@@ -413,44 +416,24 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        Entrée_Tonalité = Trim(EventhSubsti(i).Tonalité)
-        Entrée_Gamme = Trim(EventhSubsti(i).Gamme)
-        Entrée_Mode = Trim(EventhSubsti(i).Mode)
-        Entrée_Accord = Accord
-        LabelCours = EventhSubsti(i).Degré
-
-        Lab.DoDragDrop(Lab.Text, DragDropEffects.Copy Or DragDropEffects.Move)
-    End Sub
-
-    ''' <summary>
-    ''' Le chemin de modulation se glisse dans Grid2 comme une substitution ; Ctrl + clic l'écoute.
-    ''' Le pivot est dans la tonalité de Label32, les trois autres accords dans la nouvelle
-    ''' tonalité (Label79) ; le degré est la place de l'accord parmi ceux de sa tonalité.
-    ''' </summary>
-    Private Sub LabModulat_MouseDown(sender As Object, e As MouseEventArgs) Handles Label4.MouseDown, Label34.MouseDown, Label7.MouseDown, Label200.MouseDown
-        Dim Lab As Label = sender
-        Dim Accord As String = Trim(Lab.Text)
-        Dim Tonalité As String = Trim(If(Val(Lab.Tag) = 0, Label32.Text, Label79.Text))
-        Dim Mots() As String = Split(Tonalité, " ")
-
-        If Accord = "" Or Accord = "---" Then Exit Sub
-        If e.Button <> MouseButtons.Left Then Exit Sub
-
-        If My.Computer.Keyboard.CtrlKeyDown = True Then
-            If Me.ComboMidiOut.Items.Count > 0 Then
-                JouerAccord(Accord)
-            End If
-            Exit Sub
+        If LabModulat.Contains(Lab) Then
+            Dim Tonalité As String = Trim(If(i = 0, Label32.Text, Label79.Text))
+            Dim Mots() As String = Split(Tonalité, " ")
+            Entrée_Tonalité = Det_RelativeMajeure2(Tonalité)
+            Entrée_Gamme = Tonalité
+            Entrée_Mode = Tonalité
+            LabelCours = 0
+            For Typ As Integer = 3 To 4
+                Dim Accords() As String = Split(Mode3(Mots(0), Mots(UBound(Mots)), Typ, False), "-")
+                If Array.IndexOf(Accords, Accord) >= 0 Then LabelCours = Array.IndexOf(Accords, Accord)
+            Next
+        Else
+            Entrée_Tonalité = Trim(EventhSubsti(i).Tonalité)
+            Entrée_Gamme = Trim(EventhSubsti(i).Gamme)
+            Entrée_Mode = Trim(EventhSubsti(i).Mode)
+            LabelCours = EventhSubsti(i).Degré
         End If
-
-        Entrée_Tonalité = Det_RelativeMajeure2(Tonalité)
-        Entrée_Gamme = Tonalité
-        Entrée_Mode = Tonalité
-        LabelCours = 0
-        For Typ As Integer = 3 To 4
-            Dim Accords() As String = Split(Mode3(Mots(0), Mots(UBound(Mots)), Typ, False), "-")
-            If Array.IndexOf(Accords, Accord) >= 0 Then LabelCours = Array.IndexOf(Accords, Accord)
-        Next
+        Entrée_Accord = Accord
 
         Lab.DoDragDrop(Lab.Text, DragDropEffects.Copy Or DragDropEffects.Move)
     End Sub
