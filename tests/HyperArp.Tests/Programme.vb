@@ -56,7 +56,7 @@ Public Module Programme
                 Threading.Thread.Sleep(5)
             Loop
         End Using
-        For i = 1 To 60
+        For i = 1 To 100
             Application.DoEvents()
             Threading.Thread.Sleep(5)
         Next
