@@ -26,7 +26,7 @@ Module MainArp
 
     ' Lignes Note / PRG / CTRL du fichier texte de l'export, par piste (0..17).
     Private LignesPiste(17) As List(Of String)
-    ' Notes de l'accord en cours, mises au jeu et à l'export par Ajouter_NotesAccord.
+    ' Notes de l'accord en cours (ou des éditeurs), mises au jeu et à l'export par Ajouter_NotesAccord.
     Private NotesAccord As New List(Of (Bloc As Integer, Canal As Byte, Note As Integer, Début As Double, Fin As Double, Vélo As Integer))
 
     Public Sub CalculArp(ByVal Export As Boolean)
@@ -93,14 +93,12 @@ Module MainArp
                     End If
                     Dim PAN As Integer = Val(F.Récup_PAN(p, Variation))
                     If PAN <> DernierPAN(Canal) Then
-                        Ajouter(Début, "CTRL", Canal, 10, PAN)
-                        LignesPiste(p).Add("CTRL;" & p & ";" & (Canal + 1) & ";10;" & PAN & ";" & Txt(Début * 4))
+                        AjouterCtrl(p, Canal, 10, PAN, Début)
                         DernierPAN(Canal) = PAN
                     End If
                     If Not VolumeEnvoyé(Canal) AndAlso F.Récup_VolumeActif(p) Then
                         Dim Volume As Integer = Val(F.Récup_Volume(p))
-                        Ajouter(Début, "CTRL", Canal, 7, Volume)
-                        LignesPiste(p).Add("CTRL;" & p & ";" & (Canal + 1) & ";7;" & Volume & ";" & Txt(Début * 4))
+                        AjouterCtrl(p, Canal, 7, Volume, Début)
                         VolumeEnvoyé(Canal) = True
                     End If
                 End If
@@ -185,8 +183,7 @@ Module MainArp
             For Each v In F.Automation1.Courbes(p)
                 t = (v.Key - F.PDébut) * Mesure
                 If t < 0 Or t >= Fin Then Continue For
-                Ajouter(t, "CTRL", LesPistes(p).Canal, Ctrl, v.Value)
-                LignesPiste(p).Add("CTRL;" & p & ";" & (LesPistes(p).Canal + 1) & ";" & Ctrl & ";" & v.Value & ";" & Txt(t * 4))
+                AjouterCtrl(p, LesPistes(p).Canal, Ctrl, v.Value, t)
             Next
         Next
     End Sub
@@ -326,6 +323,12 @@ Module MainArp
         If Reste.StartsWith("b") Then Base += 11
         Return Base Mod 12
     End Function
+
+    ' Contrôleur Ctrl à Valeur sur la piste p, au jeu et à l'export.
+    Private Sub AjouterCtrl(ByVal p As Integer, ByVal Canal As Byte, ByVal Ctrl As Integer, ByVal Valeur As Integer, ByVal Temps As Double)
+        Ajouter(Temps, "CTRL", Canal, Ctrl, Valeur)
+        LignesPiste(p).Add("CTRL;" & p & ";" & (Canal + 1) & ";" & Ctrl & ";" & Valeur & ";" & Txt(Temps * 4))
+    End Sub
 
     Private Sub AjouterNote(ByVal p As Integer, ByVal Canal As Byte, ByVal N As Integer, ByVal Début As Double, ByVal Fin As Double, ByVal Vélo As Integer)
         NotesAccord.Add((p, Canal, N, Début, Fin, Vélo))
