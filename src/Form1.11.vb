@@ -789,6 +789,8 @@ Partial Public Class Form1
 
 
         CadGamme = Det_TonaCours2()
+        ' Names are kept in English ("C Maj"), as for the minor scale below.
+        If Langue = "fr" Then CadGamme = TradAcc_LatAngl(CadGamme)
 
         ' The tonality is always the current major key. Only the scale changes with the cadence
         ' origin.
@@ -885,7 +887,7 @@ Partial Public Class Form1
 
         degréMin = 0
 
-        ' Fixed map 0→2, 1→3, 2→4, 3→3, 4→4, 5→0, 6→1. Any other value returns 0.
+        ' Fixed map 0→2, 1→3, 2→4, 3→5, 4→6, 5→0, 6→1. Any other value returns 0.
         Select Case degréMaj
 
             Case 0
@@ -898,10 +900,10 @@ Partial Public Class Form1
                 degréMin = 4
 
             Case 3
-                degréMin = 3
+                degréMin = 5
 
             Case 4
-                degréMin = 4
+                degréMin = 6
 
             Case 5
                 degréMin = 0
@@ -934,6 +936,7 @@ Partial Public Class Form1
             Case "V", "IV"
 
                 Hispanique_Gamme = Trim(Det_TonaCours2() & " Maj")
+                If Langue = "fr" Then Hispanique_Gamme = TradAcc_LatAngl(Hispanique_Gamme)
 
             Case "III", "VI"
                 NomMode = Trim((ComboBox2.Text))

@@ -715,12 +715,13 @@ Partial Public Class Form1
 
         If TContext1.Colcours <> TContext1.Colfin Then
             If Grid2.Cell(0, TContext1.Colcours).BackColor <> Color.Green Then
-                TContext1.CouleurPréced = Grid2.Cell(0, TContext1.Colcours - 1).BackColor
-                Grid2.Cell(0, TContext1.Colcours).BackColor = Color.Gainsboro
+                ' The previous cell gets back the colour kept before it was grayed.
                 If TContext1.Colcours <> TContext1.ColDeb Then
                     Grid2.Cell(0, TContext1.Colcours - 1).BackColor = TContext1.CouleurPréced
                     Grid2.Cell(0, TContext1.Colcours).SetFocus()
                 End If
+                TContext1.CouleurPréced = Grid2.Cell(0, TContext1.Colcours).BackColor
+                Grid2.Cell(0, TContext1.Colcours).BackColor = Color.Gainsboro
 
             Else
                 TContext1.CouleurPréced = Color.Green
@@ -837,9 +838,9 @@ Partial Public Class Form1
     End Sub
 #Enable Warning BC42105 ' Function ne possède pas de valeur de retour pour toutes les chemins de code
     ''' <summary>
-    ''' Returns "#" for the keys in the table, except F, which returns "b". Every other key returns
-    ''' "b", including an empty string, since Split then gives one empty element. Only the first
-    ''' word of Tonalité is compared.
+    ''' Returns "#" for the sharp keys of the table, C# to C (entries 0 to 7). F, Bb, Eb, Ab and
+    ''' every other key return "b", including an empty string, since Split then gives one empty
+    ''' element. Only the first word of Tonalité is compared.
     ''' </summary>
     Public Function TonalitéDsClef(ByVal Tonalité) As String
         Dim i As Integer
@@ -871,7 +872,7 @@ Partial Public Class Form1
         If A_Une_Valeur Then
 
             TonalitéDsClef = "#"
-            If Trim(Tons(0)) = "F" Then
+            If i >= 8 Then
                 TonalitéDsClef = "b" ' Trad Fa en Fa à cause de Fa Oblique
             End If
         Else

@@ -66,9 +66,8 @@ Partial Public Class Form1
         Next i
         If Trouvé Then
             DiesBem = "#"
-            ' F is found in Ligne yet its key is written with flats, so it is overridden after the
-            ' search.
-            If Trim(Tab(0)) = "F" Then DiesBem = "b"
+            ' Entries 8 and above (F, Bb, Eb, Ab) are the keys written with flats.
+            If i >= 8 Then DiesBem = "b"
         Else
             DiesBem = "b"
         End If

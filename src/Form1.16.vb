@@ -466,7 +466,7 @@ Partial Public Class Form1
         Dim r As Integer
         Dim col, nbrepet As Integer
 
-        mondernaccord = Det_NumDerAccord()
+        mondernaccord = Det_NumDerAccord2()
 
         If mondernaccord = -1 Then
             Exit Sub

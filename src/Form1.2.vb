@@ -622,11 +622,12 @@ Partial Public Class Form1
 
         If EnChargement = True Then Return
 
-        ' Walks 42 tracks, 0 to 41. Each track's Canal byte is cast directly to Midi.Channel, so
-        ' it must be 0 to 15.
+        ' Walks the 42 blocks, 0 to 41. Each block sends its program (Récup_PRG, -1 for "---") on
+        ' the channel of its track, whose Canal byte is cast directly to Midi.Channel.
         For index = 0 To 41
 
-            Dim value As Byte = MainArp.LesPistes(index).Canal
+            Dim value As Byte = MainArp.LesPistes(Det_IndexPisteMidi(index)).Canal
+            PRG = PistePRG(index).SelectedIndex - 1
 
             If Trim(PRG) = -1 Then
 

@@ -745,6 +745,7 @@ Partial Public Class Form1
                 NewEventH.Ligne = TableEventH(i, 1, 1).Ligne
                 NewEventH.Marqueur = TableEventH(i, 1, 1).Marqueur
                 NewEventH.Mode = TableEventH(i, 1, 1).Mode
+                NewEventH.Tonalité = TableEventH(i, 1, 1).Tonalité
                 ' NumAcc and Position hold the column the chord came from, not the column it is
                 ' moved to.
                 NewEventH.NumAcc = i
@@ -770,7 +771,7 @@ Partial Public Class Form1
 
             Dim Tonalité As String
             Dim maj As String
-            Tonalité = TableEventH(j, 1, 1).Tonalité
+            Tonalité = ListeEvH(j - 1).Tonalité
 
             maj = Det_RelativeMajeure2(Tonalité)
             tab = Split(maj, " ")
@@ -794,13 +795,15 @@ Partial Public Class Form1
             TableEventH(i + 1, 1, 1).Ligne = ListeEvH(i).Ligne
             TableEventH(i + 1, 1, 1).Marqueur = ListeEvH(i).Marqueur
             TableEventH(i + 1, 1, 1).Mode = ListeEvH(i).Mode
+            TableEventH(i + 1, 1, 1).Tonalité = ListeEvH(i).Tonalité
             TableEventH(i + 1, 1, 1).NumAcc = ListeEvH(i).NumAcc
             TableEventH(i + 1, 1, 1).NumMagnéto = ListeEvH(i).NumMagnéto
             TableEventH(i + 1, 1, 1).Position = ListeEvH(i).Position
 
         Next
 
-        For i = i + 1 To 60
+        ' The last chord went to column i + 1, so clearing starts after it.
+        For i = i + 2 To 60
 
             TableEventH(i, 1, 1).Ligne = -1
 

@@ -760,8 +760,12 @@ Partial Public Class Form1
                 My.Computer.FileSystem.CopyFile(Smess, FichierCalques)
             End If
         Catch ex As System.Exception
-            ' An exception stops the export, and its text is kept in Smess only.
+            ' An exception stops the export, and its text is shown.
             Smess = ex.Message
+            MessageHV.PContenuMess = Smess
+            MessageHV.PTypBouton = "OK"
+            Cacher_FormTransparents()
+            MessageHV.ShowDialog()
         End Try
     End Sub
 End Class

@@ -39,6 +39,7 @@ Partial Public Class Form1
         Dim Value As NoteOctaves = New NoteOctaves
         Dim EstZaxai As Boolean = False
         Dim VoicingOn As Boolean = False
+        Dim MonFichierText As StreamWriter = Nothing
 
         ' Callers get this empty result whenever the Try block fails before the end.
         CréationFichierTexteCalquesMIDI = ""
@@ -60,7 +61,7 @@ Partial Public Class Form1
             End If
 
 
-            Dim MonFichierText As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(FichierIni, True)
+            MonFichierText = My.Computer.FileSystem.OpenTextFileWriter(FichierIni, True)
 
 
             'ECRITURE DES PROPRIETES GENERALES DANS L'ENTETE DU FICHIER
@@ -212,6 +213,9 @@ Partial Public Class Form1
 
         Catch ex As Exception
             Avertis = "Erreur interne : procédure " + "'" + "CréationFichierTexteCalquesMIDI" + "'" + " : " + ex.Message
+            If MonFichierText IsNot Nothing Then MonFichierText.Close()
+            MessageHV.PContenuMess = Avertis
+            MessageHV.PTypBouton = "OK"
             Cacher_FormTransparents()
             MessageHV.ShowDialog()
             Exit Function
@@ -390,7 +394,7 @@ Partial Public Class Form1
         Drums.F2.TopMost = False
         Drums.F2.Dock = DockStyle.Fill
 
-        TabControl4.TabPages(6).Controls.Add(DP.F2)
+        TabControl4.TabPages(6).Controls.Add(Drums.F2)
         Drums.F2.Visible = True
 
     End Sub

@@ -468,7 +468,7 @@ Partial Public Class Form1
             PistePanel(compt1).Controls.Add(PisteDyn2(compt1))
             PisteDyn2(compt1).Location = New Point(275, maxTop + 41)
             PisteDyn2(compt1).Size = New Size(40, 20)
-            PisteDyn(compt1).Font = New Font("Calibri", 8, FontStyle.Regular)
+            PisteDyn2(compt1).Font = New Font("Calibri", 8, FontStyle.Regular)
             PisteDyn2(compt1).Minimum = 0
             PisteDyn2(compt1).Maximum = 127
             PisteDyn2(compt1).Increment = 1

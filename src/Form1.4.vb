@@ -15,6 +15,7 @@ Partial Public Class Form1
         Dim keyname As String = "CalquesMIDI"
         Dim keymodules As RegistryKey
         keymodules = My.Computer.Registry.CurrentUser.CreateSubKey("Software\" + keyname)
+        keymodules.Close()
         Dim Keyvaleur As String
         Dim i As Integer
 

@@ -299,8 +299,8 @@ Partial Public Class Form1
             End If
 
             ' These steps run whether or not a file was chosen. After a cancel, FichierOuvrir is
-            ' empty, so the title becomes empty.
-            Me.Text = FichierOuvrir
+            ' empty, and the title and the saved flag keep their values.
+            If FichierOuvrir <> "" Then Me.Text = NomFichier
             Maj_Grilles()
             ' Le dernier accord garde la répétition lue : Maj_Répétition la remet.
             ColAncienDerAcc = Det_NumDerAccord()
@@ -311,7 +311,7 @@ Partial Public Class Form1
 
             EnChargement = False
 
-            IndicateurEnreg = True
+            If FichierOuvrir <> "" Then IndicateurEnreg = True
 
             ' Redraw stays off while the cells are filled and is turned back on only after
             ' loading.
@@ -355,7 +355,13 @@ Partial Public Class Form1
             Cacher_FormTransparents()
 
             MessageHV.ShowDialog()
-            End
+            ' The file is refused: it is closed and no longer the project's file, and the window
+            ' works on with what was read.
+            FileClose(1)
+            IndicateurEnreg = False
+            Me.Text = "HyperArp"
+            EnChargement = False
+            Grid2.AutoRedraw = True
         End Try
 
     End Sub

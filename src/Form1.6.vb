@@ -148,7 +148,7 @@ Partial Public Class Form1
                 Grid2.Column(I).Locked = True
             Next
 
-            Grid2.Range(0, 0, Grid2.Rows - 1, Grid2.Cols - 1).BackColor = Color.White
+            Grid2.Range(1, 0, Grid2.Rows - 1, Grid2.Cols - 1).BackColor = Color.White
 
             Grid2.AutoRedraw = True
             Grid2.Refresh()

@@ -99,7 +99,7 @@ Partial Public Class Form1
                     ' oct keeps the closing parenthesis, which is why the cases below include ")".
                     oct = TabAccVn(1)
                     Select Case oct
-                        Case "11#)"
+                        Case "11#)", "#11)"
                             x = x + 1
                             ReDim Preserve TabProg(x)
                             TabProg(x) = Trim(NoteDeg(0)) & " " & "11#"

@@ -119,7 +119,7 @@ Partial Public Class Form1
                     ' Chaine5(1) keeps the closing parenthesis. For example, "F M7(11#)" gives
                     ' "11#)".
                     Select Case Chaine5(1)
-                        Case "11#)"
+                        Case "11#)", "11.0#)"
                             n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(tableinter(0)) + " " + "11#"
                             n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(tableinter(0)) + " " + "M7(11#)"
                         Case "11)"
@@ -580,7 +580,9 @@ Partial Public Class Form1
                             'accord majeur
                             IndexDeg = Det_IndexDegré(etiquette)
                         Case "VI", "III"
-                            IndexDeg = Det_IndexDegréMin(etiquette)
+                            ' The slot of CAD_LabelCours: VI as minor I (0), III as major III (2),
+                            ' since minor V (4) is the slot of V.
+                            IndexDeg = Calc_CadDegrés(etiquette)
                     End Select
 
 
@@ -637,6 +639,8 @@ Partial Public Class Form1
 
                 'Récupéres index degré
                 IndexDeg = Det_IndexDegré(etiquette)
+                ' Mixed cadence: the same slots as the three-note routine (VI in slot 0).
+                If Cad_OrigineAccord = Modes.Cadence_Mixte Then IndexDeg = Calc_CadDegrés(etiquette)
 
                 'Génére l'accord, le stocke dans l'étiquette et dans la table des accords
                 'Section propre au mode cadec mixte

@@ -119,13 +119,18 @@ Public Class FichiersTests
     End Sub
 
     ' Un fichier qui n'est pas un projet (ici une ligne vide, que ReadLine ne peut pas couper) :
-    ' le programme montre son message d'erreur puis s'arrête par End. Pour que End n'arrête pas
-    ' les tests, l'ouverture se fait dans un processus enfant, qui note les messages montrés.
+    ' le programme montre son message d'erreur, refuse le fichier et continue ; un projet s'ouvre
+    ' ensuite. L'ouverture se fait dans un processus enfant, qui note ce qu'il voit, pour qu'un
+    ' arrêt du programme n'arrête pas les tests.
     <Fact>
     Public Sub OuvrirFichierNonProjet_MessageDuProgramme()
         Dim Note As String = Environment.GetEnvironmentVariable("HYPERARP_NOTE")
         If Note <> "" Then
             Dim f = Programme.Démarrer()
+            f.FichierEnreg = Note & ".zic4"
+            f.IndicateurEnreg = True
+            File.WriteAllText(f.FichierEnreg, "")
+            f.Enregistrer()
             Dim t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each m In Application.OpenForms.OfType(Of HyperArp.MessageHV)().ToList()
@@ -135,7 +140,10 @@ Public Class FichiersTests
             t.Start()
             Programme.FixerChamp(f, "FichierEntréSurClic", Note & ".txt")
             Programme.Appeler(f, "Ouvrir2")
-            File.AppendAllText(Note, "Ouvrir2 est revenu")
+            File.AppendAllText(Note, "Ouvrir2 est revenu, IndicateurEnreg " & f.IndicateurEnreg & vbLf)
+            Programme.FixerChamp(f, "FichierEntréSurClic", Note & ".zic4")
+            Programme.Appeler(f, "Ouvrir2")
+            File.AppendAllText(Note, "Accord " & f.Grid2.Cell(2, 1).Text & vbLf)
             Return
         End If
 
@@ -149,8 +157,10 @@ Public Class FichiersTests
         End Using
         Dim Notés As String = File.ReadAllText(Note)
         Assert.Contains("Erreur interne : procédure Ouvrir : ", Notés)
-        Assert.DoesNotContain("Ouvrir2 est revenu", Notés)
+        Assert.Contains("Ouvrir2 est revenu, IndicateurEnreg False", Notés)
+        Assert.Contains("Accord Do", Notés)
         File.Delete(Note & ".txt")
+        File.Delete(Note & ".zic4")
         File.Delete(Note)
     End Sub
 

@@ -151,6 +151,28 @@ Public Class GrilleTests
         End Try
     End Sub
 
+    ' AccConcentrer : les accords des colonnes 1, 3 et 5 passent en 1, 2 et 3, chacun avec sa
+    ' tonalité et sa couleur ; les colonnes d'après sont vides.
+    <Fact>
+    Public Sub ConcentrerRapprocheLesAccordsAvecLeurTonalité()
+        Dim f = Programme.Démarrer()
+        Try
+            Déposer(f, "F", 3, 3)
+            Programme.FixerChamp(f, "Entrée_Tonalité", "G Maj")
+            Déposer(f, "D", 5, 4)
+            Assert.Equal("G Maj", Ev(5).Tonalité)
+            f.AccConcentrer()
+            Assert.Equal("F", Ev(2).Accord)
+            Assert.Equal("C Maj", Ev(2).Tonalité)
+            Assert.Equal("D", Ev(3).Accord)
+            Assert.Equal("G Maj", Ev(3).Tonalité)
+            Assert.Equal(HyperArp.Harmonie.DicoCouleur("G"), f.Grid2.Cell(2, 3).BackColor)
+            Assert.Equal(-1, Ev(4).Ligne)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub EffacerRefuseLaPremièreColonne()
         Dim f = Programme.Démarrer()

@@ -205,11 +205,24 @@ Public Class HarmonieTabsTests
             f.ComboBox4.SelectedIndex = 3
             Assert.Equal("Hispanique", f.Label28.Text)
             Assert.Equal("La m|Sol|Fa|Mi|", Textes(Cad))
+            ' En 4 puis 3 notes, chaque accord est gardé à la place de CAD_LabelCours : VI 0, V 4,
+            ' IV 3, III 2.
+            For Each Taille In {1, 0}
+                f.ComboBox6.SelectedIndex = Taille
+                For k = 0 To 3
+                    Assert.Equal(TradAcc_LatAngl(Cad(k).Text), CAD_TableCoursAcc({0, 4, 3, 2}(k)).Accord)
+                Next
+            Next
 
             ' Clic milieu : Mi vient du Ve degré de La mineur harmonique.
             Dim Messages = Programme.RépondreDialogues("Oui")
             Appuyer(f, "TabCad_MouseDown", Cad(3), MouseButtons.Middle)
             Assert.Contains("degré V de la gamme La MinH", Messages.Single())
+            ' Sol (V), déposé : tonalité et gamme de Do majeur, gardées en anglais.
+            Appuyer(f, "TabCad_MouseDown", Cad(1), MouseButtons.Middle)
+            Programme.Déposer(f, Cad(1).Text, 2)
+            Assert.Equal("C Maj", TableEventH(2, 1, 1).Tonalité)
+            Assert.Equal("C Maj", TableEventH(2, 1, 1).Gamme)
         Finally
             f.Close()
         End Try

@@ -100,6 +100,27 @@ Public Class JeuTests
         End Try
     End Sub
 
+    ' Envoyer_PRG : chaque bloc envoie son programme (PRG) sur le canal de sa piste, sauf "---".
+    <Fact>
+    Public Sub EnvoyerPRGEnvoieLeProgrammeDeChaqueBloc()
+        Dim Journal = Path.GetTempFileName()
+        Dim f = Démarrer(Journal)
+        Try
+            Dim PRG As List(Of ComboBox) = Programme.Champ(f, "PistePRG")
+            PRG(37).SelectedIndex = 6
+            PRG(41).SelectedIndex = 0
+            File.WriteAllText(Journal, "")
+            f.Envoyer_PRG()
+            Dim Programmes = Lire(Journal).Where(Function(l) l.Genre = "ProgramChange").ToList()
+            Assert.Equal(41, Programmes.Count)
+            Assert.Equal(5, Programmes.Last(Function(l) l.Canal = 1).Donnée)
+            Assert.Equal(6, Programmes.Where(Function(l) l.Canal = 5).Count())
+        Finally
+            f.Close()
+            Environment.SetEnvironmentVariable("MIDI_STUB_LOG", Nothing)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub LoopsJoueLaPlageAutantDeFoisPuisSArrête()
         Dim Journal = Path.GetTempFileName()

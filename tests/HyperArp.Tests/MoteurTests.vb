@@ -308,6 +308,18 @@ Public Class MoteurTests
         Assert.All(Accords, Sub(m) Assert.Equal(&H9F, CInt(m.Item2(0))))
         Assert.Equal({0, 4, 7}, Accords.Where(Function(m) m.Item1 = 0).Select(Function(m) m.Item2(1) Mod 12).Distinct().OrderBy(Function(n) n).Select(Function(n) CInt(n)).ToArray())
         Assert.NotEmpty(NotesOn(Pistes(2)))
+
+        ' Une durée vide en ligne 3 : l'erreur est montrée, le fichier texte est fermé avec ce
+        ' qui est écrit, et le fichier MIDI n'est pas écrit.
+        File.Delete(Fichier)
+        f.Grid2.Cell(3, 7).Text = ""
+        Dim Messages = Programme.RépondreDialogues("Oui")
+        RépondreFichier(f.SaveFileDialog1, Fichier)
+        f.ToolStripMenuItem13.PerformClick()
+        Assert.Equal(2, Messages.Count)
+        Assert.Contains("CréationFichierTexteCalquesMIDI", Messages(0))
+        Assert.StartsWith("NomFichier;", File.ReadAllText(Path.Combine(Programme.Appeler(f, "Création_CTemp"), "CalquesMIDI.txt")))
+        Assert.False(File.Exists(Fichier))
         f.Close()
     End Sub
 

@@ -29,6 +29,19 @@ Public Class TheorieTests
         End Using
     End Sub
 
+    ' Degré de la relative mineure d'un degré majeur (IV et V deviennent VI et VII) ; clef d'une
+    ' tonalité : en bémols pour F, Bb, Eb, Ab et leurs relatives mineures.
+    <Fact>
+    Public Sub DegréMineurEtClefDesTonalités()
+        Using f As New HyperArp.Form1()
+            Assert.Equal({2, 3, 4, 5, 6, 0, 1}, Enumerable.Range(0, 7).Select(Function(d) f.Det_DegréMinMaj(d)).ToArray())
+            Assert.Equal("#", f.TonalitéDsClef2("E Maj"))
+            Assert.Equal("b", f.TonalitéDsClef2("Bb Maj"))
+            Assert.Equal("b", f.TonalitéDsClef2("G MinH"))
+            Assert.Equal("b", f.TonalitéDsClef("Eb Maj"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub NotesDesAccords()
         Assert.Equal("c-e-g", Det_NotesAccord("C"))
