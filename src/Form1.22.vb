@@ -368,8 +368,6 @@ Partial Public Class Form1
 
     Private Sub Button30_Click_1(sender As Object, e As EventArgs)
 
-        Dim DP As DrumEdit = New DrumEdit(10)
-
         Drums.F2.Visible = False
         Drums.F2.Tag = 6
 
