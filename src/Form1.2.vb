@@ -64,7 +64,7 @@ Partial Public Class Form1
         Me.Controls.setAllControlsTabstop(False)
 
         Dim indexy As Integer
-        Dim indexxX As Integer
+        Dim indexx As Integer
         Dim index As Integer
 
         Try
@@ -108,9 +108,9 @@ Partial Public Class Form1
             THorsZone.VoixAsso_OctavePlus1 = "Voix2"
             ' Zones 0 to 12, thirteen in all, get the same default voices as the out-of-zone
             ' entry.
-            For indexxX = 0 To 12
-                Harmonie.TZone(indexxX).VoixAsso_OctaveMoins1 = "Voix1"
-                Harmonie.TZone(indexxX).VoixAsso_OctavePlus1 = "Voix2"
+            For indexx = 0 To 12
+                Harmonie.TZone(indexx).VoixAsso_OctaveMoins1 = "Voix1"
+                Harmonie.TZone(indexx).VoixAsso_OctavePlus1 = "Voix2"
 
             Next
             Maj_ListNotesd()
@@ -190,24 +190,24 @@ Partial Public Class Form1
             Maj_ListN()
 
             ' Channels are listed as text 1 to 16, so index 0 is channel 1.
-            For indexxX = 1 To 16
-                Me.CanalEcoute.Items.Add(Convert.ToString(indexxX))
+            For indexx = 1 To 16
+                Me.CanalEcoute.Items.Add(Convert.ToString(indexx))
             Next
 
             CanalEcoute.SelectedIndex = 0
 
             ' Loops : la plage est jouée 1 à 99 fois.
-            For indexxX = 1 To 99
-                Me.NbBoucles.Items.Add(Convert.ToString(indexxX))
+            For indexx = 1 To 99
+                Me.NbBoucles.Items.Add(Convert.ToString(indexx))
             Next
             NbBoucles.SelectedIndex = 0
 
             ' Copie de Variations : Variation 1 à 7 (le même nom en français et en anglais, comme
             ' dans les messages de ButCopy_Click). Les deux listes partent sur la même variation,
             ' que ButCopy_Click refuse de copier sur elle-même.
-            For indexxX = 1 To 7
-                ComboCopy1.Items.Add("Variation " & Convert.ToString(indexxX))
-                ComboCopy2.Items.Add("Variation " & Convert.ToString(indexxX))
+            For indexx = 1 To 7
+                ComboCopy1.Items.Add("Variation " & Convert.ToString(indexx))
+                ComboCopy2.Items.Add("Variation " & Convert.ToString(indexx))
             Next
             ComboCopy1.SelectedIndex = 0
             ComboCopy2.SelectedIndex = 0
@@ -615,7 +615,6 @@ Partial Public Class Form1
 
     Public Sub Envoyer_PRG()
 
-        Dim TabPrg As Array
         Dim PRG As Integer
 
 
@@ -626,19 +625,18 @@ Partial Public Class Form1
         ' the channel of its track, whose Canal byte is cast directly to Midi.Channel.
         For index = 0 To 41
 
-            Dim value As Byte = MainArp.LesPistes(Det_IndexPisteMidi(index)).Canal
+            Dim CanalPiste As Byte = MainArp.LesPistes(Det_IndexPisteMidi(index)).Canal
             PRG = PistePRG(index).SelectedIndex - 1
 
-            If Trim(PRG) = -1 Then
+            If PRG = -1 Then
 
             Else
 
                 ' The output is opened on demand, so sending works even if nothing opened it
                 ' earlier.
                 If SortieMidi(ChoixSortieMidi).IsOpen = False Then SortieMidi(ChoixSortieMidi).Open()
-                TabPrg = Split(Trim(PRG))
 
-                SortieMidi(ChoixSortieMidi).SendProgramChange(CType(value, Midi.Channel), CType(PRG, Midi.Instrument))
+                SortieMidi(ChoixSortieMidi).SendProgramChange(CType(CanalPiste, Midi.Channel), CType(PRG, Midi.Instrument))
 
             End If
         Next
@@ -756,12 +754,9 @@ Partial Public Class Form1
 
         ' When no input device exists, EntréeMidi is not touched.
         If ExistenceEntréeMidi Then
-            Dim retname As String
-
             For index = 0 To EntréeMidi.Count - 1
                 If EntréeMidi.Item(index).IsOpen Then
                     EntréeMidi.Item(index).Close()
-                    retname = EntréeMidi.Item(index).Name
                 End If
             Next
         End If

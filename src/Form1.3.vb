@@ -20,7 +20,7 @@ Partial Public Class Form1
     ''' number match only when every list starts at zero.
     ''' </summary>
     Sub BLOCS_création()
-        Dim Idxenreg As Object
+        Dim NumPiste As Object
         Dim compt1, compt2, maxLeft As Integer
         Dim i As Integer = -1
         Dim maxTop As Integer = 0
@@ -104,12 +104,12 @@ Partial Public Class Form1
             PisteMute(compt1).Enabled = True
             ' The number shown is Det_IndexPisteMidi(compt1) + 1, not compt1 itself. The same
             ' value is worked out again for the block box and for the large label.
-            Idxenreg = Det_IndexPisteMidi(compt1) + 1
+            NumPiste = Det_IndexPisteMidi(compt1) + 1
 
             If (LangueIHM = "fr") Then
-                PisteMute(compt1).Text = "PISTE " & Convert.ToString(Idxenreg)
+                PisteMute(compt1).Text = "PISTE " & Convert.ToString(NumPiste)
             Else
-                PisteMute(compt1).Text = "PISTE " & Convert.ToString(Idxenreg)
+                PisteMute(compt1).Text = "PISTE " & Convert.ToString(NumPiste)
             End If
             AddHandler PisteMute(compt1).MouseDown, AddressOf PisteMute_MouseDown
             ' The handlers are attached after Checked is set, so the start state does not raise
@@ -128,12 +128,12 @@ Partial Public Class Form1
             SelBloc(compt1).ForeColor = coul2
             SelBloc(compt1).Checked = True
             SelBloc(compt1).Tag = compt1
-            Idxenreg = Det_IndexPisteMidi(compt1) + 1
+            NumPiste = Det_IndexPisteMidi(compt1) + 1
 
             If (LangueIHM = "fr") Then
-                SelBloc(compt1).Text = Convert.ToString(Idxenreg)
+                SelBloc(compt1).Text = Convert.ToString(NumPiste)
             Else
-                SelBloc(compt1).Text = Convert.ToString(Idxenreg)
+                SelBloc(compt1).Text = Convert.ToString(NumPiste)
             End If
 
             'CREATION DU BOUTON SOLO POUR CHAQUE PISTE
@@ -547,12 +547,12 @@ Partial Public Class Form1
             labelNPiste(compt1).Size = New Size(100, hauteurLabel + 20)
             labelNPiste(compt1).Font = New Font("Calibri", 18, FontStyle.Regular)
             labelNPiste(compt1).Visible = False
-            Idxenreg = Det_IndexPisteMidi(compt1) + 1
+            NumPiste = Det_IndexPisteMidi(compt1) + 1
 
             If LangueIHM = "fr" Then
-                labelNPiste(compt1).Text = "Piste " & Convert.ToString(Idxenreg)
+                labelNPiste(compt1).Text = "Piste " & Convert.ToString(NumPiste)
             Else
-                labelNPiste(compt1).Text = "Track " & Convert.ToString(Idxenreg)
+                labelNPiste(compt1).Text = "Track " & Convert.ToString(NumPiste)
             End If
 
             compt1 = compt1 + 1

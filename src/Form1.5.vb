@@ -9,18 +9,14 @@ Partial Public Class Form1
 
     Public Sub Ouvrir()
 
-        Dim intituléOngletTonalité, ValeurOngletTonalité, Positions As String
-        Dim Index_STR_Dyn, LigneInstr As Integer
-        Dim Num_Acc, i, j As Integer
+        Dim LigneInstr As Integer
+        Dim i, j As Integer
         Dim NumeroZoneEvenH, NumZone As Integer
         Dim NumRoll As Integer = 0
         Dim Line As String
         Dim LineComp() As String
-        Dim Acc() As String
+        Dim Réglage() As String
         Dim FichierObjet As System.IO.FileInfo
-
-
-        Index_STR_Dyn = -1
 
 
         EnChargement = True
@@ -78,35 +74,35 @@ Partial Public Class Form1
                                 For i = 0 To UBound(LineComp)
 
                                     ' Split with no argument splits on whitespace, so "Tempo 120"
-                                    ' gives Acc(0) = "Tempo" and Acc(1) = "120". Field 0 is the
+                                    ' gives Réglage(0) = "Tempo" and Réglage(1) = "120". Field 0 is the
                                     ' key itself and is matched and ignored below.
-                                    Acc = LineComp(i).Split()
+                                    Réglage = LineComp(i).Split()
 
-                                    Select Case Acc(0)
+                                    Select Case Réglage(0)
                                         Case "ListSyst"
 
                                         Case "Tempo"
 
                                             ' Convert.ToInt16 raises on text that is not a whole
                                             ' number or is outside -32768..32767.
-                                            Tempo.Value = Convert.ToInt16(Acc(1))
+                                            Tempo.Value = Convert.ToInt16(Réglage(1))
 
                                         Case "Métrique"
 
                                         Case "Début", "Debut"
-                                            Début.Value = Convert.ToInt16(Acc(1))
+                                            Début.Value = Convert.ToInt16(Réglage(1))
 
                                         Case "Fin"
-                                            Terme.Value = Convert.ToInt16(Acc(1))
+                                            Terme.Value = Convert.ToInt16(Réglage(1))
 
                                         Case "Répéter", "Repeter"
-                                            Répéter.Checked = Convert.ToBoolean(Acc(1))
+                                            Répéter.Checked = Convert.ToBoolean(Réglage(1))
 
                                         Case "TopRow"
-                                            listPIANOROLL(0).PTopRow = Convert.ToInt32(Acc(1))
+                                            listPIANOROLL(0).PTopRow = Convert.ToInt32(Réglage(1))
 
                                         Case "Accent"
-                                            If Convert.ToBoolean(Acc(1)) Then
+                                            If Convert.ToBoolean(Réglage(1)) Then
                                                 Accent1_3 = True
                                                 RadioButton4.Checked = True
                                                 RadioButton3.Checked = False
@@ -124,7 +120,7 @@ Partial Public Class Form1
                                 ' Value i goes to column i of the grid. For the per-track lists
                                 ' below, value i goes to track i - 1.
                                 For i = 1 To UBound(LineComp)
-                                    Grid2.Cell(1, i).Text = LineComp(i)
+                                    Grid2.Cell(LigneMarqueurGrid2, i).Text = LineComp(i)
                                 Next i
 
                             Case "ListChiffAcc"
@@ -134,7 +130,7 @@ Partial Public Class Form1
 
                             Case "ListRépet", "ListRepet"
                                 For i = 1 To UBound(LineComp)
-                                    Grid2.Cell(3, i).Text = LineComp(i)
+                                    Grid2.Cell(LigneRépetGrid2, i).Text = LineComp(i)
                                 Next i
 
                             Case "ListMagnétos", "ListMagnetos"
@@ -146,7 +142,7 @@ Partial Public Class Form1
 
                             Case "ListRacines"
                                 For i = 1 To UBound(LineComp)
-                                    Grid2.Cell(12, i).Text = LineComp(i)
+                                    Grid2.Cell(LigneRacineGrid2, i).Text = LineComp(i)
                                 Next i
 
                             Case "ListMute"
@@ -304,7 +300,7 @@ Partial Public Class Form1
             Maj_Grilles()
             ' Le dernier accord garde la répétition lue : Maj_Répétition la remet.
             ColAncienDerAcc = Det_NumDerAccord()
-            ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
+            ReptAncienDerAcc = Trim(Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text)
             Maj_Répétition()
             ' Lignes 4 à 10 : la variation de chaque accord, aucune pour une colonne vide.
             CtrlConsistVar()
@@ -367,7 +363,7 @@ Partial Public Class Form1
     End Sub
     Public Sub MAJ_Specific(Line As String)
         Dim No_Instrument, i, Ligne, Col As Integer
-        Dim Temp, Temp2 As String
+        Dim Symbole As String
         Dim LineComp() As String
         Dim Elements() As String
 
@@ -381,15 +377,15 @@ Partial Public Class Form1
             ' Each field is "symbol;row;column". Row and column are parsed even for symbols that
             ' are ignored, so they must always be integers.
             Elements = LineComp(i).Split(New Char() {";"c})
-            Temp = Elements(0)
+            Symbole = Elements(0)
             Ligne = CInt(Elements(1))
             Col = CInt(Elements(2))
 
-            Select Case (Trim(Temp))
+            Select Case (Trim(Symbole))
                 ' "*" writes the mark and colours the cell. "c" only colours it. Any other symbol
                 ' leaves the cell unchanged.
                 Case "*"
-                    MotifsPerso(No_Instrument).Cell(Ligne, Col).Text = Trim(Temp)
+                    MotifsPerso(No_Instrument).Cell(Ligne, Col).Text = Trim(Symbole)
                     MotifsPerso(No_Instrument).Cell(Ligne, Col).BackColor = Couleur_Notes
                 Case "c"
                     MotifsPerso(No_Instrument).Cell(Ligne, Col).BackColor = Couleur_Notes

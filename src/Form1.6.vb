@@ -15,7 +15,6 @@ Partial Public Class Form1
                               ByVal Détails As String,
                               ByVal Rép As String)
 
-        Dim Temp As String
         Dim Tri As Integer
         Dim Mes As Integer
         Dim Pos As Integer
@@ -49,9 +48,8 @@ Partial Public Class Form1
        ByVal Col_Active As Integer)
 
         ' Only the column comes from the caller. The row is always the active cell's row.
-        Dim I_Carac As Integer = Grid2.ActiveCell.Row
-        Dim I_Carac2 As Integer = Col_Active
-        Grid2.Cell(I_Carac, I_Carac2).EnsureVisible()
+        Dim LigneActive As Integer = Grid2.ActiveCell.Row
+        Grid2.Cell(LigneActive, Col_Active).EnsureVisible()
 
     End Sub
 
@@ -60,10 +58,6 @@ Partial Public Class Form1
     End Sub
 
     Sub Nouv(RetourSTR1 As String)
-
-        Dim I_Ton As Integer
-        Dim I_Mes As Integer
-        Dim I_Rés As Integer
 
         Dim I As Integer
         Dim j As Integer
@@ -187,7 +181,7 @@ Partial Public Class Form1
             Début.Value = 1
             Terme.Value = 1
             ColAncienDerAcc = Det_NumDerAccord()
-            ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
+            ReptAncienDerAcc = Trim(Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text)
             PileAnnulation.Clear()
 
             VoicingView_Clear()
@@ -246,10 +240,10 @@ Partial Public Class Form1
 
         Try
 
-            Dim Etat As Boolean
+            Dim SortieOuverte As Boolean
 
-            Etat = SortieMidi(ChoixSortieMidi).IsOpen 'etat = FALSE si Midi dévalidé via LocalOff
-            If Etat Then SortieMidi(ChoixSortieMidi).Close()
+            SortieOuverte = SortieMidi(ChoixSortieMidi).IsOpen 'False si Midi dévalidé via LocalOff
+            If SortieOuverte Then SortieMidi(ChoixSortieMidi).Close()
 
             ' Columns are unlocked for the clear and locked again afterwards. Nouv then clears and
             ' relocks the grid a second time.
@@ -281,8 +275,8 @@ Partial Public Class Form1
 
             ' The output is opened whenever it is closed at this point, so it ends up open even if
             ' it was closed on entry.
-            Etat = SortieMidi(ChoixSortieMidi).IsOpen 'etat = FALSE si Midi dévalidé via LocalOff
-            If Etat = False Then SortieMidi(ChoixSortieMidi).Open()
+            SortieOuverte = SortieMidi(ChoixSortieMidi).IsOpen 'False si Midi dévalidé via LocalOff
+            If SortieOuverte = False Then SortieMidi(ChoixSortieMidi).Open()
 
 
         Catch ex As Exception
@@ -290,14 +284,14 @@ Partial Public Class Form1
             ' Nouv catches its own errors and ends the application, so this handler only sees
             ' failures from the MIDI close or open and the grid steps here. The program keeps
             ' running afterwards, and the output may be left closed.
-            Dim Msg As String = SortieMidi(ChoixSortieMidi).Name
+            Dim NomSortie As String = SortieMidi(ChoixSortieMidi).Name
             If LangueIHM = "fr" Then
                 MessageHV.PTitre = "Avertissement"
-                MessageHV.PContenuMess = "Alarme : procédure 'NouvPourOuvrir' : l'interface MIDI pourrait être occupée par une autre application." & vbCrLf & "- choisissez une autre sortie MIDI (" & Msg & ")" & vbCrLf & "- ou une autre application MIDI pourrait être présente : libérez cette application ou mettez la en tâche de fond," & vbCrLf & "- ou redémarrez votre PC." & vbCrLf & ex.Message
+                MessageHV.PContenuMess = "Alarme : procédure 'NouvPourOuvrir' : l'interface MIDI pourrait être occupée par une autre application." & vbCrLf & "- choisissez une autre sortie MIDI (" & NomSortie & ")" & vbCrLf & "- ou une autre application MIDI pourrait être présente : libérez cette application ou mettez la en tâche de fond," & vbCrLf & "- ou redémarrez votre PC." & vbCrLf & ex.Message
                 MessageHV.PTypBouton = "OK"
             Else
                 MessageHV.PTitre = "Warning"
-                MessageHV.PContenuMess = "Alarme : procédure 'NouvPourOuvrir' : " & " MIDI interface could be occupied by another application." & vbCrLf & "- choose another MIDI output," & "(" & Msg & ")" & vbCrLf & "- or another MIDI application might be present: release this application or put it in the background," & vbCrLf & "- or reboot your PC." & vbCrLf & ex.Message
+                MessageHV.PContenuMess = "Alarme : procédure 'NouvPourOuvrir' : " & " MIDI interface could be occupied by another application." & vbCrLf & "- choose another MIDI output," & "(" & NomSortie & ")" & vbCrLf & "- or another MIDI application might be present: release this application or put it in the background," & vbCrLf & "- or reboot your PC." & vbCrLf & ex.Message
                 MessageHV.PTypBouton = "OK"
             End If
             Cacher_FormTransparents()
@@ -446,9 +440,6 @@ Partial Public Class Form1
         Dim Ligne As Integer
         Dim Valeur As String
         Dim Tab_Tonalité() As String
-        Dim ligneDébutTon As New Point(1, 100)
-        Dim ligneDébutCad As New Point(1, 100)
-        Dim ligneDébutMarqueur As Integer = 0
 
         Grid2.AutoRedraw = False
 
@@ -457,7 +448,7 @@ Partial Public Class Form1
 
         ' This covers measures 0 to 60, reading only slot (I, 1, 1) of each. TableEventH must
         ' reach index 60 in its first dimension.
-        For I = 0 To 60
+        For I = 0 To NbMesuresGrid2
 
             ' A Ligne of -1 marks an empty slot, which leaves its column untouched.
             Ligne = TableEventH(I, j, K).Ligne
@@ -471,12 +462,12 @@ Partial Public Class Form1
 
                 If Trim(TableEventH(I, j, K).Marqueur) <> "" Then
                     Grid2.AutoRedraw = False
-                    Grid2.Cell(1, I).Locked = False
-                    Grid2.Cell(1, I).BackColor = Color.AliceBlue
-                    Grid2.Cell(1, I).ForeColor = Color.Red
-                    Grid2.Cell(1, I).Locked = True
-                    Grid2.Cell(1, I).Text = Trim(TableEventH(I, j, K).Marqueur)
-                    Grid2.Cell(1, I).SetFocus()
+                    Grid2.Cell(LigneMarqueurGrid2, I).Locked = False
+                    Grid2.Cell(LigneMarqueurGrid2, I).BackColor = Color.AliceBlue
+                    Grid2.Cell(LigneMarqueurGrid2, I).ForeColor = Color.Red
+                    Grid2.Cell(LigneMarqueurGrid2, I).Locked = True
+                    Grid2.Cell(LigneMarqueurGrid2, I).Text = Trim(TableEventH(I, j, K).Marqueur)
+                    Grid2.Cell(LigneMarqueurGrid2, I).SetFocus()
                 End If
 
                 'Maj de la ligne Tonalité
@@ -487,10 +478,10 @@ Partial Public Class Form1
                 Grid2.Cell(2, I).BackColor = DicoCouleur(Trim(Tab_Tonalité(0)))
                 Grid2.Cell(2, I).ForeColor = DicoCouleurLettre(Tab_Tonalité(0))
                 Grid2.Cell(2, I).Alignment = AlignmentEnum.CenterCenter
-                Grid2.Cell(11, I).Alignment = AlignmentEnum.CenterCenter
+                Grid2.Cell(LigneGammeGrid2, I).Alignment = AlignmentEnum.CenterCenter
 
                 Grid2.Cell(2, I).Text = TradEventHLat(Trim(TableEventH(I, j, K).Accord))
-                Grid2.Cell(11, I).Text = TradEventHLat(Trim(TableEventH(I, j, K).Gamme))
+                Grid2.Cell(LigneGammeGrid2, I).Text = TradEventHLat(Trim(TableEventH(I, j, K).Gamme))
 
                 'Traitement de la tonalité
                 Grid2.AutoRedraw = False
@@ -502,21 +493,21 @@ Partial Public Class Form1
                 Grid2.Cell(2, I).ForeColor = DicoCouleurLettre(Tab_Tonalité(0))
 
                 'Traitement de la gamme
-                Grid2.Cell(11, I).BackColor = DicoCouleur(Trim(Tab_Tonalité(0)))
-                Grid2.Cell(11, I).ForeColor = DicoCouleurLettre(Tab_Tonalité(0))
+                Grid2.Cell(LigneGammeGrid2, I).BackColor = DicoCouleur(Trim(Tab_Tonalité(0)))
+                Grid2.Cell(LigneGammeGrid2, I).ForeColor = DicoCouleurLettre(Tab_Tonalité(0))
 
                 ' Column 1 always gets red and yellow, overriding the key colours set just above.
                 If I = 1 Then 'MODE FORCÉ
                     Grid2.Cell(2, I).BackColor = Color.Red
                     Grid2.Cell(2, I).ForeColor = Color.Yellow
-                    Grid2.Cell(11, I).BackColor = Color.Red
-                    Grid2.Cell(11, I).ForeColor = Color.Yellow
+                    Grid2.Cell(LigneGammeGrid2, I).BackColor = Color.Red
+                    Grid2.Cell(LigneGammeGrid2, I).ForeColor = Color.Yellow
                 End If
                 ' Redraw is switched back on and the grid refreshed once per filled measure.
                 Grid2.AutoRedraw = True
                 Grid2.Refresh()
 
-                Grid2.Cell(3, I).Text = Convert.ToString(TableEventH(I, j, K).Répet)
+                Grid2.Cell(LigneRépetGrid2, I).Text = Convert.ToString(TableEventH(I, j, K).Répet)
             End If
 
         Next I
@@ -599,8 +590,6 @@ Partial Public Class Form1
 
         Grid2.AutoRedraw = False
 
-        'PB BLOCAGE 23/04/2020
-
         Dim LeftCol As Integer
 
         ' The scroll position is saved so that resizing every column does not move the first
@@ -643,8 +632,6 @@ Partial Public Class Form1
         End Select
 
         Grid2.AutoRedraw = False
-
-        'PB BLOCAGE 23/04/2020
 
         Dim LeftCol As Integer
 
@@ -694,7 +681,7 @@ Partial Public Class Form1
 
     Public Function Det_Index_De_Ligne(ByVal ligne As Integer) As String
 
-        Dim Ton As String = ""
+        Dim Emplacement As String = ""
         Dim Mes As Integer
         Dim Tri As Integer
         Dim Pos As Integer
@@ -707,7 +694,7 @@ Partial Public Class Form1
                         ' Str puts a leading space before each non-negative number, and Trim only
                         ' strips the outer ends. For example, Mes 3, Tri 1, Pos 2 gives "3- 1- 2",
                         ' with spaces left after the dashes.
-                        Ton = Trim(Str(Mes) & "-" & Str(Tri) & "-" & Str(Pos))
+                        Emplacement = Trim(Str(Mes) & "-" & Str(Tri) & "-" & Str(Pos))
                         Trouvé = True
                         ' Exit For leaves only the Pos loop. The Trouvé checks below stop the Tri
                         ' and Mes loops, so the first match in index order is returned. When no
@@ -724,7 +711,7 @@ Partial Public Class Form1
             End If
         Next
 
-        Return Ton
+        Return Emplacement
 
     End Function
 
