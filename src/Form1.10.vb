@@ -151,7 +151,7 @@ Partial Public Class Form1
     Private Sub EToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EToolStripMenuItem.Click
         ' Affichage des Accords Modaux Majeurs/Mineurs de la Degré 0 à 21
         Dim NumColD, NumLigneD, IndColD As Integer
-        Dim ToN As String
+        Dim Etiquette As String
 
         For C As Integer = 0 To 20
             NumLigneD = Det_LigneTableGlobale(C)
@@ -163,8 +163,8 @@ Partial Public Class Form1
                 Case 2
                     NumColD = C - 14
             End Select
-            ToN = TabTonsDegrés(NumColD).Text
-            IndColD = Det_IndexDegré(ToN)
+            Etiquette = TabTonsDegrés(NumColD).Text
+            IndColD = Det_IndexDegré(Etiquette)
 
             TabTons(C).Text = Harmonie.TableGlobalAcc(2, NumLigneD, IndColD)
             Harmonie.TableCoursAcc(NumLigneD, IndColD).TyAcc = MenuNotes9.Text
@@ -175,7 +175,7 @@ Partial Public Class Form1
     Public Sub Accords_9e()
         ' Affichage des Accords Modaux Majeurs/Mineurs de la Degré 0 à 21 à 9 notes
         Dim NumColD, NumLigneD, IndColD As Integer
-        Dim ToN As String
+        Dim Etiquette As String
 
         ' Fills 21 labels, split into three rows of seven. NumColD is the position within the row:
         ' C = 9 on row 1 gives NumColD 2. TabTons needs 21 labels and TabTonsDegrés needs 7.
@@ -191,8 +191,8 @@ Partial Public Class Form1
                 Case 2
                     NumColD = C - 14
             End Select
-            ToN = TabTonsDegrés(NumColD).Text
-            IndColD = Det_IndexDegré(ToN)
+            Etiquette = TabTonsDegrés(NumColD).Text
+            IndColD = Det_IndexDegré(Etiquette)
 
             ' The first index 2 selects the ninth-chord layer of TableGlobalAcc.
             TabTons(C).Text = Harmonie.TableGlobalAcc(2, NumLigneD, IndColD)
@@ -209,7 +209,7 @@ Partial Public Class Form1
     Private Sub EToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EToolStripMenuItem1.Click
         ' Affichage des Accords quartes modaux de la Degré 0 à 21
         Dim NumColD, NumLigneD, IndColD As Integer
-        Dim ToN As String
+        Dim Etiquette As String
         For C As Integer = 0 To 20
             NumLigneD = Det_LigneTableGlobale(C)
             Select Case NumLigneD
@@ -220,8 +220,8 @@ Partial Public Class Form1
                 Case 2
                     NumColD = C - 14
             End Select
-            ToN = TabTonsDegrés(NumColD).Text
-            IndColD = Det_IndexDegré(ToN)
+            Etiquette = TabTonsDegrés(NumColD).Text
+            IndColD = Det_IndexDegré(Etiquette)
 
             TabTons(C).Text = Harmonie.TableGlobalAcc(3, NumLigneD, IndColD)
             Harmonie.TableCoursAcc(NumLigneD, IndColD).TyAcc = MenuNotes11.Text
@@ -232,7 +232,7 @@ Partial Public Class Form1
     Public Sub Accords_4e_11e()
         ' Affichage des Accords quartes modaux de la Degré 0 à 21
         Dim NumColD, NumLigneD, IndColD As Integer
-        Dim ToN As String
+        Dim Etiquette As String
         For C As Integer = 0 To 20
             NumLigneD = Det_LigneTableGlobale(C)
             Select Case NumLigneD
@@ -243,8 +243,8 @@ Partial Public Class Form1
                 Case 2
                     NumColD = C - 14
             End Select
-            ToN = TabTonsDegrés(NumColD).Text
-            IndColD = Det_IndexDegré(ToN)
+            Etiquette = TabTonsDegrés(NumColD).Text
+            IndColD = Det_IndexDegré(Etiquette)
 
             ' The first index 3 selects the fourth/eleventh layer of TableGlobalAcc, tagged with
             ' MenuNotes11's caption.
@@ -294,7 +294,7 @@ Partial Public Class Form1
     ''' call because other prompts change the same dialog.
     ''' </summary>
     Public Function Det_NomFich() As Boolean
-        Dim NomFichCour, CheminFichCour As String
+        Dim NomFichCour As String
 
         Det_NomFich = True
 
@@ -315,8 +315,7 @@ Partial Public Class Form1
             ' any export the next Save As no longer shows the project name.
             SaveFileDialog1.FileName = NomFichCour  ' Positionner le nom court dans le calao de saisie de nom de fichier lors de l'enregistrement sous
             Me.Text = NomFichCour
-            CheminFichCour = DirInfo.DirectoryName  ' Obtention du nom du chemin de SaveFileDialog1.FileName
-            CheminFichierEnreg = CheminFichCour
+            CheminFichierEnreg = DirInfo.DirectoryName  ' Obtention du nom du chemin de SaveFileDialog1.FileName
         Else
             Det_NomFich = False
         End If

@@ -25,8 +25,8 @@ Partial Public Class Form1
         Dim k As Integer
         Dim q As Integer
         Dim ind As Integer
-        Dim tony As String
-        Dim colG2 As Integer
+        Dim Tonique As String
+        Dim colG3 As Integer
 
         ' Entry 0 also carries Nb_Items, the index of the last entry, so the loop below reads
         ' entries 0 through NéME inclusive and the list must hold at least NéME + 1 items.
@@ -36,7 +36,7 @@ Partial Public Class Form1
         Dim DiffMes As Integer = TZAnnulation(NéME).m - TZAnnulation(0).m
 
         Dim LastColFin As Integer
-        Dim Ltony() As String
+        Dim MotsTonalité() As String
 
         '--
 
@@ -91,20 +91,20 @@ Partial Public Class Form1
 
                     ' Only the first word of Tonalité is the key into the colour dictionaries,
                     ' e.g. "C Maj" gives "C".
-                    Ltony = Split(Trim(TZAnnulation(i).Tonalité), " ")
-                    tony = Ltony(0)
+                    MotsTonalité = Split(Trim(TZAnnulation(i).Tonalité), " ")
+                    Tonique = MotsTonalité(0)
 
-                    colG2 = Det_IndexGrid3_De_ColGrid2(ind)
+                    colG3 = Det_IndexGrid3_De_ColGrid2(ind)
 
                     ' Example: base index 5, beat q = 2 with 4 divisions, division k = 3 gives 5 +
                     ' 4 + 2 = 11. When the result is 1 the colours are left unchanged.
-                    colG2 = colG2 + (q - 1) * Det_NbDivTemps2(q) + (k - 1)
+                    colG3 = colG3 + (q - 1) * Det_NbDivTemps2(q) + (k - 1)
 
-                    If colG2 <> 1 Then
+                    If colG3 <> 1 Then
                         ' Column 1 always gets red on white instead of the key colours.
                         If ind <> 1 Then
-                            Grid2.Cell(1, ind).BackColor = DicoCouleur(tony)
-                            Grid2.Cell(1, ind).ForeColor = DicoCouleurLettre(tony)
+                            Grid2.Cell(1, ind).BackColor = DicoCouleur(Tonique)
+                            Grid2.Cell(1, ind).ForeColor = DicoCouleurLettre(Tonique)
                         Else
                             Grid2.Cell(1, ind).BackColor = Color.Red
                             Grid2.Cell(1, ind).ForeColor = Color.White
@@ -141,10 +141,8 @@ Partial Public Class Form1
         Select Case OngletCours_Edition
 
             Case 0 '     acces menu temporaire commun HyperARP, Assist, Courbe et Piano
-                Dim cas As Integer
-                cas = OngletCours_HyperARP
 
-                Select Case cas
+                Select Case OngletCours_HyperARP
                     ' Any other sub-tab value ignores undo.
                     Case 0, 1, 2, 3, 127 'menus Harmonie, Assist, Courbe, Piano et menu vide
                         MAj_Annuler()
@@ -753,7 +751,6 @@ Partial Public Class Form1
         Dim CadGamme As String
         Dim indice As Integer
         Dim Lab As Label
-        Dim Det_IndexDegréMin_Out As Integer
 
         Lab = sender
         ' The label Tag holds the slot index, 0 to 4. A non-numeric Tag gives 0 through Val.
@@ -763,9 +760,7 @@ Partial Public Class Form1
 
 
         ' Major degree index. The minor and Hispanic branches below overwrite it.
-        Det_IndexDegréMin_Out = Calc_CadDegrés(Trim(CadDegré))
-
-        CAD_LabelCours = Det_IndexDegréMin_Out
+        CAD_LabelCours = Calc_CadDegrés(Trim(CadDegré))
 
         ' A left click marks the slot. A right click marks it and opens the context menu only for
         ' a slot that is not empty and not "___".
@@ -807,16 +802,16 @@ Partial Public Class Form1
 
             Dim Nom As String
             Dim CadGammeMin As String
-            Dim DicoModes() As String
+            Dim MotsNom() As String
 
             Nom = Trim((ComboBox2.Text))
             ' Only the first word of ComboBox2 is used, taken from the English name when Langue is
             ' "fr"; a first word "A" gives "A MinH".
             If Langue = "fr" Then Nom = TradAcc_LatAngl(Trim(ComboBox2.Text))
 
-            DicoModes = Split(Trim(Nom), " ")
+            MotsNom = Split(Trim(Nom), " ")
 
-            CadGammeMin = DicoModes(0)
+            CadGammeMin = MotsNom(0)
 
             Entrée_Tonalité = Trim(CadGamme & " Maj")
             Entrée_Gamme = Trim(CadGammeMin & " MinH")
@@ -835,12 +830,12 @@ Partial Public Class Form1
             ' earlier.
             Select Case ModeM
                 Case "Hispanique", "Hispanic"
-                    Dim DicoModes() As String
+                    Dim MotsGamme() As String
 
                     Entrée_Tonalité = Trim(CadGamme & " Maj")
                     Entrée_Gamme = Hispanique_Gamme(indice)
 
-                    DicoModes = Split(Trim(Entrée_Gamme), " ")
+                    MotsGamme = Split(Trim(Entrée_Gamme), " ")
 
 
                     CAD_LabelCours = Calc_CadDegrés(Trim(TabCadDegrés(indice).Text))
@@ -858,8 +853,8 @@ Partial Public Class Form1
         If e.Button = MouseButtons.Left And My.Computer.Keyboard.CtrlKeyDown = True Then
 
             CadGamme = Trim(ComboBox1.Text)
-            Dim DicoMode() As String = Split(CadGamme)
-            Clef = Trim(Det_Clef(DicoMode(0)))
+            Dim MotsTona() As String = Split(CadGamme)
+            Clef = Trim(Det_Clef(MotsTona(0)))
 
             If Me.ComboMidiOut.Items.Count > 0 Then
                 JouerAccord(Trim(Me.TabCad(indice).Text))
@@ -923,7 +918,7 @@ Partial Public Class Form1
         Dim DegréCad As String
 
         Dim NomMode As String
-        Dim DicoModes() As String
+        Dim MotsNom() As String
 
         Hispanique_Gamme = ""
 
@@ -942,9 +937,9 @@ Partial Public Class Form1
                 NomMode = Trim((ComboBox2.Text))
                 If Langue = "fr" Then NomMode = TradAcc_LatAngl(Trim(ComboBox2.Text))
 
-                DicoModes = Split(Trim(NomMode), " ")
+                MotsNom = Split(Trim(NomMode), " ")
 
-                Hispanique_Gamme = Trim(DicoModes(0) & " MinH")
+                Hispanique_Gamme = Trim(MotsNom(0) & " MinH")
 
             Case Else
 

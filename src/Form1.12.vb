@@ -13,20 +13,15 @@ Partial Public Class Form1
     Public Sub EcritureAccordDsGrid2_2(ByVal Tonalité As String, ByVal Accord As String, ByVal Gamme As String, ByVal Mode As String, ByVal m As Integer, ByVal t As Integer, ByVal ct As Integer)
         DerGridCliquée = GridCours.Grid2
 
-        Dim AccordTemp As String
-        Dim NotesxTempo() As String
-        Dim TonsxTempo() As String
+        Dim MotsTonalité() As String
         Dim Ton As String
-        Dim AccxTempo() As String
-        Dim Acc As String
-        Dim TonaliteDob As String
+        Dim SigneClef As String
 
-        Dim tess As Integer
-        TonaliteDob = TonalitéDsClef(Tonalité)
+        SigneClef = TonalitéDsClef(Tonalité)
 
         ' In a flat key every name is turned into flats before storing, so the stored names follow
         ' the key signature.
-        If TonaliteDob = "b" Then
+        If SigneClef = "b" Then
             Tonalité = TradAcc_DieseEnBem(Tonalité)
             Accord = TradAcc_DieseEnBem(Accord)
             Gamme = TradAcc_DieseEnBem(Gamme)
@@ -56,8 +51,8 @@ Partial Public Class Form1
         End If
         Grid2.Refresh()
         Me.Grid2.AutoRedraw = True
-        NotesxTempo = Split(Trim(Tonalité), " ")
-        Ton = NotesxTempo(0)
+        MotsTonalité = Split(Trim(Tonalité), " ")
+        Ton = MotsTonalité(0)
 
         ' Column 1 is left uncolored; other columns take the colors of the key's first word.
         If m <> 1 Then
@@ -309,7 +304,6 @@ Partial Public Class Form1
     ''' through TradD.
     ''' </summary>
     Public Sub Calcul_AutoVoicingZ()
-        Dim DebutZ
         Dim m As Integer
         Dim acc As String
         Dim NotesaccordsTab() As String
@@ -379,22 +373,22 @@ Partial Public Class Form1
         Dim s As Integer
         Dim NotesaccordsTab() As String = acc.Split()
         Dim Note As String
-        Dim Val1 As Integer
-        Dim Val2 As Integer
+        Dim PosDoublée As Integer
+        Dim PosBasse As Integer
 
         ' Notes are looked up in upper case, so ValNoteCubase must hold upper-case names.
         Note = Trim(NotesaccordsTab(ComboBox11.SelectedIndex))
-        Val1 = ValNoteCubase.IndexOf(UCase(Note))
+        PosDoublée = ValNoteCubase.IndexOf(UCase(Note))
 
         Note = Trim(NotesaccordsTab(ComboBox12.SelectedIndex))
-        Val2 = ValNoteCubase.IndexOf(UCase(Note))
+        PosBasse = ValNoteCubase.IndexOf(UCase(Note))
 
-        ' A fourth note is added only to a three-note chord: with Val1 = 60 it is the note at 72,
+        ' A fourth note is added only to a three-note chord: with PosDoublée = 60 it is the note at 72,
         ' and it is skipped when above 127.
         If Fournotes.Checked And NotesaccordsTab.Count = 3 Then
-            Val1 = Val1 + 12
-            If Val1 <= 127 Then
-                Note = ValNoteCubase(Val1)
+            PosDoublée = PosDoublée + 12
+            If PosDoublée <= 127 Then
+                Note = ValNoteCubase(PosDoublée)
                 ReDim Preserve NotesaccordsTab(3)
                 NotesaccordsTab(3) = LCase(Note)
                 AccTransf = Join(NotesaccordsTab, " ")
@@ -405,26 +399,26 @@ Partial Public Class Form1
         ' Lowering runs after the fourth note is added, so with both options on, the doubled note
         ' is part of the sort too.
         If Bassemoins1.Checked Then
-            Val2 = Val2 - 12
-            If Val2 >= 0 Then
-                Note = ValNoteCubase(Val2)
+            PosBasse = PosBasse - 12
+            If PosBasse >= 0 Then
+                Note = ValNoteCubase(PosBasse)
                 For s = 0 To NotesaccordsTab.Count - 1
                     NotesaccordsTab(s) = UCase(NotesaccordsTab(s))
                 Next
                 NotesaccordsTab(ComboBox12.SelectedIndex) = Trim(Note)
                 ' After the bass drops, the notes are re-sorted by position so the list stays
                 ' lowest first: 60 64 67 with ComboBox12 on index 2 becomes 55 60 64.
-                Dim DeclarationTableauReel(NotesaccordsTab.Count - 1) As Integer
+                Dim TabPositions(NotesaccordsTab.Count - 1) As Integer
                 Dim i As Integer
 
                 ' Every note must be found here in upper case, which is why all of them were
                 ' upper-cased above.
                 For i = 0 To NotesaccordsTab.Count - 1
-                    DeclarationTableauReel(i) = ValNoteCubase.IndexOf(NotesaccordsTab(i)) ' Initialise l’élément du tableau.
+                    TabPositions(i) = ValNoteCubase.IndexOf(NotesaccordsTab(i)) ' Initialise l’élément du tableau.
                 Next
-                Array.Sort(DeclarationTableauReel)
+                Array.Sort(TabPositions)
                 For i = 0 To NotesaccordsTab.Count - 1
-                    NotesaccordsTab(i) = LCase(ValNoteCubase(DeclarationTableauReel(i)))
+                    NotesaccordsTab(i) = LCase(ValNoteCubase(TabPositions(i)))
 
                 Next
 
@@ -447,12 +441,12 @@ Partial Public Class Form1
     Public Function Maj_NotesCommunes2(ByVal Renv As String, ByVal Root As String) As String
         Dim i As Integer
         Dim k As Integer
-        Dim LenR As Integer
-        Dim polenR As Integer
+        Dim LongNote As Integer
+        Dim LongOctave As Integer
         Dim index As Integer
         Dim Notesciblestab() As String
         Dim Note As String
-        Dim Suite As Integer
+        Dim Octave As Integer
         Dim AccordNotes As String = ""
         Dim Racine As String = Trim(Root)
         Dim NbrNotes As Integer
@@ -461,15 +455,15 @@ Partial Public Class Form1
         ' A "-" in the second-last position means a negative octave, so the last two characters
         ' are the octave rather than one.
         If Mid(Racine, Len(Racine) - 1, 1) <> "-" Then
-            LenR = Len(Racine) - 1
-            polenR = 1
+            LongNote = Len(Racine) - 1
+            LongOctave = 1
         Else
-            LenR = Len(Racine) - 2
-            polenR = 2
+            LongNote = Len(Racine) - 2
+            LongOctave = 2
         End If
-        Note = Mid(Racine, 1, LenR)
+        Note = Mid(Racine, 1, LongNote)
 
-        Suite = Microsoft.VisualBasic.Right(Racine, polenR)
+        Octave = Microsoft.VisualBasic.Right(Racine, LongOctave)
 
         Notesciblestab = Split(Renv, "-")
 
@@ -500,11 +494,11 @@ Partial Public Class Form1
         ' by one, so root slot 10 in octave 3 gives octave 3 to slots 10 and 11 and octave 4 from
         ' slot 12 on.
         For k = start To UBound(Tessiture)
-            If Tessiture(k).NoteAccord <> "" Then AccordNotes = Trim(AccordNotes + " " + Tessiture(k).NoteAccord + Trim(Str(Suite)))
+            If Tessiture(k).NoteAccord <> "" Then AccordNotes = Trim(AccordNotes + " " + Tessiture(k).NoteAccord + Trim(Str(Octave)))
 
             index = index + 1
             If index > 11 Then
-                Suite = Suite + 1
+                Octave = Octave + 1
                 index = 0
             End If
             Notesciblestab = Split(AccordNotes, " ")
@@ -587,7 +581,7 @@ Partial Public Class Form1
     ''' </summary>
     Public Function Maj_Large_BasseMoins1(ByVal b As String, typPiste As String, Zone As Integer) As String
         Dim NotesaccordsTab() As String
-        Dim Val1 As Integer
+        Dim PosNote As Integer
         Dim i As Integer
         Dim AUneValeur As Boolean = False
 
@@ -600,9 +594,9 @@ Partial Public Class Form1
 
                     If i <= UBound(NotesaccordsTab) And i <> -1 Then
 
-                        Val1 = ListNotesd.IndexOf(NotesaccordsTab(i))
-                        If Val1 - 12 >= 0 Then
-                            NotesaccordsTab(i) = ListNotesd(Val1 - 12)
+                        PosNote = ListNotesd.IndexOf(NotesaccordsTab(i))
+                        If PosNote - 12 >= 0 Then
+                            NotesaccordsTab(i) = ListNotesd(PosNote - 12)
                             AUneValeur = True
                         End If
                     End If
@@ -627,18 +621,18 @@ Partial Public Class Form1
         ' à partir d'un accord en bemol ou dièse, détermine si sa tonique est en dièse ou bémol, hors du module jazzÔ
         Dim Liste() As String
         Dim i As Integer
-        Dim Str
+        Dim Signe
 
         Liste = Split(accord)
-        Str = "#"
+        Signe = "#"
         For i = 0 To UBound(Liste)
             If Mid(Liste(i), 2, 1) = "b" Then
-                Str = "b"
+                Signe = "b"
                 Exit For
             End If
         Next
 
-        Return Str
+        Return Signe
     End Function
     ''' <summary>
     ''' Only the last character of the setting is read and turned from 1-based to 0-based: "2" gives
@@ -820,9 +814,9 @@ Partial Public Class Form1
     ''' Same search on row 2 starting at column 60; with no chord found it returns 60.
     ''' </summary>
     Public Function Det_DerEventH2() As Integer
-        Dim Der_EventAccord = 60
+        Dim Der_EventAccord = NbMesuresGrid2
         Dim s As Integer
-        For s = 60 To 1 Step -1
+        For s = NbMesuresGrid2 To 1 Step -1
             If Trim(Grid2.Cell(2, s).Text) <> "" Then
                 Der_EventAccord = s
                 Exit For

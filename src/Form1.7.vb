@@ -17,50 +17,50 @@ Partial Public Class Form1
 
         Dim i, x, y As Integer
         Dim TabProg(), TabModeMaj(), TabModeMin(), NoteDeg() As String
-        Dim TabTest(), TabAccVn(), TabOct() As String
-        Dim txt, nomNote, oct, E1, E2 As String
+        Dim TabMode(), TabAccVn(), TabExtension() As String
+        Dim txt, Extension, ExtensionBrute, E1, E2 As String
 
         x = -1
         y = TableEventH(m, t, ct).Degré
         ' The Mode field must hold at least two space-separated words, the key then the mode name.
         ' Both are passed to Mode as they are, and y indexes every list it returns, so y must be a
         ' valid index in each of them.
-        TabTest = Split(TableEventH(m, t, ct).Mode, " ")
+        TabMode = Split(TableEventH(m, t, ct).Mode, " ")
 
         'Maj accords
-        Dim temp As String = Mode(TabTest(0), TabTest(1), 3)
+        Dim ListeAccords As String = Mode(TabMode(0), TabMode(1), 3)
         ' The third argument picks the chord list: 3 major, 4 harmonic minor, 5 melodic minor, 6
         ' added-degree chords. Each list holds one entry per degree, separated by "-".
-        TabModeMaj = Split(temp, "-")
+        TabModeMaj = Split(ListeAccords, "-")
         x = x + 1
         ReDim Preserve TabProg(x)
         TabProg(x) = TabModeMaj(y)
 
         'Min h accords
-        temp = Mode(TabTest(0), TabTest(1), 4)
+        ListeAccords = Mode(TabMode(0), TabMode(1), 4)
         ' TabModeMaj is reused here for the harmonic-minor list. Its major entry was already
         ' copied into TabProg.
-        TabModeMaj = Split(temp, "-")
+        TabModeMaj = Split(ListeAccords, "-")
         x = x + 1
         ReDim Preserve TabProg(x)
         TabProg(x) = TabModeMaj(y)
 
         'Min m accord
-        temp = Mode(TabTest(0), TabTest(1), 5)
-        TabModeMin = Split(temp, "-")
+        ListeAccords = Mode(TabMode(0), TabMode(1), 5)
+        TabModeMin = Split(ListeAccords, "-")
         ' "___" marks a degree with no chord in this list. Such a degree adds no menu item, so
         ' later entries move up a slot and menu positions depend on which lists had a chord.
         If Trim(TabModeMin(y)) <> "___" Then
             'Recup clef Maj accord
             TabAccVn = Split(Trim(TabModeMin(y)), "(")
             NoteDeg = Split(Trim(TabAccVn(0)), " ")
-            TabOct = Split(Trim(TabAccVn(1)), ")")
+            TabExtension = Split(Trim(TabAccVn(1)), ")")
             ' The entry must have the form "note quality(extension)". E2 is only the first
-            ' character of the quality. Example: "A m7(9)" gives E1 "A", E2 "m" and nomNote "9",
+            ' character of the quality. Example: "A m7(9)" gives E1 "A", E2 "m" and Extension "9",
             ' so txt is "A m9". With any other first character, "G 7(13)" becomes "G 13". An entry
             ' without "(" or without a second word makes the indexing here throw.
-            E1 = Trim(NoteDeg(0)) : E2 = Strings.Left(Trim(NoteDeg(1)), 1) : nomNote = Trim(TabOct(0))
-            If E2 = "m" Then txt = E1 & " " & E2 & nomNote Else txt = E1 & " " & nomNote
+            E1 = Trim(NoteDeg(0)) : E2 = Strings.Left(Trim(NoteDeg(1)), 1) : Extension = Trim(TabExtension(0))
+            If E2 = "m" Then txt = E1 & " " & E2 & Extension Else txt = E1 & " " & Extension
             x = x + 1
             ReDim Preserve TabProg(x)
             TabProg(x) = txt
@@ -71,8 +71,8 @@ Partial Public Class Form1
         End If
 
         'Maj ajdeg accord
-        temp = Mode(TabTest(0), TabTest(1), 6)
-        TabModeMin = Split(temp, "-")
+        ListeAccords = Mode(TabMode(0), TabMode(1), 6)
+        TabModeMin = Split(ListeAccords, "-")
         If Trim(TabModeMin(y)) <> "___" Then
             NoteDeg = Split(Trim(TabModeMin(y)), " ")
             ' Only these exact quality strings add items. Any other quality on this degree adds
@@ -96,9 +96,9 @@ Partial Public Class Form1
                     TabProg(x) = Trim(TabModeMin(y))
                 Case "7M(#11)", "M7(11#)", "7(11)"
                     TabAccVn = Split(Trim(TabModeMin(y)), "(")
-                    ' oct keeps the closing parenthesis, which is why the cases below include ")".
-                    oct = TabAccVn(1)
-                    Select Case oct
+                    ' ExtensionBrute keeps the closing parenthesis, which is why the cases below include ")".
+                    ExtensionBrute = TabAccVn(1)
+                    Select Case ExtensionBrute
                         Case "11#)", "#11)"
                             x = x + 1
                             ReDim Preserve TabProg(x)
@@ -172,10 +172,10 @@ Partial Public Class Form1
     Public Sub Maj_TousAccordsMnContext1(ByVal ind As Integer) 'Degrés non cadentiels
 
         Dim ligne, indDeg, i As Integer
-        Dim clef, mode, txt As String
+        Dim clef, mode As String
         Dim TabAccordsVoisins() As String 'Maj/m
         Dim param, prog, prog1() As String
-        Dim TabProg(), TabProg2() As String
+        Dim MotsAccord() As String
 
         ' ind is converted twice: indDeg is the degree inside the scale, and ligne selects the
         ' scale row (0 major, 1 harmonic minor, otherwise melodic minor).
@@ -227,14 +227,14 @@ Partial Public Class Form1
         For i = 0 To UBound(prog1)
             ' Each entry is "note quality". Only the first two words survive this loop, and
             ' anything after a second space is dropped.
-            TabProg2 = Split(prog1(i), " ")
-            clef = TradNoteLat(LCase(TabProg2(0)))
+            MotsAccord = Split(prog1(i), " ")
+            clef = TradNoteLat(LCase(MotsAccord(0)))
             ' TradNoteLat runs in every language, but outside French its result is discarded and
             ' the English note is kept.
-            If Langue <> "fr" Then clef = Trim(TabProg2(0))
+            If Langue <> "fr" Then clef = Trim(MotsAccord(0))
             prog1(i) = Trim(clef)
-            If UBound(TabProg2) > 0 Then
-                prog1(i) = prog1(i) & " " & TabProg2(1)
+            If UBound(MotsAccord) > 0 Then
+                prog1(i) = prog1(i) & " " & MotsAccord(1)
             End If
         Next
 
@@ -282,10 +282,10 @@ Partial Public Class Form1
     Public Sub VOIS_Maj_TousAccordsMnContext1(ByVal ind As Integer)
 
         Dim ligne, indDeg, i As Integer
-        Dim clef, mode, txt As String
+        Dim clef, mode As String
         Dim TabAccordsVoisins() As String
         Dim param, prog, prog1() As String
-        Dim TabProg(), TabProg2() As String
+        Dim MotsAccord() As String
 
         indDeg = Det_IndexDegré2(ind)
         ligne = Det_LigneTableGlobale(ind)
@@ -322,12 +322,12 @@ Partial Public Class Form1
         prog1 = Split(prog, "-")
 
         For i = 0 To UBound(prog1)
-            TabProg2 = Split(prog1(i), " ")
-            clef = TradNoteLat(LCase(TabProg2(0)))
-            If Langue <> "fr" Then clef = Trim(TabProg2(0))
+            MotsAccord = Split(prog1(i), " ")
+            clef = TradNoteLat(LCase(MotsAccord(0)))
+            If Langue <> "fr" Then clef = Trim(MotsAccord(0))
             prog1(i) = Trim(clef)
-            If UBound(TabProg2) > 0 Then
-                prog1(i) = prog1(i) & " " & TabProg2(1)
+            If UBound(MotsAccord) > 0 Then
+                prog1(i) = prog1(i) & " " & MotsAccord(1)
             End If
         Next
 
@@ -373,12 +373,12 @@ Partial Public Class Form1
     'MENU TOUS LES ACCORDS CONTEXTUEL 3 : CADENCE
     Public Sub Maj_TousAccordsMnContextCAD(ByVal ind As Integer) 'ind deg
 
-        Dim clef, typeMod, deg, typeMod2, txt As String
-        Dim i, indDeg, ibis, j As Integer
-        Dim temp2() As String
+        Dim clef, typeMod, deg As String
+        Dim i, indDeg As Integer
+        Dim MotsAccord() As String
         Dim TabAccordsVoisins() As String
         Dim prog As String
-        Dim param, TabProg2() As String
+        Dim param As String
 
         Dim TabProg1() As String
         typeMod = ""
@@ -446,11 +446,11 @@ Partial Public Class Form1
         ' note and the first quality word are kept.
         If Langue = "fr" Then
             For i = 0 To UBound(TabProg1)
-                temp2 = Split(TabProg1(i), " ")
-                clef = TradNoteLat(LCase(temp2(0)))
+                MotsAccord = Split(TabProg1(i), " ")
+                clef = TradNoteLat(LCase(MotsAccord(0)))
                 TabProg1(i) = Trim(clef)
-                If UBound(temp2) > 0 Then
-                    TabProg1(i) = TabProg1(i) & " " & temp2(1) 'sus4 , Maj , / M7
+                If UBound(MotsAccord) > 0 Then
+                    TabProg1(i) = TabProg1(i) & " " & MotsAccord(1) 'sus4 , Maj , / M7
                 End If
             Next
         End If

@@ -13,15 +13,15 @@ Partial Public Class Form1
     ' Fonction appelée par Maj_menuTON
     '********************************************************************************** 
     Public Function Maj_MenuTousAccords2(degré As Integer, Mode_ As String) As String
-        Dim Candidats As String
+        Dim AccordSus4 As String
         ' n starts at -1 so the first increment gives index 0. Each entry grows TotSubst by one
         ' with ReDim Preserve.
         Dim n As Integer = -1
         Dim Mode_tous() As String
         Dim TotSubst() As String
-        Dim TableMaj3() As String
-        Dim Chaine5 As String()
-        Dim Tone As String
+        Dim AccordsGamme() As String
+        Dim PartiesAccord As String()
+        Dim Tonique As String
         Dim Tableaccord() As String 'Divise l'accord en 2  'C6(9)
 
 
@@ -35,21 +35,21 @@ Partial Public Class Form1
         Mode = Harmonie.Mode(Mode_tous(0), Mode_tous(1), 3)
         ' The third argument of Harmonie.Mode sets the chord table (3, 4, 5, 6). Its text is split
         ' on "-" and indexed by degré, so degré must stay below the number of chords returned.
-        TableMaj3 = Split(Mode, "-")
+        AccordsGamme = Split(Mode, "-")
         'Ajout d'un accord dans TotSubst.
-        n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = TableMaj3(degré)
+        n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = AccordsGamme(degré)
 
         '**********   Accord Une octave plus basse en 4
         Mode = Harmonie.Mode(Mode_tous(0), Mode_tous(1), 4)
-        TableMaj3 = Split(Mode, "-")
-        n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = TableMaj3(degré)
+        AccordsGamme = Split(Mode, "-")
+        n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = AccordsGamme(degré)
 
         ''***************** a3
         Mode = Harmonie.Mode(Mode_tous(0), Mode_tous(1), 5)
         ''Split la mode et chaque mode sépare les notes par un espace.
-        TableMaj3 = Split(Mode, "-") 'Crée une table pour chaque accord
+        AccordsGamme = Split(Mode, "-") 'Crée une table pour chaque accord
         ' A "___" entry marks a degree with no chord in this table. Nothing is added for it.
-        If Trim(TableMaj3(degré)) <> "___" Then
+        If Trim(AccordsGamme(degré)) <> "___" Then
             Dim tableTone() As String
             Dim tableQuantity() As String
             Dim ligne As String
@@ -60,7 +60,7 @@ Partial Public Class Form1
             ' Quantité is "m" and substitute is "9", giving "C m9". For "C 7(9)" the quality
             ' starts with "7", so only "C 9" is built. A chord without "(" fails at
             ' Tableaccord(1).
-            Tableaccord = Split(Trim(TableMaj3(degré)), "(")
+            Tableaccord = Split(Trim(AccordsGamme(degré)), "(")
             tableTone = Split(Trim(Tableaccord(0)), " ")
             tableQuantity = Split(Trim(Tableaccord(1)), ")")
             Ton = Trim(tableTone(0))
@@ -77,48 +77,48 @@ Partial Public Class Form1
             ' The shortened chord is added before the full chord, so callers see the two in that
             ' order.
             n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = ligne
-            n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(TableMaj3(degré))
+            n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(AccordsGamme(degré))
         End If
 
         ''**************************************************************
         Mode = Harmonie.Mode(Mode_tous(0), Mode_tous(1), 6)
-        TableMaj3 = Split(Mode, "-")
+        AccordsGamme = Split(Mode, "-")
 
-        If Trim(TableMaj3(degré)) <> "___" Then  ' F#7/11
+        If Trim(AccordsGamme(degré)) <> "___" Then  ' F#7/11
             Dim tableinter() As String
             ' The quality is the second space-separated word. A chord with no space fails at
             ' tableinter(1).
-            tableinter = Split(Trim(TableMaj3(degré)), " ")
+            tableinter = Split(Trim(AccordsGamme(degré)), " ")
 
             ' Only these exact quality strings add anything from table 6. Any other quality adds
             ' nothing.
             Select Case tableinter(1)
                 Case "m11"
-                    n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(TableMaj3(degré))
+                    n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(AccordsGamme(degré))
 
                     ' Degrees are 0-based, so 1, 2 and 5 are II, III and VI. In MinM, 1 is II.
                     If ((Mode_tous(1) = "Maj") And ((degré = 1) Or (degré = 2) Or (degré = 5))) _
                             Or ((Mode_tous(1) = "MinM") And degré = 1) Then
                         'Si Maj et II, III, VI  ou Min Melodic et II alors cree F#m7/11 (B-F#m7/11)
-                        Dim Chaine12() As String
+                        Dim MotsAccord() As String
                         n = n + 1 : ReDim Preserve TotSubst(n)
-                        Tableaccord = Split(Trim(TableMaj3(degré)), "(")
-                        Chaine12 = Split(Trim(Tableaccord(0)), " ")
+                        Tableaccord = Split(Trim(AccordsGamme(degré)), "(")
+                        MotsAccord = Split(Trim(Tableaccord(0)), " ")
                         ' The root is the text before "(" and its first space. The m11 chord gains
                         ' an "m7(11)" sibling on that root.
-                        TotSubst(n) = Chaine12(0) + " " + "m7(11)"
+                        TotSubst(n) = MotsAccord(0) + " " + "m7(11)"
                     End If
                 Case "11"
-                    Chaine5 = Split(TableMaj3(degré), " ")
-                    Tone = Chaine5(0)
-                    Candidats = Tone + " " + "sus4"
-                    n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(Candidats)
-                    n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(TableMaj3(degré))
+                    PartiesAccord = Split(AccordsGamme(degré), " ")
+                    Tonique = PartiesAccord(0)
+                    AccordSus4 = Tonique + " " + "sus4"
+                    n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(AccordSus4)
+                    n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(AccordsGamme(degré))
                 Case "7M(11.0#)", "M7(11#)", "7(11)"
-                    Chaine5 = Split(Trim(TableMaj3(degré)), "(")
-                    ' Chaine5(1) keeps the closing parenthesis. For example, "F M7(11#)" gives
+                    PartiesAccord = Split(Trim(AccordsGamme(degré)), "(")
+                    ' PartiesAccord(1) keeps the closing parenthesis. For example, "F M7(11#)" gives
                     ' "11#)".
-                    Select Case Chaine5(1)
+                    Select Case PartiesAccord(1)
                         Case "11#)", "11.0#)"
                             n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(tableinter(0)) + " " + "11#"
                             n = n + 1 : ReDim Preserve TotSubst(n) : TotSubst(n) = Trim(tableinter(0)) + " " + "M7(11#)"

@@ -159,7 +159,7 @@ Partial Public Class Form1
 
         Dim ListeDico As New List(Of NoteOctaves)
         Dim Notes(11) As String
-        Dim Temp0, TempOctave As Integer
+        Dim idx_Note, NumMidi As Integer
         Dim idx_Octave As Integer
         Dim nao, naoo As New NoteOctaves
         Dim nbo, nboo As New NoteOctaves
@@ -200,29 +200,29 @@ Partial Public Class Form1
         ' Each pitch class gets eleven MIDI numbers, one per octave index 0 to 10: value = class +
         ' 12 × octave. So "a" (9) at octave 4 gives 57, and the values run from 0 up to 131.
         ' Toctave needs at least 11 slots.
-        For Temp0 = 0 To 11
-            TempOctave = 0 + Temp0
+        For idx_Note = 0 To 11
+            NumMidi = idx_Note
             For idx_Octave = 0 To 10
-                ListeDico(Temp0).Toctave(idx_Octave) = TempOctave
-                TempOctave = TempOctave + 12
+                ListeDico(idx_Note).Toctave(idx_Octave) = NumMidi
+                NumMidi = NumMidi + 12
             Next
             ' Dictionary.Add throws on a duplicate key, so this routine can run only once on a
             ' given DicoNotes, which must already exist.
-            DicoNotes.Add(Notes(Temp0), ListeDico(Temp0))
-            Select Case Notes(Temp0)
+            DicoNotes.Add(Notes(idx_Note), ListeDico(idx_Note))
+            Select Case Notes(idx_Note)
                 ' Flat names are extra keys pointing at the same NoteOctaves object as their
                 ' sharp, so "db" and "c#" resolve to identical numbers. Only these five flats are
                 ' added; "cb", "fb", "e#" and "b#" are not keys.
                 Case "c#"
-                    DicoNotes.Add("db", ListeDico(Temp0))
+                    DicoNotes.Add("db", ListeDico(idx_Note))
                 Case "d#"
-                    DicoNotes.Add("eb", ListeDico(Temp0))
+                    DicoNotes.Add("eb", ListeDico(idx_Note))
                 Case "f#"
-                    DicoNotes.Add("gb", ListeDico(Temp0))
+                    DicoNotes.Add("gb", ListeDico(idx_Note))
                 Case "g#"
-                    DicoNotes.Add("ab", ListeDico(Temp0))
+                    DicoNotes.Add("ab", ListeDico(idx_Note))
                 Case "a#"
-                    DicoNotes.Add("bb", ListeDico(Temp0))
+                    DicoNotes.Add("bb", ListeDico(idx_Note))
             End Select
         Next
 
@@ -293,19 +293,19 @@ Partial Public Class Form1
         Dim Res As String
         Dim Ligne As Integer
         Dim Col As Integer
-        Dim bFlag As Boolean
+        Dim Trouvé As Boolean
 
         Res = ""
-        bFlag = False
+        Trouvé = False
         For Ligne = 0 To UBound(TableEventH, 2)
             For Col = 0 To UBound(TableEventH, 3)
                 If Trim(TableEventH(m, Ligne, Col).Accord) <> "" Then
                     Res = Trim(Str(m)) & " " & Trim(Str(Ligne)) & " " & Trim(Str(Col))
-                    bFlag = True
+                    Trouvé = True
                     Exit For
                 End If
             Next
-            If bFlag Then Exit For
+            If Trouvé Then Exit For
         Next
         Return Res
     End Function
@@ -314,8 +314,6 @@ Partial Public Class Form1
         ''------------------------------------------------------------------
         ''----------- Renseigne notions d'entrée de la Mélodie
         ''------------------------------------------------------------------
-        Dim Tonalité As String
-        Dim Mode As String
         Dim Tab_Origine As Integer
         Dim Origine As Modes
 
@@ -347,11 +345,9 @@ Partial Public Class Form1
         Long_Tonal = Tonali.Length
         ' Drops the last two characters of the trimmed key text; a 5-character text keeps its
         ' first 3. Text shorter than 2 characters makes Strings.Left throw ArgumentException.
-        Tonalité = Strings.Left(Trim(ComboBox1.Text), Long_Tonal - 2)
+        Entrée_Tonalité = Strings.Left(Trim(ComboBox1.Text), Long_Tonal - 2)
 
-        Mode = Entrée_Gamme
-        Entrée_Tonalité = Tonalité
-        Entrée_Mode = Mode
+        Entrée_Mode = Entrée_Gamme
 
     End Sub
 
@@ -439,20 +435,20 @@ Partial Public Class Form1
         Dim Res As Boolean
         Dim Ligne As Integer
         Dim Col As Integer
-        Dim bFlag As Boolean
+        Dim Trouvé As Boolean
 
-        bFlag = False
+        Trouvé = False
         Res = False
         ' Stops at the first non-blank marker; an all-blank measure returns False.
         For Ligne = 0 To UBound(TableEventH, 2)
             For Col = 0 To UBound(TableEventH, 3)
                 If Trim(TableEventH(m, Ligne, Col).Marqueur) <> "" Then
                     Res = True
-                    bFlag = True
+                    Trouvé = True
                     Exit For
                 End If
             Next
-            If bFlag Then Exit For
+            If Trouvé Then Exit For
         Next
         Return Res
     End Function
