@@ -247,16 +247,16 @@ Partial Public Class Form1
         ' offset brings i back to a column from 0 to 6. For example, cell 9 on row 1 reads
         ' TabTonsDegrés(2).
         Dim Position As Integer = Det_LigneTableGlobale(i)
-        Dim Ligne As Integer
+        Dim ColDegré As Integer
         Select Case Position
             Case 0
-                Ligne = i
+                ColDegré = i
             Case 1
-                Ligne = i - 7
+                ColDegré = i - 7
             Case 2
-                Ligne = i - 14
+                ColDegré = i - 14
         End Select
-        Dim dg As String = TabTonsDegrés(Ligne).Text
+        Dim dg As String = TabTonsDegrés(ColDegré).Text
         Dim c As Integer = Det_IndexDegré(dg)
         TableCoursAcc(Position, c).Accord = Trim(Accord)
 

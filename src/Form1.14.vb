@@ -253,8 +253,7 @@ Partial Public Class Form1
         Else
             mots(0) = Trad_DiesBem_Maj(mots(0))
         End If
-        Dim phrase As String = Join(mots)
-        Return phrase
+        Return Join(mots)
     End Function
     ''' <summary>
     ''' Returns 0 for any degree outside 0..6.

@@ -202,23 +202,23 @@ Partial Public Class Form1
         Dim Gam As String
         Dim Grad As String
         Dim Index As Integer
-        Dim InsérerAcc As Integer
+        Dim NumDerAcc As Integer
         Dim Colonne As Integer
 
         Colonne = Grid2.MouseCol
-        InsérerAcc = Det_NumDerAccord()
+        NumDerAcc = Det_NumDerAccord()
 
-        If Colonne > 0 And Colonne <= 60 Then
+        If Colonne > 0 And Colonne <= NbMesuresGrid2 Then
             valeur = Valeur_Drag
             Valeur_Drag = "" ' un clic suivant sans dépôt ne réécrit pas cet accord
             Flag_EcrDragDrop = True
 
             ' Inserting needs the box ticked, room for one more chord (last chord below 60) and an
             ' occupied target cell. Otherwise the dragged chord overwrites the target column.
-            If Insert.Checked = True And InsérerAcc < 60 And Trim(Grid2.Cell(2, Colonne).Text) <> "" Then
+            If Insert.Checked = True And NumDerAcc < NbMesuresGrid2 And Trim(Grid2.Cell(2, Colonne).Text) <> "" Then
                 ' For an insert, the span runs from 1 to the last chord + 1, the furthest column
                 ' the shift writes. A plain overwrite passes only the target column.
-                SAUV_Annuler(1, InsérerAcc + 1)
+                SAUV_Annuler(1, NumDerAcc + 1)
                 AccInsérer(Colonne)
             Else
                 SAUV_Annuler(Colonne, Colonne)
@@ -267,7 +267,7 @@ Partial Public Class Form1
         End If
 
         ' Focus and the modulation labels are reset even when the column is outside 1 to 60.
-        Grid2.Cell(1, Colonne).SetFocus()
+        Grid2.Cell(LigneMarqueurGrid2, Colonne).SetFocus()
         Maj_ModulationRadioB2(Colonne)
 
         LabModulat(0).Text = "---"
@@ -399,31 +399,31 @@ Partial Public Class Form1
     ''' itself keeps its old content until the caller overwrites it.
     ''' </summary>
     Sub AccInsérer(ByVal colonne As Integer)
-        Dim temp As Object
+        Dim MotsTona As Object
         Dim Index As Integer
         Dim IndexNew As Integer
         Dim tonalité As String
-        Dim InsérerAcc As Integer
+        Dim NumDerAcc As Integer
 
-        InsérerAcc = Det_NumDerAccord()
+        NumDerAcc = Det_NumDerAccord()
 
         Dim Liste_Accgrid2 As New List(Of Accgrid2)
         Dim Liste_EventH As New List(Of EventH)
 
-        If Insert.Checked = True And InsérerAcc < 60 Then
+        If Insert.Checked = True And NumDerAcc < NbMesuresGrid2 Then
 
             ' Everything is copied into lists first, because each destination column is the next
             ' source column, and writing in place would overwrite a chord before it is read.
-            For Index = colonne To InsérerAcc
+            For Index = colonne To NumDerAcc
 
                 'sauvegarde de l’accord 
 
                 Dim Accgrid2 As New Accgrid2 With {
-                    .Marqueur = Trim(Grid2.Cell(1, Index).Text),
+                    .Marqueur = Trim(Grid2.Cell(LigneMarqueurGrid2, Index).Text),
                     .Accord = Trim(Grid2.Cell(2, Index).Text),
-                    .Répet = Trim(Grid2.Cell(3, Index).Text),
+                    .Répet = Trim(Grid2.Cell(LigneRépetGrid2, Index).Text),
                     .Magneto = IdentVariation(Index),
-                    .Gamme = Trim(Grid2.Cell(11, Index).Text),
+                    .Gamme = Trim(Grid2.Cell(LigneGammeGrid2, Index).Text),
                     .PosOld = Index}
                 Liste_Accgrid2.Add(Accgrid2)
 
@@ -453,30 +453,30 @@ Partial Public Class Form1
                 ' yet. So the grid loop must run before the TableEventH loop below. Ligne = -1
                 ' marks an empty event, and its destination cells are cleared to white on black.
                 If TableEventH(IndexNew - 1, 1, 1).Ligne <> -1 Then
-                    Grid2.Cell(1, IndexNew).Text = ITem.Marqueur
+                    Grid2.Cell(LigneMarqueurGrid2, IndexNew).Text = ITem.Marqueur
                     Grid2.Cell(2, IndexNew).Text = ITem.Accord
-                    Grid2.Cell(3, IndexNew).Text = ITem.Répet
-                    Grid2.Cell(11, IndexNew).Text = ITem.Gamme
+                    Grid2.Cell(LigneRépetGrid2, IndexNew).Text = ITem.Répet
+                    Grid2.Cell(LigneGammeGrid2, IndexNew).Text = ITem.Gamme
 
                     tonalité = TableEventH(IndexNew - 1, 1, 1).Tonalité
                     tonalité = Det_RelativeMajeure2(tonalité)
 
-                    temp = Split(tonalité, " ")
-                    Grid2.Cell(2, IndexNew).BackColor = DicoCouleur.Item(Trim(temp(0)))
-                    Grid2.Cell(2, IndexNew).ForeColor = DicoCouleurLettre.Item(temp(0))
-                    Grid2.Cell(11, IndexNew).BackColor = DicoCouleur.Item(Trim(temp(0)))
-                    Grid2.Cell(11, IndexNew).ForeColor = DicoCouleurLettre.Item(temp(0))
+                    MotsTona = Split(tonalité, " ")
+                    Grid2.Cell(2, IndexNew).BackColor = DicoCouleur.Item(Trim(MotsTona(0)))
+                    Grid2.Cell(2, IndexNew).ForeColor = DicoCouleurLettre.Item(MotsTona(0))
+                    Grid2.Cell(LigneGammeGrid2, IndexNew).BackColor = DicoCouleur.Item(Trim(MotsTona(0)))
+                    Grid2.Cell(LigneGammeGrid2, IndexNew).ForeColor = DicoCouleurLettre.Item(MotsTona(0))
 
                     ChoixVariationGrid2(IndexNew, IndexNew, ITem.Magneto + 4)
                 Else
-                    Grid2.Cell(1, IndexNew).Text = ""
+                    Grid2.Cell(LigneMarqueurGrid2, IndexNew).Text = ""
                     Grid2.Cell(2, IndexNew).Text = ""
-                    Grid2.Cell(3, IndexNew).Text = ""
-                    Grid2.Cell(11, IndexNew).Text = ""
+                    Grid2.Cell(LigneRépetGrid2, IndexNew).Text = ""
+                    Grid2.Cell(LigneGammeGrid2, IndexNew).Text = ""
                     Grid2.Cell(2, IndexNew).BackColor = Color.White
                     Grid2.Cell(2, IndexNew).ForeColor = Color.Black
-                    Grid2.Cell(11, IndexNew).BackColor = Color.White
-                    Grid2.Cell(11, IndexNew).ForeColor = Color.Black
+                    Grid2.Cell(LigneGammeGrid2, IndexNew).BackColor = Color.White
+                    Grid2.Cell(LigneGammeGrid2, IndexNew).ForeColor = Color.Black
                 End If
             Next
 

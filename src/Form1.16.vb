@@ -10,7 +10,7 @@ Partial Public Class Form1
     ''' moves one step in TRacine2, or none moves at all.
     ''' </summary>
     Private Sub Grid2_KeyDown(ByVal Sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid2.KeyDown
-        Dim b As Boolean = False
+        Dim Bloqué As Boolean = False
         Dim maxLigne As Integer = Grid2.Rows
         Dim TNotes As String
         Dim position As Object
@@ -38,40 +38,40 @@ Partial Public Class Form1
             position = CellDyn_Racines()
 
             If Trim(position) <> "" Then
-                Dim result As Object
-                Dim posit As Object
+                Dim Cellules As Object
+                Dim LigCol As Object
 
 
-                result = Split(position, " ")
+                Cellules = Split(position, " ")
 
                 ' This first pass only checks bounds. If one root is already at the top (plus) or
-                ' the bottom (minus), b stops the whole shift, so the chords keep their spacing.
-                For i As Integer = 0 To UBound(result)
-                    posit = Split(result(i), ",")
+                ' the bottom (minus), Bloqué stops the whole shift, so the chords keep their spacing.
+                For i As Integer = 0 To UBound(Cellules)
+                    LigCol = Split(Cellules(i), ",")
 
-                    nacc = Convert.ToInt16(posit(0))
-                    NumAcc = Convert.ToInt16(posit(1))
+                    nacc = Convert.ToInt16(LigCol(0))
+                    NumAcc = Convert.ToInt16(LigCol(1))
                     ' A cell whose text is not in TRacine2 gives -1. That blocks a minus shift,
                     ' and a plus shift then sets the cell to TRacine2(0).
                     Racine = TRacine2.IndexOf(Trim(Grid2.Cell(nacc, NumAcc).Text))
                     If Racine >= TRacine2.Count - 1 And e.KeyCode = Keys.Add Then
-                        b = True
+                        Bloqué = True
                         Exit For
                     Else
                         If Racine <= 0 And e.KeyCode = Keys.Subtract Then
-                            b = True
+                            Bloqué = True
                             Exit For
                         End If
                     End If
 
                 Next
 
-                If Not b Then
-                    For i As Integer = 0 To UBound(result)
-                        posit = Split(result(i), ",")
+                If Not Bloqué Then
+                    For i As Integer = 0 To UBound(Cellules)
+                        LigCol = Split(Cellules(i), ",")
 
-                        nacc = Convert.ToInt16(posit(0))
-                        NumAcc = Convert.ToInt16(posit(1))
+                        nacc = Convert.ToInt16(LigCol(0))
+                        NumAcc = Convert.ToInt16(LigCol(1))
                         TNotes = Trim(Grid2.Cell(nacc, NumAcc).Text)
                         ' The event table is indexed by grid column, with the other two indices
                         ' fixed at 1. For example, column 7 gives "7.1.1", which is TableEventH(7,
@@ -389,7 +389,7 @@ Partial Public Class Form1
         Dim termi As Integer
         Dim tst As String
 
-        termi = 60
+        termi = NbMesuresGrid2
         Grid2.Refresh()
 
 
@@ -415,7 +415,7 @@ Partial Public Class Form1
         sw.Start()
         Grid2.Refresh()
 
-        termi = 60
+        termi = NbMesuresGrid2
         Det_NumDerAccord2 = -1
         tst = Trim(Grid2.Cell(2, termi).Text)
 
@@ -442,7 +442,7 @@ Partial Public Class Form1
         Dim termi As Integer
         Dim tst As String
 
-        termi = 60
+        termi = NbMesuresGrid2
 
         Det_NumDerRépet = 1
         tst = Trim(Grid2.Cell(2, termi).Text)
@@ -452,7 +452,7 @@ Partial Public Class Form1
             tst = Trim(Grid2.Cell(2, termi).Text)
         End While
         If termi >= 1 Then
-            Det_NumDerRépet = Convert.ToInt16(Grid2.Cell(3, termi).Text)
+            Det_NumDerRépet = Convert.ToInt16(Grid2.Cell(LigneRépetGrid2, termi).Text)
 
         End If
 
@@ -474,10 +474,10 @@ Partial Public Class Form1
 
         ' When the last chord is left of DerColSel, columns from it to 59 are reset to 1. The last
         ' chord is then left out of the recount below.
-        If Not Trim(Grid2.Cell(3, mondernaccord).Text) = "" Then
+        If Not Trim(Grid2.Cell(LigneRépetGrid2, mondernaccord).Text) = "" Then
             If mondernaccord < DerColSel Then
                 For r = mondernaccord To 59
-                    Grid2.Cell(3, r).Text = "1"
+                    Grid2.Cell(LigneRépetGrid2, r).Text = "1"
 
                     Harmonie.TableEventH(r, 1, 1).Répet = "1"
                 Next
@@ -486,7 +486,7 @@ Partial Public Class Form1
             mondernaccord -= 1
         End If
         For r = 1 To mondernaccord
-            Grid2.Cell(3, r).Text = ""
+            Grid2.Cell(LigneRépetGrid2, r).Text = ""
 
             If Not Trim(Grid2.Cell(2, r).Text) = "" Then
 
@@ -497,7 +497,7 @@ Partial Public Class Form1
                     col += 1
                     nbrepet = nbrepet + 1
                 End While
-                Grid2.Cell(3, r).Text = Convert.ToString(nbrepet)
+                Grid2.Cell(LigneRépetGrid2, r).Text = Convert.ToString(nbrepet)
 
                 Harmonie.TableEventH(r, 1, 1).Répet = Convert.ToByte(nbrepet)
 
@@ -508,7 +508,7 @@ Partial Public Class Form1
 
         Next r
         If ColAncienDerAcc = Det_NumDerAccord() Then
-            Grid2.Cell(3, ColAncienDerAcc).Text = Trim(ReptAncienDerAcc)
+            Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text = Trim(ReptAncienDerAcc)
         End If
     End Sub
 
@@ -524,7 +524,7 @@ Partial Public Class Form1
         mondernaccord = Det_NumDerAccord()
 
         For r = 1 To mondernaccord
-            Grid2.Cell(3, r).Text = ""
+            Grid2.Cell(LigneRépetGrid2, r).Text = ""
             If Not Trim(Grid2.Cell(2, r).Text) = "" Then
 
                 col = r + 1
@@ -534,21 +534,21 @@ Partial Public Class Form1
                     col += 1
                     nbrepet += 1
                 End While
-                Grid2.Cell(3, r).Text = Convert.ToString(nbrepet)
+                Grid2.Cell(LigneRépetGrid2, r).Text = Convert.ToString(nbrepet)
                 Harmonie.TableEventH(r, 1, 1).Répet = Convert.ToByte(nbrepet)
 
                 Grid2.Refresh()
 
 
             Else
-                Grid2.Cell(3, r).Text = "1"
+                Grid2.Cell(LigneRépetGrid2, r).Text = "1"
                 Harmonie.TableEventH(r, 1, 1).Répet = 1
             End If
         Next r
         ' If the last chord is still at ColAncienDerAcc, its saved count replaces the 1 written
         ' above.
         If ColAncienDerAcc = Det_NumDerAccord() Then
-            Grid2.Cell(3, ColAncienDerAcc).Text = Trim(ReptAncienDerAcc)
+            Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text = Trim(ReptAncienDerAcc)
             Harmonie.TableEventH(ColAncienDerAcc, 1, 1).Répet = Trim(ReptAncienDerAcc)
         End If
 
@@ -579,7 +579,7 @@ Partial Public Class Form1
                 LigParDeb = Det_AccordSuiv(Convert.ToInt32(Début.Value))
                 NumCol += 1
             End If
-            For r As Integer = LigParDeb To 60
+            For r As Integer = LigParDeb To NbMesuresGrid2
 
                 tchaine = Trim(Grid2.Cell(2, r).Text)
 

@@ -87,7 +87,7 @@ Partial Public Class Form1
         Dim i As Integer = AccDépart + 1
         Det_AccordSuiv = -1
 
-        Do While Trim(Grid2.Cell(2, i).Text) = "" And i <= 60
+        Do While Trim(Grid2.Cell(2, i).Text) = "" And i <= NbMesuresGrid2
             i = i + 1
         Loop
         If i >= 1 Then
@@ -98,37 +98,35 @@ Partial Public Class Form1
 
     ReadOnly Property Récup_MRQ As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer
+            Dim ColDépart As Integer
 
             Dim mRQ() As String
-            num = Début.Value
+            ColDépart = Début.Value
             ReDim Preserve mRQ(0)
 
             ' When Début falls between chord rows, the chord already sounding there comes first.
             ' For example, chords at rows 1, 5 and 9 with Début = 3 give the markers of rows 1, 5
             ' and 9.
-            If Trim(Grid2.Cell(2, num).Text) = "" Then
+            If Trim(Grid2.Cell(2, ColDépart).Text) = "" Then
                 j = Det_AccordPréced(Début.Value)
-                mRQ(0) = Trim(Grid2.Cell(1, j).Text)
-                num = Det_AccordSuiv(Début.Value)
+                mRQ(0) = Trim(Grid2.Cell(LigneMarqueurGrid2, j).Text)
+                ColDépart = Det_AccordSuiv(Début.Value)
                 CountAcc = CountAcc + 1
             End If
 
             ' This runs to row 60 whatever Terme is. Chord rows without a repeat count are still
             ' listed.
-            For j = num To 60
+            For j = ColDépart To NbMesuresGrid2
                 If Trim(Grid2.Cell(2, j).Text) <> "" Then
                     ' Grows the array one slot at a time so Join gets no trailing empty entries.
                     If CountAcc > UBound(mRQ) Then ReDim Preserve mRQ(CountAcc)
-                    mRQ(CountAcc) = Trim(Grid2.Cell(1, j).Text)
+                    mRQ(CountAcc) = Trim(Grid2.Cell(LigneMarqueurGrid2, j).Text)
                     CountAcc = CountAcc + 1
                 End If
             Next
-            result = Join(mRQ, ",")
-            Return result
+            Return Join(mRQ, ",")
         End Get
     End Property
 
@@ -137,23 +135,21 @@ Partial Public Class Form1
     ''' </summary>
     ReadOnly Property Récup_AllMRQ As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer = 1
+            Dim ColDépart As Integer = 1
 
             Dim mRQ() As String
             ReDim Preserve mRQ(0)
 
-            For j = num To 60
+            For j = ColDépart To NbMesuresGrid2
                 If Trim(Grid2.Cell(2, j).Text) <> "" Then
                     If CountAcc > UBound(mRQ) Then ReDim Preserve mRQ(CountAcc)
-                    mRQ(CountAcc) = Trim(Grid2.Cell(1, j).Text)
+                    mRQ(CountAcc) = Trim(Grid2.Cell(LigneMarqueurGrid2, j).Text)
                     CountAcc = CountAcc + 1
                 End If
             Next
-            result = Join(mRQ, ",")
-            Return result
+            Return Join(mRQ, ",")
         End Get
     End Property
 
@@ -163,26 +159,24 @@ Partial Public Class Form1
     ''' </summary>
     ReadOnly Property Récup_Répet As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer
+            Dim ColDépart As Integer
             Dim DerAcc As Integer
 
             Dim Répet() As String
             DerAcc = Det_NumDerAccord()
-            num = Début.Value
+            ColDépart = Début.Value
             ReDim Preserve Répet(0)
 
-            For j = num To DerAcc
-                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(3, j).Text) <> "" Then
+            For j = ColDépart To DerAcc
+                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(LigneRépetGrid2, j).Text) <> "" Then
                     If CountAcc > UBound(Répet) Then ReDim Preserve Répet(CountAcc)
-                    Répet(CountAcc) = Trim(Grid2.Cell(3, j).Text)
+                    Répet(CountAcc) = Trim(Grid2.Cell(LigneRépetGrid2, j).Text)
                     CountAcc = CountAcc + 1
                 End If
             Next
-            result = Join(Répet, ",")
-            Return result
+            Return Join(Répet, ",")
         End Get
     End Property
 
@@ -192,31 +186,30 @@ Partial Public Class Form1
     ''' </summary>
     ReadOnly Property Récup_Répet2 As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer
+            Dim ColDépart As Integer
             Dim DerAcc As Integer
             Dim Dernier As Integer
 
             Dim Répet() As String
             Dernier = Terme.Value
-            num = Début.Value
+            ColDépart = Début.Value
             ReDim Preserve Répet(0)
 
             ' When Début falls between chord rows, the first count is the number of bars left of
             ' the chord already sounding. For example, chords at rows 1 and 5 with Début = 3 give
             ' 2.
-            If Trim(Grid2.Cell(2, num).Text) = "" Then
-                Répet(0) = Det_RépetSuiv(num)
+            If Trim(Grid2.Cell(2, ColDépart).Text) = "" Then
+                Répet(0) = Det_RépetSuiv(ColDépart)
                 CountAcc = CountAcc + 1
-                num = Det_AccordSuiv(Début.Value)
+                ColDépart = Det_AccordSuiv(Début.Value)
             End If
 
-            For j = num To Dernier
-                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(3, j).Text) <> "" Then
+            For j = ColDépart To Dernier
+                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(LigneRépetGrid2, j).Text) <> "" Then
                     If CountAcc > UBound(Répet) Then ReDim Preserve Répet(CountAcc)
-                    Répet(CountAcc) = Trim(Grid2.Cell(3, j).Text)
+                    Répet(CountAcc) = Trim(Grid2.Cell(LigneRépetGrid2, j).Text)
                     CountAcc = CountAcc + 1
                 End If
             Next
@@ -236,8 +229,7 @@ Partial Public Class Form1
             End If
 
 
-            result = Join(Répet, ",")
-            Return result
+            Return Join(Répet, ",")
         End Get
     End Property
 
@@ -247,26 +239,24 @@ Partial Public Class Form1
     ''' </summary>
     ReadOnly Property Récup_AllRépet As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer
+            Dim ColDépart As Integer
             Dim DerAcc As Integer
 
             Dim Répet() As String
             DerAcc = Det_NumDerAccord()
-            num = 1
+            ColDépart = 1
             ReDim Preserve Répet(0)
 
-            For j = num To DerAcc
-                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(3, j).Text) <> "" Then
+            For j = ColDépart To DerAcc
+                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(LigneRépetGrid2, j).Text) <> "" Then
                     If CountAcc > UBound(Répet) Then ReDim Preserve Répet(CountAcc)
-                    Répet(CountAcc) = Trim(Grid2.Cell(3, j).Text)
+                    Répet(CountAcc) = Trim(Grid2.Cell(LigneRépetGrid2, j).Text)
                     CountAcc = CountAcc + 1
                 End If
             Next
-            result = Join(Répet, ",")
-            Return result
+            Return Join(Répet, ",")
         End Get
     End Property
 
@@ -279,7 +269,7 @@ Partial Public Class Form1
         Dim j As Integer = 0
         Det_RépetSuiv = -1
 
-        Do While Trim(Grid2.Cell(2, i).Text) = "" And i <= 60
+        Do While Trim(Grid2.Cell(2, i).Text) = "" And i <= NbMesuresGrid2
             i = i + 1
             j = j + 1
         Loop
@@ -309,75 +299,69 @@ Partial Public Class Form1
 
     ReadOnly Property Récup_NumMagnéto As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer
+            Dim ColDépart As Integer
 
             Dim NumDia() As String
-            num = Début.Value
+            ColDépart = Début.Value
             ReDim Preserve NumDia(0)
 
             ' The carried-over entry takes the preceding chord's variation even if that row has no
             ' repeat count.
-            If Trim(Grid2.Cell(2, num).Text) = "" Then
+            If Trim(Grid2.Cell(2, ColDépart).Text) = "" Then
                 j = Det_AccordPréced(Début.Value)
 
                 NumDia(0) = IdentVariation(j)
-                num = Det_AccordSuiv(Début.Value)
+                ColDépart = Det_AccordSuiv(Début.Value)
                 CountAcc = CountAcc + 1
             End If
 
-            For j = num To 60
+            For j = ColDépart To NbMesuresGrid2
 
                 ' Unlike Récup_MRQ, rows with an empty column 3 are skipped. The marker and
                 ' variation lists line up only when every chord row has a repeat count.
-                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(3, j).Text) <> "" Then
+                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(LigneRépetGrid2, j).Text) <> "" Then
                     If CountAcc > UBound(NumDia) Then ReDim Preserve NumDia(CountAcc)
                     NumDia(CountAcc) = IdentVariation(j)
                     CountAcc = CountAcc + 1
                 End If
             Next
-            result = Join(NumDia, ",")
-            Return result
+            Return Join(NumDia, ",")
         End Get
     End Property
 
     ReadOnly Property Récup_AllNumMagnéto As String
         Get
-            Dim result As String = String.Empty
             Dim CountAcc As Integer = 0
             Dim j As Integer
-            Dim num As Integer
+            Dim ColDépart As Integer
 
             Dim NumDia() As String
 
-            num = 1
+            ColDépart = 1
             ReDim Preserve NumDia(0)
-            For j = num To 60
-                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(3, j).Text) <> "" Then
+            For j = ColDépart To NbMesuresGrid2
+                If Trim(Grid2.Cell(2, j).Text) <> "" And Trim(Grid2.Cell(LigneRépetGrid2, j).Text) <> "" Then
                     If CountAcc > UBound(NumDia) Then ReDim Preserve NumDia(CountAcc)
 
                     NumDia(CountAcc) = IdentVariation(j)
                     CountAcc = CountAcc + 1
                 End If
             Next
-            result = Join(NumDia, ",")
-            Return result
+            Return Join(NumDia, ",")
         End Get
     End Property
 
     ReadOnly Property Récup_Répéter As Boolean
         Get
-            Dim result As Boolean = Répéter.Checked
-            Return result
+            Return Répéter.Checked
         End Get
     End Property
 
     Property PDébut As Decimal
         Get
-            Dim nb As Decimal = Début.Value
-            Return nb
+            Return Début.Value
         End Get
         Set(ByVal value As Decimal)
             Début.Value = value
@@ -387,10 +371,8 @@ Partial Public Class Form1
     Property PFin As Decimal
         Get
             ' Reading through Integer rounds away any fractional part of Terme.
-            Dim num As Integer = Terme.Value
-            Dim nb As Decimal
-            nb = num
-            Return nb
+            Dim FinArrondie As Integer = Terme.Value
+            Return FinArrondie
         End Get
         Set(ByVal value As Decimal)
             Terme.Value = value
@@ -399,8 +381,7 @@ Partial Public Class Form1
 
     ReadOnly Property Récup_ExportCTRL As Boolean
         Get
-            Dim result As Boolean = ExporterCTRL
-            Return result
+            Return ExporterCTRL
         End Get
     End Property
 
@@ -415,17 +396,13 @@ Partial Public Class Form1
 
     ReadOnly Property Récup_Volume(PisteMidi As Integer) As String
         Get
-            Dim result As String = Mix.PisteVolume(PisteMidi).Value
-            Return result
+            Return Mix.PisteVolume(PisteMidi).Value
         End Get
     End Property
 
     ReadOnly Property Récup_VolumeActif(PisteMidi As Integer) As Boolean
         Get
-            ' Checked goes through a String and back to Boolean, so the result matches Checked.
-            Dim result As String = Mix.muteVolume(PisteMidi).Checked
-
-            Return result
+            Return Mix.muteVolume(PisteMidi).Checked
         End Get
     End Property
 
@@ -434,40 +411,35 @@ Partial Public Class Form1
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
             ' Checked is returned as the text "True" or "False". Callers compare strings, not
             ' Booleans.
-            Dim result As String = SelBloc(IdxGen).Checked
-            Return result
+            Return SelBloc(IdxGen).Checked
         End Get
     End Property
 
     ReadOnly Property Récup_Delay(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = PisteDelay(IdxGen).Checked
-            Return result
+            Return PisteDelay(IdxGen).Checked
         End Get
     End Property
 
     ReadOnly Property Récup_DébutSouche(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = PisteDébut(IdxGen).Checked
-            Return result
+            Return PisteDébut(IdxGen).Checked
         End Get
     End Property
 
     ReadOnly Property Récup_Accent(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = Trim(PisteAccent(IdxGen).Text)
-            Return result
+            Return Trim(PisteAccent(IdxGen).Text)
         End Get
     End Property
 
     ReadOnly Property Récup_Octave(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = Trim(PisteOctave(IdxGen).Text)
-            Return result
+            Return Trim(PisteOctave(IdxGen).Text)
         End Get
     End Property
 
@@ -476,34 +448,31 @@ Partial Public Class Form1
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
             ' The first list entry gives -1, and no selection gives -2. Index 1 therefore becomes
             ' program 0.
-            Dim result As String = PistePRG(IdxGen).SelectedIndex - 1
-            Return result
+            Return PistePRG(IdxGen).SelectedIndex - 1
         End Get
     End Property
 
     ReadOnly Property Récup_Dyn(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = Trim(PisteDyn(IdxGen).Text)
-            Return result
+            Return Trim(PisteDyn(IdxGen).Text)
         End Get
     End Property
 
     ReadOnly Property Récup_Dyn2(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = PisteDyn2(IdxGen).Value
-            Return result
+            Return PisteDyn2(IdxGen).Value
         End Get
     End Property
 
     ReadOnly Property Récup_PAN(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As Object = Det_PAN(IdxGen)
+            Dim ChoixPan As Integer = Det_PAN(IdxGen)
             ' Maps the three pan choices to the MIDI pan values for left, centre and right. Any
             ' other value falls back to 0, the same as left.
-            Select Case result
+            Select Case ChoixPan
                 Case 1
                     Return "0"
                 Case 2
@@ -519,8 +488,7 @@ Partial Public Class Form1
     ReadOnly Property Récup_Souche(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim result As String = Trim(PisteSouche(IdxGen).Text)
-            Return result
+            Return Trim(PisteSouche(IdxGen).Text)
         End Get
     End Property
 
@@ -539,8 +507,7 @@ Partial Public Class Form1
     ReadOnly Property Récup_Motif(PisteMidi As Integer, Magnéto As Integer) As String
         Get
             Dim IdxGen As Integer = Det_IndexGénérateur(PisteMidi, Magnéto)
-            Dim text As String = BoutMotif(IdxGen).Text
-            Return Trim(text)
+            Return Trim(BoutMotif(IdxGen).Text)
         End Get
     End Property
 

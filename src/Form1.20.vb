@@ -232,7 +232,7 @@ Partial Public Class Form1
         ' The editor is hidden before the row check, so it closes even when the edit is discarded.
         ' Only row 1 holds markers.
         TMarqueur.Visible = False
-        If Grid2.ActiveCell.Row <> 1 Then Exit Sub
+        If Grid2.ActiveCell.Row <> LigneMarqueurGrid2 Then Exit Sub
 
         ' Only the text before the first line break is kept as the marker.
         sep = TMarqueur.Text.Split(vbCrLf)
@@ -276,7 +276,7 @@ Partial Public Class Form1
         TMarqueur2.Visible = False
         ' Only row 3 holds repeat counts, and non-numeric text is ignored without changing
         ' anything.
-        If Grid2.ActiveCell.Row <> 3 Then Exit Sub
+        If Grid2.ActiveCell.Row <> LigneRépetGrid2 Then Exit Sub
 
         If Not IsNumeric(TMarqueur2.Text) Then
             Exit Sub
@@ -296,7 +296,7 @@ Partial Public Class Form1
         index = Det_NumDerAccord()
         ' The repeats must fit in the 60 chord columns. If Det_NumDerAccord returns 55, a count of
         ' 6 reaches 60 and is kept, while a count of 7 reaches 61 and is rejected.
-        If index + (NB_Répet - 1) > 60 Then Exit Sub
+        If index + (NB_Répet - 1) > NbMesuresGrid2 Then Exit Sub
 
         If NB_Répet <= 0 Then
             Exit Sub
@@ -446,7 +446,7 @@ Partial Public Class Form1
         ' NumAcc stays advanced by one.
         NumAcc = NumAcc + 1
 
-        For i = NumAcc To 60
+        For i = NumAcc To NbMesuresGrid2
 
             If Grid2.Cell(2, i).Text <> "" Then
                 Num = i
@@ -559,7 +559,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ComboBox2_SelectedIndexChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox2.SelectedIndexChanged
-        'Synchro liste déroulante minorQ / majeure ajout 03/08/2021
+        'Synchro liste déroulante minorQ / majeure
 
         If EnChargement = False Then ComboBox1.SelectedIndex = ComboBox2.SelectedIndex Else ComboBox1.SelectedIndex = ComboBox2.SelectedIndex
 
@@ -633,7 +633,7 @@ Partial Public Class Form1
 
 
     Private Sub EffacerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EffacerToolStripMenuItem.Click
-        Select Case CInt(OngletCours_Edition)
+        Select Case OngletCours_Edition
 
             Case 0
 
@@ -709,7 +709,7 @@ Partial Public Class Form1
     Public Sub AccConcentrer()
 
         Dim i, j As Integer
-        Dim tab As Object
+        Dim MotsTona As Object
 
         Dim ListeAcc As New List(Of Accgrid2)
         Dim ListeEvH As New List(Of EventH)
@@ -725,12 +725,12 @@ Partial Public Class Form1
 
         ' Only columns that hold a chord are collected, so a marker in a column without a chord is
         ' dropped by the compaction.
-        For i = 1 To 60
+        For i = 1 To NbMesuresGrid2
 
             If Trim(Grid2.Cell(2, i).Text) <> "" Then
 
                 Dim NewGrid As New Accgrid2
-                NewGrid.Marqueur = Trim(Grid2.Cell(1, i).Text)
+                NewGrid.Marqueur = Trim(Grid2.Cell(LigneMarqueurGrid2, i).Text)
                 NewGrid.Accord = Trim(Grid2.Cell(2, i).Text)
                 NewGrid.Magneto = IdentVariation(i)
                 NewGrid.PosOld = i
@@ -766,7 +766,7 @@ Partial Public Class Form1
 
             j = ListeAcc.IndexOf(Acc) + 1
 
-            Grid2.Cell(1, j).Text = Acc.Marqueur
+            Grid2.Cell(LigneMarqueurGrid2, j).Text = Acc.Marqueur
             Grid2.Cell(2, j).Text = Acc.Accord
 
             Dim Tonalité As String
@@ -774,10 +774,10 @@ Partial Public Class Form1
             Tonalité = ListeEvH(j - 1).Tonalité
 
             maj = Det_RelativeMajeure2(Tonalité)
-            tab = Split(maj, " ")
+            MotsTona = Split(maj, " ")
 
-            Grid2.Cell(2, j).BackColor = DicoCouleur(Trim(tab(0)))
-            Grid2.Cell(2, j).ForeColor = DicoCouleurLettre(tab(0))
+            Grid2.Cell(2, j).BackColor = DicoCouleur(Trim(MotsTona(0)))
+            Grid2.Cell(2, j).ForeColor = DicoCouleurLettre(MotsTona(0))
 
             ChoixVariationGrid2(j, j, Acc.Magneto + 4)
 
@@ -803,7 +803,7 @@ Partial Public Class Form1
         Next
 
         ' The last chord went to column i + 1, so clearing starts after it.
-        For i = i + 2 To 60
+        For i = i + 2 To NbMesuresGrid2
 
             TableEventH(i, 1, 1).Ligne = -1
 
@@ -831,7 +831,7 @@ Partial Public Class Form1
 
         For j = 1 To Grid2.Cols - 1
 
-            Grid2.Cell(1, j).Text = ""
+            Grid2.Cell(LigneMarqueurGrid2, j).Text = ""
             Grid2.Cell(2, j).Text = ""
             Grid2.Cell(2, j).BackColor = Color.White
 
