@@ -130,7 +130,7 @@ Partial Public Class Form1
             Macc = Trim(Grid2.Cell(2, c).Text)
             If Macc <> "" Then
                 Dim Yacc() As String  'Accord
-                Dim Var As String
+                Dim NoteTransp As String
                 Yacc = Macc.Split(" ")
                 Yacc(0) = TradD(Yacc(0))
 
@@ -144,24 +144,24 @@ Partial Public Class Form1
                 Yacc = TableEventH(c, 1, 1).Mode.Split(" ")
                 Yacc(0) = TradD(Yacc(0))
                 i = ListNdé.IndexOf(Yacc(0))
-                Var = ListNotesMajd(i + Num)
+                NoteTransp = ListNotesMajd(i + Num)
                 ' Only the first two words are kept here, and Yacc(1) must exist, so Mode, Gamme
                 ' and Tonalité each need a root and a second word. Transposer3 instead joins back
                 ' every word.
-                TableEventH(c, 1, 1).Mode = Trim(Var & " " & Yacc(1))
+                TableEventH(c, 1, 1).Mode = Trim(NoteTransp & " " & Yacc(1))
                 Yacc = TableEventH(c, 1, 1).Gamme.Split(" ")
                 Yacc(0) = TradD(Yacc(0))
                 i = ListNdé.IndexOf(Yacc(0))
-                Var = ListNotesMajd(i + Num)
-                TableEventH(c, 1, 1).Gamme = Trim(Var & " " & Yacc(1))
-                Grid2.Cell(11, c).Text = Trim(TableEventH(c, 1, 1).Gamme)
+                NoteTransp = ListNotesMajd(i + Num)
+                TableEventH(c, 1, 1).Gamme = Trim(NoteTransp & " " & Yacc(1))
+                Grid2.Cell(LigneGammeGrid2, c).Text = Trim(TableEventH(c, 1, 1).Gamme)
 
                 Yacc = TableEventH(c, 1, 1).Tonalité.Split(" ")
                 Yacc(0) = TradD(Yacc(0))
 
                 i = ListNdé.IndexOf(Yacc(0))
-                Var = ListNotesMajd(i + Num)
-                TableEventH(c, 1, 1).Tonalité = Trim(Var & " " & Yacc(1))
+                NoteTransp = ListNotesMajd(i + Num)
+                TableEventH(c, 1, 1).Tonalité = Trim(NoteTransp & " " & Yacc(1))
                 N = TableEventH(c, 1, 1).Tonalité
                 ' Colours come from the relative major of the tonality, so a minor key and its
                 ' relative major get the same colour.
@@ -172,8 +172,8 @@ Partial Public Class Form1
 
                 Grid2.Cell(2, c).BackColor = DicoCouleur(Trim(TabNacc(0)))
                 Grid2.Cell(2, c).ForeColor = DicoCouleurLettre(TabNacc(0))
-                Grid2.Cell(11, c).BackColor = DicoCouleur(Trim(TabNacc(0)))
-                Grid2.Cell(11, c).ForeColor = DicoCouleurLettre(TabNacc(0))
+                Grid2.Cell(LigneGammeGrid2, c).BackColor = DicoCouleur(Trim(TabNacc(0)))
+                Grid2.Cell(LigneGammeGrid2, c).ForeColor = DicoCouleurLettre(TabNacc(0))
 
                 ' Respelling is skipped for C Maj.
                 If TableEventH(c, 1, 1).Tonalité <> "C Maj" Then
@@ -202,7 +202,6 @@ Partial Public Class Form1
         'transposition des accords et mode Maj
         Dim c As Integer
         Dim Macc, mGam, mTon As String
-        Dim ListNdé As New List(Of String)
 
         ' A zero shift returns at once, so Transposer_Note never sees num = 0 from here.
         If Num = 0 Then
@@ -228,7 +227,7 @@ Partial Public Class Form1
                 Yacc = TableEventH(c, 1, 1).Gamme.Split(" ")
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
                 TableEventH(c, 1, 1).Gamme = Join(Yacc, " ")
-                Grid2.Cell(11, c).Text = TradEventHLat(Trim(TableEventH(c, 1, 1).Gamme))
+                Grid2.Cell(LigneGammeGrid2, c).Text = TradEventHLat(Trim(TableEventH(c, 1, 1).Gamme))
 
                 Yacc = TableEventH(c, 1, 1).Tonalité.Split(" ")
                 Yacc(0) = Trim(Transposer_Note(Num, Yacc(0)))
@@ -244,8 +243,8 @@ Partial Public Class Form1
 
                 Grid2.Cell(2, c).BackColor = DicoCouleur(Trim(TabNacc(0)))
                 Grid2.Cell(2, c).ForeColor = DicoCouleurLettre(TabNacc(0))
-                Grid2.Cell(11, c).BackColor = DicoCouleur(Trim(TabNacc(0)))
-                Grid2.Cell(11, c).ForeColor = DicoCouleurLettre(TabNacc(0))
+                Grid2.Cell(LigneGammeGrid2, c).BackColor = DicoCouleur(Trim(TabNacc(0)))
+                Grid2.Cell(LigneGammeGrid2, c).ForeColor = DicoCouleurLettre(TabNacc(0))
 
                 If TableEventH(c, 1, 1).Tonalité <> "C Maj" Then
                     Call Det_Alter(c)
@@ -253,7 +252,7 @@ Partial Public Class Form1
 
                 ' La racine de la voix (ligne 12) monte ou descend du même intervalle.
                 TableEventH(c, 1, 1).Racine = TRacine2(TRacine2.IndexOf(Trim(TableEventH(c, 1, 1).Racine)) + Num)
-                Grid2.Cell(12, c).Text = TableEventH(c, 1, 1).Racine
+                Grid2.Cell(LigneRacineGrid2, c).Text = TableEventH(c, 1, 1).Racine
             End If
         Next c
 
@@ -341,53 +340,53 @@ Partial Public Class Form1
         Dim alteration As String
         alteration = "b"
 
-        Dim mélodie() As String
-        mélodie = TableEventH(m, 1, 1).Tonalité.Split(" ")
+        Dim Mots() As String
+        Mots = TableEventH(m, 1, 1).Tonalité.Split(" ")
 
-        If Harmonie.listMaj.IndexOf(mélodie(0)) = -1 Then
+        If Harmonie.listMaj.IndexOf(Mots(0)) = -1 Then
             'The tonalité is out of key
-            mélodie(0) = Dico_MajHorsClef(mélodie(0))
+            Mots(0) = Dico_MajHorsClef(Mots(0))
             ' Join with no delimiter uses a single space, so the rebuilt text keeps the "root
             ' word" layout.
-            TableEventH(m, 1, 1).Tonalité = Join(mélodie)
+            TableEventH(m, 1, 1).Tonalité = Join(Mots)
         End If
 
         ' Keys at index 6 or below in Harmonie.listMaj are spelled with sharps, later ones with
         ' flats. The index is taken after the out-of-key root has been replaced above.
-        If Harmonie.listMaj.IndexOf(mélodie(0)) <= 6 Then
+        If Harmonie.listMaj.IndexOf(Mots(0)) <= 6 Then
             alteration = "#"
         End If
 
         'si l'accord est hors clé on le corrige pour le réinscrire dans la clé de C Maj/Min
-        mélodie = TableEventH(m, 1, 1).Mode.Split(" ")
+        Mots = TableEventH(m, 1, 1).Mode.Split(" ")
 
         ' Any second word other than "Maj" is checked against the minor list.
-        If mélodie(1) = "Maj" Then
+        If Mots(1) = "Maj" Then
             'acord
-            If Harmonie.listMaj.IndexOf(mélodie(0)) = -1 Then
+            If Harmonie.listMaj.IndexOf(Mots(0)) = -1 Then
                 'Ndé hors clé
-                mélodie(0) = Dico_MajHorsClef(mélodie(0))
-                TableEventH(m, 1, 1).Mode = Join(mélodie)
+                Mots(0) = Dico_MajHorsClef(Mots(0))
+                TableEventH(m, 1, 1).Mode = Join(Mots)
             End If
         Else
-            If Harmonie.listMin.IndexOf(mélodie(0)) = -1 Then
+            If Harmonie.listMin.IndexOf(Mots(0)) = -1 Then
                 'Ndé hors clé
-                mélodie(0) = Dico_MinHorsClef(mélodie(0))
-                TableEventH(m, 1, 1).Mode = Join(mélodie)
+                Mots(0) = Dico_MinHorsClef(Mots(0))
+                TableEventH(m, 1, 1).Mode = Join(Mots)
             End If
         End If
 
         ' Chord and scale roots are respelled with the accidental chosen for the key, so they
         ' match the tonality.
-        mélodie = TableEventH(m, 1, 1).Accord.Split(" ")
-        mélodie(0) = TradDB(mélodie(0), alteration)
-        TableEventH(m, 1, 1).Accord = Join(mélodie, " ")
+        Mots = TableEventH(m, 1, 1).Accord.Split(" ")
+        Mots(0) = TradDB(Mots(0), alteration)
+        TableEventH(m, 1, 1).Accord = Join(Mots, " ")
         Grid2.Cell(2, m).Text = TradEventHLat(Trim(TableEventH(m, 1, 1).Accord))
 
-        mélodie = TableEventH(m, 1, 1).Gamme.Split(" ")
-        mélodie(0) = TradDB(mélodie(0), alteration)
-        TableEventH(m, 1, 1).Gamme = Join(mélodie)
-        Grid2.Cell(11, m).Text = TradEventHLat(Trim(TableEventH(m, 1, 1).Gamme))
+        Mots = TableEventH(m, 1, 1).Gamme.Split(" ")
+        Mots(0) = TradDB(Mots(0), alteration)
+        TableEventH(m, 1, 1).Gamme = Join(Mots)
+        Grid2.Cell(LigneGammeGrid2, m).Text = TradEventHLat(Trim(TableEventH(m, 1, 1).Gamme))
 
     End Sub
     Private Sub GamesPRO_Click(sender As Object, e As EventArgs) Handles GammesPRO.Click
@@ -411,17 +410,17 @@ Partial Public Class Form1
         ' SortieMidi.
         If Not SortieMidi(ChoixSortieMidi).IsOpen Then SortieMidi(ChoixSortieMidi).Open()
         ' This local Canal hides the form field of the same name.
-        Dim Vélo, Canal As Byte
+        Dim Volume, Canal As Byte
         Dim k As Integer
         ' Volumes go out for the eleven tracks 0 to 10; Mix.PisteVolume and LesPistes must both
         ' hold at least that many.
         For k = 0 To 10
-            Vélo = CByte(Mix.PisteVolume(k).Value)
+            Volume = CByte(Mix.PisteVolume(k).Value)
             Canal = LesPistes(k).Canal
             ' The track channel goes to Midi.Channel unchanged, while JouerNote2 and StoperNote2
             ' take a 1-16 channel and subtract one. Values from these two sources must not be
             ' mixed.
-            SortieMidi(ChoixSortieMidi).SendControlChange(CType(Canal, Midi.Channel), Midi.Control.Volume, Convert.ToInt32(Vélo))
+            SortieMidi(ChoixSortieMidi).SendControlChange(CType(Canal, Midi.Channel), Midi.Control.Volume, Convert.ToInt32(Volume))
         Next
     End Sub
 
@@ -512,17 +511,17 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
-        Dim c, i As Integer
+        Dim ColDébut, ColFin As Integer
         Dim col As Integer
-        Dim z As String
-        Dim V
+        Dim TitreMess As String
+        Dim TexteMess
         Dim Sortie As String = ""
         Dim AccSelect As String = ""
         ' Candidate scale names, separated by spaces, are tested against the selected chords.
         Dim ListGam As String = "Maj MinH MinM PentaMin Blues Blues2 Hongrois1 Hongrois2 Oriental Arabe"
 
-        c = Grid2.Selection.FirstCol
-        i = Grid2.Selection.LastCol
+        ColDébut = Grid2.Selection.FirstCol
+        ColFin = Grid2.Selection.LastCol
 
         '_________ Marqueur SELECT_____________________
         TMarqueur.Visible = False
@@ -531,7 +530,7 @@ Partial Public Class Form1
 
 
         If Grid2.SelectionMode = SelectionModeEnum.ByColumn Then
-            For col = c To i
+            For col = ColDébut To ColFin
                 AccSelect = Trim(Grid2.Cell(2, col).Text)
                 If AccSelect <> "" Then
                     Dim ListN() As String
@@ -563,12 +562,12 @@ Partial Public Class Form1
 
                 If Trim(AccSelect) <> "" Then
                     ' The undo snapshot is taken before any scale is overwritten.
-                    Call SAUV_Annuler(c, i)
+                    Call SAUV_Annuler(ColDébut, ColFin)
 
-                    For col = c To i
+                    For col = ColDébut To ColFin
                         ' Columns without a chord keep their scale.
                         If Trim(Grid2.Cell(2, col).Text) <> "" Then
-                            Grid2.Cell(11, col).Text = TradEventHLat(Trim(AccSelect))
+                            Grid2.Cell(LigneGammeGrid2, col).Text = TradEventHLat(Trim(AccSelect))
                             TableEventH(col, 1, 1).Gamme = Trim(AccSelect)
                         End If
                     Next
@@ -584,15 +583,15 @@ Partial Public Class Form1
 
             Else
                 If LangueIHM = "fr" Then
-                    V = "Veuillez sélectionner au moins un accord"
-                    z = "Information"
+                    TexteMess = "Veuillez sélectionner au moins un accord"
+                    TitreMess = "Information"
                 Else
-                    V = "Please, select at least one chord"
-                    z = "Information"
+                    TexteMess = "Please, select at least one chord"
+                    TitreMess = "Information"
                 End If
                 Call Cacher_FormTransparents()
                 ' The dialog result is stored in col, which is not read afterwards.
-                col = MessageBox.Show(V, z, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                col = MessageBox.Show(TexteMess, TitreMess, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         End If
 

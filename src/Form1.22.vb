@@ -16,29 +16,20 @@ Partial Public Class Form1
         'Création d'un fichier Midi des calques actifs des formulaires PianoRoll
 
         Dim FichierIni As String
-        Dim Note, Octave, TickDeb, CanalMidi As Integer
-        Dim Texte, TexteNotes, TickDebF, Pos, dd As String
-        Dim TabTexte() As String 'Tableau de traitement des données
+        Dim Octave As Integer
+        Dim Texte, TexteNotes, Pos As String
         Dim TabNotes() As String 'Tableau des notes de chaque accord tabevents
-        Dim I, J, K, L, M, Kacc, NbPist, d, b, O As Integer
-        Dim Fact_Quant As Integer
-        Dim QuantifTick As String
-        Dim Object1, PositionGridAccords As String
+        Dim J, K, L, M, NbPist As Integer
+        Dim PositionGridAccords As String
         Dim Gamme As String = ""
 
-        Dim MacroEnregistrements As String
         Dim NDerAcc As Integer
-        Dim ValVel1 As Integer = 0
         Dim DuréeGlobal As Integer = 0
         Dim DuréeAccord As Integer = 0
         Dim PositionDernAcc As String
 
 
-        Dim TempoFinal As String
-        Dim LOctaves As String = ""
-        Dim Value As NoteOctaves = New NoteOctaves
-        Dim EstZaxai As Boolean = False
-        Dim VoicingOn As Boolean = False
+        Dim OctavesNote As NoteOctaves = New NoteOctaves
         Dim MonFichierText As StreamWriter = Nothing
 
         ' Callers get this empty result whenever the Try block fails before the end.
@@ -80,7 +71,7 @@ Partial Public Class Form1
             ' The duration of the last chord is read once, before the loops. Convert.ToUInt16
             ' throws on empty, non-numeric or negative cell text, which ends the export through
             ' the Catch.
-            DuréeAccord = Convert.ToUInt16(Grid2.Cell(3, NDerAcc).Text)
+            DuréeAccord = Convert.ToUInt16(Grid2.Cell(LigneRépetGrid2, NDerAcc).Text)
             '*************************************
             For L = 0 To NbPist - 1  'Boucle par PIANOROLL
 
@@ -148,11 +139,11 @@ Partial Public Class Form1
 
                         ' One Note line is written for each entry of Toctave, so a single note
                         ' name can give several lines.
-                        Value = DicoNotes(TabNotes(K))
+                        OctavesNote = DicoNotes(TabNotes(K))
 
-                        For M = 0 To UBound(Value.Toctave, 1)
+                        For M = 0 To UBound(OctavesNote.Toctave, 1)
 
-                            Octave = Value.Toctave(M)
+                            Octave = OctavesNote.Toctave(M)
 
                             ' Entries of 128 and above are skipped, since MIDI note numbers stop
                             ' at 127.
@@ -177,7 +168,7 @@ Partial Public Class Form1
                             ' before the loop. A row-3 value of 4 gives 4 * 16 = 64.
                             If PositionGridAccords <> PositionDernAcc Then
 
-                                DuréeGlobal = Convert.ToUInt16(Grid2.Cell(3, J).Text) * 16
+                                DuréeGlobal = Convert.ToUInt16(Grid2.Cell(LigneRépetGrid2, J).Text) * 16
                                 TexteNotes = Convert.ToString(DuréeGlobal) + ";"
                             Else
                                 DuréeGlobal = DuréeAccord * 16
@@ -258,28 +249,28 @@ Partial Public Class Form1
     Private Sub TabControl4_Selected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControl4.Selected
 
         'Sélection d'un onglet PianoRoll
-        Dim B As Integer
+        Dim PRollSource As Integer
         'Fires when a tab is selected after having been deselected
         OngletCours_Edition = e.TabPageIndex
 
         'Copie de la notelist de l'onglet précédent vers l'onglet actuel
 
-        Dim C As Integer
+        Dim PRollCible As Integer
         ' Only piano rolls 0 to 4 (tab pages 1 to 3, 5 and 6) take part. Leaving or entering any
         ' other page copies nothing.
         Dim nb_pistes As Integer = 5
 
-        B = PIANOROLLNPréced
-        C = Det_PianoRollOnglet(e.TabPageIndex)
+        PRollSource = PIANOROLLNPréced
+        PRollCible = Det_PianoRollOnglet(e.TabPageIndex)
 
-        If B >= 0 And B < nb_pistes And C >= 0 And C < nb_pistes Then
+        If PRollSource >= 0 And PRollSource < nb_pistes And PRollCible >= 0 And PRollCible < nb_pistes Then
 
             ' The target list is cleared first, so it ends up holding exactly the previous tab's
             ' cut / copy / paste buffer (each roll keeps its own notes in ListNotes).
-            listPIANOROLL(C).ListCCC.Clear()
+            listPIANOROLL(PRollCible).ListCCC.Clear()
 
-            For Each o As PianoRoll.NotesCCC In listPIANOROLL(B).ListCCC
-                listPIANOROLL(C).ListCCC.Add(o)
+            For Each o As PianoRoll.NotesCCC In listPIANOROLL(PRollSource).ListCCC
+                listPIANOROLL(PRollCible).ListCCC.Add(o)
             Next
         End If
 
@@ -741,7 +732,7 @@ Partial Public Class Form1
             For Col = Grid2.Selection.FirstCol To Grid2.Selection.LastCol
 
                 If Trim(Grid2.Cell(2, Col).Text) <> "" Then
-                    Grid2.Cell(12, Col).Text = SRacine
+                    Grid2.Cell(LigneRacineGrid2, Col).Text = SRacine
                     TableEventH(Col, 1, 1).Racine = SRacine
                 End If
 

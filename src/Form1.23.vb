@@ -49,12 +49,12 @@ Partial Public Class Form1
 
     Public Sub Maj_TonsVoisins(Accord)
         Dim tabA() As String
-        Dim A1, B1 As String
-        Dim C1 As Char
+        Dim Fondamentale As String
+        Dim Altération As Char
         Dim Typ As Integer
-        Dim C As Object, J As Integer
+        Dim J As Integer
         tabA = Accord.split()
-        A1 = Trad_BemDiesNote(tabA(0))
+        Fondamentale = Trad_BemDiesNote(tabA(0))
         Typ = ComboBox9.SelectedIndex + 3
 
         Dim Typ_Accord As String
@@ -67,22 +67,21 @@ Partial Public Class Form1
         ' Rows start at 1 because Maj_Total increments before writing, so the first neighbouring
         ' key lands on row 2, below the two header rows.
         ligneModulat = 1
-        C = 1
 
-        ' C1 is set only for two-character note names, where the second character is the
+        ' Altération is set only for two-character note names, where the second character is the
         ' accidental.
-        If Len(A1) = 2 Then
-            C1 = A1(1)
+        If Len(Fondamentale) = 2 Then
+            Altération = Fondamentale(1)
         End If
 
-        Dim clef1 As String = Trim(C1.ToString)
+        Dim clef1 As String = Trim(Altération.ToString)
 
         Maj_TabNotes_Majus(clef1)
 
         ' If the note is not found, J ends at TabNotes.Length. Offsets are semitones above the
         ' root and are not wrapped, so TabNotes must hold entries up to J+10.
         For J = 0 To TabNotes.Length - 1
-            If A1 = TabNotes(J) Then
+            If Fondamentale = TabNotes(J) Then
                 Exit For
             End If
         Next
@@ -179,18 +178,18 @@ Partial Public Class Form1
 
     Public Sub Maj_Total(i As Integer, Mode As String, typ As Integer, clef1 As String)
         Dim J, tonicl As Integer
-        Dim Lab_tet, Lab_Stone As String
+        Dim Lab_tet, Lab_Tonique As String
         Dim tab() As String
         tonicl = Det_TonInitial()
         Lab_tet = Trim(Label32.Text)
         ' TabNotes is rebuilt for clef1 on each call before it is indexed.
         Maj_TabNotes_Majus(clef1)
-        Lab_Stone = Trim(TabNotes(i))
-        Lab_Stone = Det_ToniqueClef(Trim(Lab_Stone), Trim(Mode))
+        Lab_Tonique = Trim(TabNotes(i))
+        Lab_Tonique = Det_ToniqueClef(Trim(Lab_Tonique), Trim(Mode))
 
         Dim Lab_Compare As String
 
-        Lab_Compare = Trim(Lab_Stone) & " " & Trim(Mode)
+        Lab_Compare = Trim(Lab_Tonique) & " " & Trim(Mode)
 
         ' The chord's own key (Label32) gets no row. The row counter only advances when a row is
         ' written, so the key rows stay contiguous.
@@ -198,8 +197,8 @@ Partial Public Class Form1
             ligneModulat = ligneModulat + 1
             Grid5.Cell(ligneModulat, 0).Text = Trim(Lab_Compare)
             Grid5.Cell(ligneModulat, 0).Font = New Font("Verdana", 8, FontStyle.Regular)
-            Lab_Stone = Retab_Mode(Trim(Lab_Stone), Trim(Mode))
-            Lab_tet = Mode3(Trim(Lab_Stone), Trim(Mode), typ, False)
+            Lab_Tonique = Retab_Mode(Trim(Lab_Tonique), Trim(Mode))
+            Lab_tet = Mode3(Trim(Lab_Tonique), Trim(Mode), typ, False)
 
             ' Mode3 returns the key's chords joined by "-". Each chord goes one column right of
             ' the key name in column 0, so the grid needs tab.Length + 1 columns.
@@ -214,15 +213,15 @@ Partial Public Class Form1
     End Sub
 
     Public Function Det_ToniqueClef(Note As String, Mode As String) As String
-        Dim Stone As String
-        Stone = Trim(Note)
+        Dim Tonique As String
+        Tonique = Trim(Note)
         ' Clef is shared state, reset to "#" on every call. Only the major keys A#, D# and G# are
         ' respelled and switch Clef to "b".
         Clef = "#"
         If Mode = "Maj" Then
             Select Case Note
                 Case "A#", "D#", "G#"
-                    Stone = Trad_DiesBem_Maj(Note)
+                    Tonique = Trad_DiesBem_Maj(Note)
 
                     Clef = "b"
                 ' For these lowercase names, the returned note stays unchanged and only Clef
@@ -237,7 +236,7 @@ Partial Public Class Form1
             End Select
         End If
 
-        Return Stone
+        Return Tonique
     End Function
 
 End Class

@@ -120,10 +120,10 @@ Partial Public Class Form1
         FichierEntréSurClic = ""
         ' La racine des accords (ligne 12) vient de ListRacines ; elle est recalculée quand le
         ' fichier ne la donne pas.
-        For c As Integer = 1 To 60
+        For c As Integer = 1 To NbMesuresGrid2
             If TableEventH(c, 1, 1).Ligne <> -1 Then
-                If Trim(Grid2.Cell(12, c).Text) = "" Then Grid2.Cell(12, c).Text = Det_RacineChoisie(TableEventH(c, 1, 1).Accord)
-                TableEventH(c, 1, 1).Racine = Trim(Grid2.Cell(12, c).Text)
+                If Trim(Grid2.Cell(LigneRacineGrid2, c).Text) = "" Then Grid2.Cell(LigneRacineGrid2, c).Text = Det_RacineChoisie(TableEventH(c, 1, 1).Accord)
+                TableEventH(c, 1, 1).Racine = Trim(Grid2.Cell(LigneRacineGrid2, c).Text)
             End If
         Next
         If FichierOuvrir <> "" Then ProjetEnregistré = Det_TexteProjet()
@@ -218,7 +218,7 @@ Partial Public Class Form1
             Lignes.Add(L)
         Next
 
-        For i = 0 To 60
+        For i = 0 To NbMesuresGrid2
             With TableEventH(i, 1, 1)
                 If .Ligne <> -1 Then
                     Lignes.Add("EventH," & i & "," & .Ligne & "," & .Position & "," & .Marqueur & "," & .Tonalité & "," & .Accord & "," & .Mode _

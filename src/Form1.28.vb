@@ -60,7 +60,7 @@ Partial Public Class Form1
         TableEventH(Colonne, 1, 1).Degré = Degré
         ' Racine de la voix : renversement et octave choisis pour l'accord source (ex. "g3").
         TableEventH(Colonne, 1, 1).Racine = Det_RacineChoisie(Acc)
-        TableEventH(Colonne, 1, 1).Marqueur = Trim(Grid2.Cell(1, Colonne).Text)
+        TableEventH(Colonne, 1, 1).Marqueur = Trim(Grid2.Cell(LigneMarqueurGrid2, Colonne).Text)
         If Nouveau Then
             ' Une nouvelle colonne prend la variation 1 ; un accord remplacé garde la sienne.
             TableEventH(Colonne, 1, 1).NumMagnéto = 0
@@ -81,31 +81,31 @@ Partial Public Class Form1
 
         Grid2.AutoRedraw = False
 
-        Grid2.Cell(1, Colonne).Text = Trim(TableEventH(Colonne, 1, 1).Marqueur)
+        Grid2.Cell(LigneMarqueurGrid2, Colonne).Text = Trim(TableEventH(Colonne, 1, 1).Marqueur)
         If Trim(TableEventH(Colonne, 1, 1).Marqueur) <> "" Then
-            Grid2.Cell(1, Colonne).BackColor = Color.AliceBlue
-            Grid2.Cell(1, Colonne).ForeColor = Color.Red
+            Grid2.Cell(LigneMarqueurGrid2, Colonne).BackColor = Color.AliceBlue
+            Grid2.Cell(LigneMarqueurGrid2, Colonne).ForeColor = Color.Red
         End If
 
         Grid2.Cell(2, Colonne).Alignment = AlignmentEnum.CenterCenter
-        Grid2.Cell(11, Colonne).Alignment = AlignmentEnum.CenterCenter
+        Grid2.Cell(LigneGammeGrid2, Colonne).Alignment = AlignmentEnum.CenterCenter
         Grid2.Cell(2, Colonne).Text = TradEventHLat(Trim(TableEventH(Colonne, 1, 1).Accord))
-        Grid2.Cell(3, Colonne).Text = Trim(Convert.ToString(TableEventH(Colonne, 1, 1).Répet))
-        Grid2.Cell(11, Colonne).Text = TradEventHLat(Trim(TableEventH(Colonne, 1, 1).Gamme))
-        Grid2.Cell(12, Colonne).Text = Trim(TableEventH(Colonne, 1, 1).Racine)
+        Grid2.Cell(LigneRépetGrid2, Colonne).Text = Trim(Convert.ToString(TableEventH(Colonne, 1, 1).Répet))
+        Grid2.Cell(LigneGammeGrid2, Colonne).Text = TradEventHLat(Trim(TableEventH(Colonne, 1, 1).Gamme))
+        Grid2.Cell(LigneRacineGrid2, Colonne).Text = Trim(TableEventH(Colonne, 1, 1).Racine)
 
         ' Même coloriage que Maj_Grilles : la colonne 1 (mode forcé) en rouge et jaune.
         If Colonne = 1 Then
             Grid2.Cell(2, Colonne).BackColor = Color.Red
             Grid2.Cell(2, Colonne).ForeColor = Color.Yellow
-            Grid2.Cell(11, Colonne).BackColor = Color.Red
-            Grid2.Cell(11, Colonne).ForeColor = Color.Yellow
+            Grid2.Cell(LigneGammeGrid2, Colonne).BackColor = Color.Red
+            Grid2.Cell(LigneGammeGrid2, Colonne).ForeColor = Color.Yellow
         Else
             Tab_Tonalité = Split(Det_RelativeMajeure2(TableEventH(Colonne, 1, 1).Tonalité), " ")
             Grid2.Cell(2, Colonne).BackColor = DicoCouleur(Trim(Tab_Tonalité(0)))
             Grid2.Cell(2, Colonne).ForeColor = DicoCouleurLettre(Trim(Tab_Tonalité(0)))
-            Grid2.Cell(11, Colonne).BackColor = DicoCouleur(Trim(Tab_Tonalité(0)))
-            Grid2.Cell(11, Colonne).ForeColor = DicoCouleurLettre(Trim(Tab_Tonalité(0)))
+            Grid2.Cell(LigneGammeGrid2, Colonne).BackColor = DicoCouleur(Trim(Tab_Tonalité(0)))
+            Grid2.Cell(LigneGammeGrid2, Colonne).ForeColor = DicoCouleurLettre(Trim(Tab_Tonalité(0)))
         End If
 
         ChoixVariationGrid2(Colonne, Colonne, TableEventH(Colonne, 1, 1).NumMagnéto + 4)
@@ -120,7 +120,7 @@ Partial Public Class Form1
     Private Sub CtrlConsistVar()
         Dim c As Integer
 
-        For c = 1 To 60
+        For c = 1 To NbMesuresGrid2
             If Trim(Grid2.Cell(2, c).Text) <> "" Then
                 If TableEventH(c, 1, 1).NumMagnéto < 0 Or TableEventH(c, 1, 1).NumMagnéto > 6 Then TableEventH(c, 1, 1).NumMagnéto = 0
                 ChoixVariationGrid2(c, c, TableEventH(c, 1, 1).NumMagnéto + 4)
@@ -163,7 +163,7 @@ Partial Public Class Form1
     '**********************************************************************************
     Private Function Det_ListeColonnes(ByVal Ligne As Integer, ByVal Valeur As Func(Of Integer, String)) As String
         Dim Liste As New List(Of String)
-        For c As Integer = 1 To 60
+        For c As Integer = 1 To NbMesuresGrid2
             If Trim(Grid2.Cell(Ligne, c).Text) <> "" Then
                 Liste.Add(Trim(Str(c)) & ".1.1," & Trim(Valeur(c)))
             End If
@@ -178,7 +178,7 @@ Partial Public Class Form1
     End Function
     Private Function Det_ListMarq() As String
         ' Un marqueur peut se trouver dans une colonne sans accord.
-        Return Det_ListeColonnes(1, Function(c) Grid2.Cell(1, c).Text)
+        Return Det_ListeColonnes(1, Function(c) Grid2.Cell(LigneMarqueurGrid2, c).Text)
     End Function
     Private Function Det_ListTon() As String
         Return Det_ListeColonnes(2, Function(c) TableEventH(c, 1, 1).Tonalité)
@@ -252,7 +252,7 @@ Partial Public Class Form1
                 .t = 1,
                 .ct = 1,
                 .Décalage = c - Col1,
-                .Marqueur = Trim(Grid2.Cell(1, c).Text)}
+                .Marqueur = Trim(Grid2.Cell(LigneMarqueurGrid2, c).Text)}
 
             If Trim(Grid2.Cell(2, c).Text) <> "" Then
                 T.Mesure_Effacer = -1
@@ -263,7 +263,7 @@ Partial Public Class Form1
                 T.Degré = TableEventH(c, 1, 1).Degré
                 T.Détails = TableEventH(c, 1, 1).Détails
                 T.Racine = TableEventH(c, 1, 1).Racine
-                T.Répet = Trim(Grid2.Cell(3, c).Text)
+                T.Répet = Trim(Grid2.Cell(LigneRépetGrid2, c).Text)
                 T.NumMagnéto = TableEventH(c, 1, 1).NumMagnéto
             Else
                 T.Mesure_Effacer = c
@@ -282,7 +282,7 @@ Partial Public Class Form1
         ' La répétition du dernier accord est choisie par l'utilisateur : Maj_Répétition la remet
         ' tant que le dernier accord reste dans cette colonne.
         ColAncienDerAcc = Det_NumDerAccord()
-        ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
+        ReptAncienDerAcc = Trim(Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text)
     End Sub
 
     ''' <summary>
@@ -315,7 +315,7 @@ Partial Public Class Form1
                 TableEventH(T.m, 1, 1).NumMagnéto = T.NumMagnéto
                 Aff_ColonneGrid2(T.m)
             Else
-                Grid2.Cell(1, T.m).Text = T.Marqueur
+                Grid2.Cell(LigneMarqueurGrid2, T.m).Text = T.Marqueur
             End If
         Next
 
@@ -327,7 +327,7 @@ Partial Public Class Form1
         End If
 
         ColAncienDerAcc = Det_NumDerAccord()
-        ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
+        ReptAncienDerAcc = Trim(Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text)
         Maj_CopieAcc(Sauv(0).m)
         Grid2.Refresh()
     End Sub
@@ -354,11 +354,11 @@ Partial Public Class Form1
         For c = Grid2.Selection.FirstCol To Grid2.Selection.LastCol
             If Trim(Grid2.Cell(2, c).Text) <> "" Then
                 Ev = TableEventH(c, 1, 1)
-                Ev.Répet = Trim(Grid2.Cell(3, c).Text)
+                Ev.Répet = Trim(Grid2.Cell(LigneRépetGrid2, c).Text)
             Else
                 Ev = New EventH With {.Ligne = -1}
             End If
-            Ev.Marqueur = Trim(Grid2.Cell(1, c).Text)
+            Ev.Marqueur = Trim(Grid2.Cell(LigneMarqueurGrid2, c).Text)
             ClipEdit.Add(Ev)
         Next
     End Sub
@@ -374,7 +374,7 @@ Partial Public Class Form1
         If ClipEdit Is Nothing OrElse ClipEdit.Count = 0 Then Exit Sub
 
         Col1 = Grid2.Selection.FirstCol
-        Col2 = Math.Min(60, Col1 + ClipEdit.Count - 1)
+        Col2 = Math.Min(NbMesuresGrid2, Col1 + ClipEdit.Count - 1)
 
         SAUV_Annuler(Col1, Col2)
 
@@ -384,7 +384,7 @@ Partial Public Class Form1
                 If c > 1 Then
                     Effacer_Grid2_3(c, c)
                     TableEventH(c, 1, 1).Marqueur = Ev.Marqueur
-                    Grid2.Cell(1, c).Text = Ev.Marqueur
+                    Grid2.Cell(LigneMarqueurGrid2, c).Text = Ev.Marqueur
                 End If
             Else
                 Ev.Position = Trim(Str(c)) & ".1.1"
@@ -395,7 +395,7 @@ Partial Public Class Form1
         Next
 
         ColAncienDerAcc = Det_NumDerAccord()
-        ReptAncienDerAcc = Trim(Grid2.Cell(3, ColAncienDerAcc).Text)
+        ReptAncienDerAcc = Trim(Grid2.Cell(LigneRépetGrid2, ColAncienDerAcc).Text)
         Maj_CopieAcc(Col1)
         Grid2.Refresh()
     End Sub
@@ -434,7 +434,7 @@ Partial Public Class Form1
         TMarqueur2.Visible = False
         DerGridCliquée = GridCours.Grid2
 
-        If Col < 1 Or Col > 60 Then Exit Sub
+        If Col < 1 Or Col > NbMesuresGrid2 Then Exit Sub
         SauveMouseColGrid2 = Col
 
         If e.Button = MouseButtons.Right Then
@@ -453,7 +453,7 @@ Partial Public Class Form1
         Dim Lig As Integer = Grid2.MouseRow
 
         If e.Button <> MouseButtons.Left Then Exit Sub
-        If Col < 1 Or Col > 60 Then Exit Sub
+        If Col < 1 Or Col > NbMesuresGrid2 Then Exit Sub
         If Grid2.Selection.FirstCol <> Grid2.Selection.LastCol Then Exit Sub
 
         Select Case Lig

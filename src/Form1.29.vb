@@ -366,7 +366,7 @@ Partial Public Class Form1
     Private Sub Grid2_Click_Harmonie(Sender As Object, e As EventArgs) Handles Grid2.Click
         Dim Colonne As Integer = Grid2.MouseCol
 
-        If Colonne < 1 Or Colonne > 60 Then Exit Sub
+        If Colonne < 1 Or Colonne > NbMesuresGrid2 Then Exit Sub
         If Grid2.MouseRow < 1 Then Exit Sub
         If Trim(Grid2.Cell(2, Colonne).Text) = "" Then Exit Sub
 
@@ -489,7 +489,7 @@ Partial Public Class Form1
     ''' comme accord pivot, dans la gamme de l'accord.
     ''' </summary>
     Private Sub Maj_ModulationRadioB2(ByVal Colonne As Integer)
-        If Colonne < 1 Or Colonne > 60 Then Exit Sub
+        If Colonne < 1 Or Colonne > NbMesuresGrid2 Then Exit Sub
         If Trim(TableEventH(Colonne, 1, 1).Accord) = "" Then Exit Sub
 
         Maj_Modulations(TableEventH(Colonne, 1, 1).Accord, TableEventH(Colonne, 1, 1).Mode)

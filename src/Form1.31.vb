@@ -34,7 +34,7 @@ Partial Public Class Form1
         For I = 1 To Grid2.Cols - 1
             If TableEventH(I, 1, 1).Ligne <> -1 Then
                 Grid2.Cell(2, I).Text = TradEventHLat(Trim(TableEventH(I, 1, 1).Accord))
-                Grid2.Cell(11, I).Text = TradEventHLat(Trim(TableEventH(I, 1, 1).Gamme))
+                Grid2.Cell(LigneGammeGrid2, I).Text = TradEventHLat(Trim(TableEventH(I, 1, 1).Gamme))
             End If
         Next
 
