@@ -93,12 +93,12 @@ Module MainArp
                     End If
                     Dim PAN As Integer = Val(F.Récup_PAN(p, Variation))
                     If PAN <> DernierPAN(Canal) Then
-                        AjouterCtrl(p, Canal, 10, PAN, Début)
+                        AjouterCtrl(p, Canal, Midi.Control.Pan, PAN, Début)
                         DernierPAN(Canal) = PAN
                     End If
                     If Not VolumeEnvoyé(Canal) AndAlso F.Récup_VolumeActif(p) Then
                         Dim Volume As Integer = Val(F.Récup_Volume(p))
-                        AjouterCtrl(p, Canal, 7, Volume, Début)
+                        AjouterCtrl(p, Canal, Midi.Control.Volume, Volume, Début)
                         VolumeEnvoyé(Canal) = True
                     End If
                 End If
@@ -120,9 +120,9 @@ Module MainArp
         If Export Then
             ' Fichier texte au format de CalquesMIDI.txt, une piste par bloc qui joue, puis
             ' Création_MidiFile écrit Création_CTemp()\djgbv58147.mid.
-            Dim Texte As String = F.Récup_CTemp & "\ArpMIDI.txt"
+            Dim FichierTexte As String = F.Récup_CTemp & "\ArpMIDI.txt"
             Dim NbPistes As Integer = 0
-            Using Ecr As New IO.StreamWriter(Texte, False)
+            Using Ecr As New IO.StreamWriter(FichierTexte, False)
                 Ecr.WriteLine("NomFichier;djgbv58147")
                 Ecr.WriteLine("Tempo;" & Trim(Str(F.Tempo.Value)))
                 Ecr.WriteLine("Métrique;" & Trim(F.Métrique.Text))
@@ -141,7 +141,7 @@ Module MainArp
                     NbPistes += 1
                 Next
             End Using
-            F.Création_MidiFile(Texte, NbPistes)
+            F.Création_MidiFile(FichierTexte, NbPistes)
         End If
     End Sub
 

@@ -5,7 +5,7 @@ Public Class Transition
     Inherits Form
 
     Private WithEvents Minuterie As New Timer
-    Private Point1, Point2 As Integer
+    Private OpacitéCours, OpacitéFin As Integer
 
     Public Sub New()
         Text = "Transition"
@@ -18,20 +18,20 @@ Public Class Transition
     Protected Overrides Sub OnLoad(e As EventArgs)
         MyBase.OnLoad(e)
         Bounds = Form1.Bounds
-        Point1 = Form1.MyPoint1
-        Point2 = Form1.MyPoint2
-        Opacity = Point1 / 100
+        OpacitéCours = Form1.MyPoint1
+        OpacitéFin = Form1.MyPoint2
+        Opacity = OpacitéCours / 100
         Minuterie.Interval = Form1.MyInterval
         Minuterie.Start()
     End Sub
 
     Private Sub Minuterie_Tick(sender As Object, e As EventArgs) Handles Minuterie.Tick
-        If Point1 = Point2 Then
+        If OpacitéCours = OpacitéFin Then
             Minuterie.Stop()
             Close()
         Else
-            Point1 += Math.Sign(Point2 - Point1)
-            Opacity = Point1 / 100
+            OpacitéCours += Math.Sign(OpacitéFin - OpacitéCours)
+            Opacity = OpacitéCours / 100
         End If
     End Sub
 
