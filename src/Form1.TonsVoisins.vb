@@ -30,13 +30,13 @@ Partial Public Class Form1
             JouerAccord(accord)
         End If
 
-        Lab_1 = Trim(Grid5.Cell(rw, cl).Text)
+        AccordGrid5 = Trim(Grid5.Cell(rw, cl).Text)
 
         ' Rows 0 and 1 are headers, so only key rows update the cadence and modulation path.
         If rw > 1 Then
-            Lab_1 = Grid5.Cell(rw, cl).Text
-            Lab_2 = Trim(Grid5.Cell(rw, 0).Text)
-            Maj_Cadence(Lab_1, Lab_2)
+            AccordGrid5 = Grid5.Cell(rw, cl).Text
+            TonalitéGrid5 = Trim(Grid5.Cell(rw, 0).Text)
+            Maj_Cadence(AccordGrid5, TonalitéGrid5)
 
             LabModulat(0).Text = Trim(Label33.Text)
             LabModulat(1).Text = Trim(Grid5.Cell(rw, cl).Text)

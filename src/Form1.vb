@@ -216,7 +216,7 @@ Partial Public Class Form1
     Dim Entrée_Position As String
 
     Private LigneCoursGrid5 As Integer
-    Dim Lab_1 As String, Lab_2 As String, TonV As String
+    Dim AccordGrid5 As String, TonalitéGrid5 As String, TonV As String
     Dim SélectionLignes As Integer
     ''' <summary>
     ''' Creating the outer list does not create the inner ones. Each inner List(Of String) needs its
