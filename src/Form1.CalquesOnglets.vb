@@ -242,7 +242,6 @@ Partial Public Class Form1
     ''' source piano roll that TabControl4_Selected copies from.
     ''' </summary>
     Private Sub TabControl4_Deselected(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlEventArgs) Handles TabControl4.Deselected
-        ' Fires when a user deselects a tab.
         PIANOROLLNPréced = Det_PianoRollOnglet(e.TabPageIndex)
     End Sub
 
@@ -377,8 +376,6 @@ Partial Public Class Form1
         Drums.Construction_F2()
 
         Drums.F2.FormBorderStyle = FormBorderStyle.None
-        ' A Form must have TopLevel set to False before it can be added to another control's
-        ' Controls collection. Windows Forms throws otherwise.
         Drums.F2.TopLevel = False
         Drums.F2.TopMost = False
         Drums.F2.Dock = DockStyle.Fill

@@ -216,7 +216,6 @@ Partial Public Class Form1
 
             AffTona()
 
-            ' The form sees key presses before the focused control does.
             Me.KeyPreview = True
 
             PlayMidi.Focus()

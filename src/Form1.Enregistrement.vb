@@ -114,7 +114,6 @@ Partial Public Class Form1
     End Sub
     ''' <summary>
     ''' Both branches do the same thing, so ComboBox1 follows ComboBox2 even while loading.
-    ''' ComboBox1 must have at least as many items as ComboBox2, or setting the index throws.
     ''' </summary>
     Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs)
         If EnChargement = False Then

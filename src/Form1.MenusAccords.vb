@@ -238,7 +238,6 @@ Partial Public Class Form1
     Sub ECR_CelluleTabtons(ByVal N_Cellule As Integer, ByVal Accord As String)
         Dim i As Integer = N_Cellule
         TabTons(i).Text = Trim(Accord)
-        ' Refresh repaints the label at once rather than waiting for the next paint.
         TabTons(i).Refresh()
 
         Dim Nne As Integer
@@ -273,8 +272,6 @@ Partial Public Class Form1
             Else
                 Nne = InStr(Accord, "4")
                 Dim Nne2 As Integer = InStr(Accord, "11")
-                ' Or works bitwise on the two positions. Neither can be negative, so the result is
-                ' nonzero whenever either one is found.
                 If Nne Or Nne2 Then
                     TableCoursAcc(Position, c).TyAcc = MenuNotes11.Text
                 Else
@@ -430,8 +427,6 @@ Partial Public Class Form1
         Dim i As Integer
         For d = 3 To 6
 
-            ' Mode2 must return at least seven chords joined by "-". Fewer fails at Acc(i), and
-            ' extras are ignored.
             Acc = Split(Mode2(Trim(tona), "Maj", d, False), "-")
             For i = 0 To 6
                 Harmonie.TableGlobalAccSubsti(d - 3, 0, i) = Acc(i)

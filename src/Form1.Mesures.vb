@@ -123,8 +123,6 @@ Partial Public Class Form1
         Modulation(0) = LCaseBémol(Modulation(0))
         Dim idxTona As Integer = Det_Modulation(Modulation(0), "4")
 
-        ' Setting SelectedIndex raises SelectedIndexChanged; -1 clears the selection and any other
-        ' value outside the list throws ArgumentOutOfRangeException.
         ComboBox1.SelectedIndex = idxTona
     End Sub
 
@@ -199,15 +197,12 @@ Partial Public Class Form1
 
         ' Each pitch class gets eleven MIDI numbers, one per octave index 0 to 10: value = class +
         ' 12 × octave. So "a" (9) at octave 4 gives 57, and the values run from 0 up to 131.
-        ' Toctave needs at least 11 slots.
         For idx_Note = 0 To 11
             NumMidi = idx_Note
             For idx_Octave = 0 To 10
                 ListeDico(idx_Note).Toctave(idx_Octave) = NumMidi
                 NumMidi = NumMidi + 12
             Next
-            ' Dictionary.Add throws on a duplicate key, so this routine can run only once on a
-            ' given DicoNotes, which must already exist.
             DicoNotes.Add(Notes(idx_Note), ListeDico(idx_Note))
             Select Case Notes(idx_Note)
                 ' Flat names are extra keys pointing at the same NoteOctaves object as their
@@ -244,7 +239,6 @@ Partial Public Class Form1
         Fermer_MIDI()
         PlayMidi.Enabled = True
         Transport.Button1.Enabled = True
-        ' ChoixSortieMidi must index an existing entry of SortieMidi or this line throws.
         SortieMidi(ChoixSortieMidi).SilenceAllNotes()
     End Sub
 

@@ -15,8 +15,6 @@ Partial Public Class Form1
         ' +6. An interval not listed leaves the result as "".
         Select Case Interval
             Case "b2", "b9"
-                ' TabNotes must hold at least 11 entries past the tonic's index, since "7M" reads
-                ' idTonique + 11.
                 note = TabNotes(idTonique + 1)
             Case "2", "9"
                 note = TabNotes(idTonique + 2)

@@ -31,8 +31,6 @@ Partial Public Class Form1
         TableEventH(Mes, Tri, Pos).Position = Trim(Position)
         TableEventH(Mes, Tri, Pos).Marqueur = Trim(Marqueur)
         TableEventH(Mes, Tri, Pos).Détails = Trim(Détails)
-        ' Convert.ToByte throws on any text that is not a whole number from 0 to 255. The
-        ' Val-based fields, by contrast, fall back to 0.
         TableEventH(Mes, Tri, Pos).Répet = Convert.ToByte(Rép)
 
         Grid2.AutoRedraw = True

@@ -83,8 +83,6 @@ Partial Public Class Form1
 
                                         Case "Tempo"
 
-                                            ' Convert.ToInt16 raises on text that is not a whole
-                                            ' number or is outside -32768..32767.
                                             Tempo.Value = Convert.ToInt16(Réglage(1))
 
                                         Case "Métrique"
@@ -147,8 +145,6 @@ Partial Public Class Form1
 
                             Case "ListMute"
                                 For i = 1 To UBound(LineComp)
-                                    ' Convert.ToBoolean accepts only "True" or "False", in any
-                                    ' letter case. Anything else raises.
                                     PisteMute(i - 1).Checked = Convert.ToBoolean(LineComp(i))
                                 Next i
 
@@ -159,7 +155,6 @@ Partial Public Class Form1
 
                             Case "ListPRG"
                                 For i = 1 To UBound(LineComp)
-                                    ' An index outside the combo's item range raises.
                                     PistePRG(i - 1).SelectedIndex = Convert.ToInt16(LineComp(i))
                                 Next i
 

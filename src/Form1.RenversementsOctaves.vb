@@ -73,8 +73,6 @@ Partial Public Class Form1
                 TabTons(13).BackColor = Couleur_Accord_DéSélectionné
                 TabTons(20).BackColor = Couleur_Accord_DéSélectionné
         End Select
-        ' Index must lie in 0..20. Outside that range nothing is cleared, and indexing TabTons
-        ' fails.
         TabTons(Index).BackColor = Couleur_Accord_Sélectionné
 
     End Sub
@@ -95,7 +93,6 @@ Partial Public Class Form1
 
         Select Case (Cad_OrigineAccord)
             Case Harmonie.Modes.Majeur, Harmonie.Modes.Cadence_Majeure
-                ' Trim drops surrounding spaces, so " V " matches like "V".
                 Return Det_IndexDegré(Trim(degré))
             Case Harmonie.Modes.MineurH, Harmonie.Modes.Cadence_Mineure
                 Return Det_IndexDegréMin(Trim(degré))

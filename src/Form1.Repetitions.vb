@@ -309,7 +309,6 @@ Partial Public Class Form1
 
         For id As Integer = 0 To UBound(tstr)
             Nnot = Harmonie.ListNotesd.IndexOf(Trim(tstr(id)))
-            ' Str puts a space before positive numbers, and Trim removes the space at the ends.
             Nnacc = Trim(Nnacc + Str(Nnot) + " ")
 
         Next
@@ -341,7 +340,6 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Each off array is sized to match its note list and zeroed, so no old entries are left.
-    ''' RunWorkerAsync throws if BGW is still busy.
     ''' </summary>
     Private Sub Button34_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
 

@@ -535,7 +535,6 @@ Partial Public Class Form1
                 If AccSelect <> "" Then
                     Dim ListN() As String
                     Dim Nd As String
-                    ' Split with no arguments splits on whitespace.
                     ListN = AccSelect.Split()
                     Nd = TradD(ListN(0))
                     If UBound(ListN) > 0 Then

@@ -4,17 +4,9 @@ Imports FlexCell
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' ReadOnly, so these can be set only where they are declared or in a constructor of this
-    ''' class, and that constructor may sit in another part of this partial class.
-    ''' </summary>
     Private ReadOnly TextFont As Font
     Private ReadOnly TitleFont As Font
 
-    ''' <summary>
-    ''' Like every List field in this class, this starts as Nothing; it must be created with New
-    ''' before Add, Count or a For Each, or those calls throw NullReferenceException.
-    ''' </summary>
     Private TCopie As List(Of TamponCopie)
     'tampon pour informations annulation grid1
     Private TZAnnulationGrid1 As TamponInfoGrid1
@@ -25,29 +17,15 @@ Partial Public Class Form1
     Private ReptAncienDerAcc As String
     Private ColAncienDerAcc As Integer
 
-    ''' <summary>
-    ''' An array declared without bounds is Nothing until it is assigned or ReDim'd, and a ReDim
-    ''' without Preserve also wipes what it held before. The same holds for the other arrays
-    ''' declared this way below.
-    ''' </summary>
     Private Tessiture() As CaractNote
     Private QuiScroll As String
 
     Private LabelPiano As List(Of Label)
     Private LabelPianoMidiIn As List(Of Label)
-    ''' <summary>
-    ''' Reading a missing key through the indexer throws KeyNotFoundException, and Add with a key
-    ''' already present throws ArgumentException. Assigning through the indexer adds or overwrites
-    ''' instead. ContainsKey or TryGetValue avoids the throw on reads.
-    ''' </summary>
     Public DicoNotes As Dictionary(Of String, NoteOctaves)
     Public Touche_CouleurPréced() As Color
     Private Num_octave As Integer
     Public MotifsPerso As List(Of Grid)
-    ''' <summary>
-    ''' One As clause covers both names, so Bcopier and Bcoller are each a List(Of Button), and each
-    ''' needs its own New.
-    ''' </summary>
     Public Bcopier, Bcoller As List(Of Button)
     Private ClipBPerso As String
 
@@ -149,16 +127,8 @@ Partial Public Class Form1
     Public ExistenceEntréeMidi As Boolean
 
     Public ListNumMes As List(Of String)
-    ''' <summary>
-    ''' Dim at class level declares a Private field, the same as the Private lines around it.
-    ''' </summary>
     Dim AffNumMes As Integer  'End MIDI
 
-    ''' <summary>
-    ''' A Byte holds only 0 to 255. With VB's integer overflow checks on, assigning an out-of-range
-    ''' Integer here throws OverflowException instead of wrapping. The same applies to Canal, N_Note
-    ''' and NoteCourante.
-    ''' </summary>
     Dim Vélocité As Byte
 
     Private Canal As Byte
@@ -173,21 +143,12 @@ Partial Public Class Form1
     Public ClipEdit As List(Of Harmonie.EventH)
     Dim ClipAnnuler As List(Of ClipAcc)
     Dim IndexAnnuler As Integer
-    ''' <summary>
-    ''' All names on this line and on the next two share the trailing As Boolean, so each starts as
-    ''' False.
-    ''' </summary>
     Dim CallB_Aff_Marqueur, CallB_Aff_Tonalité, CallB_Aff_Accord, CallB_Aff_Gamme As Boolean
 
     Dim CallB_Aff_Mesure, CallB_Aff_FIN, CallB_Aff_Métronome As Boolean
     Dim CallB_Aff_Acc As Boolean, CallB_Aff_NumMes As Boolean
 
     Dim NumAcc As Integer
-    ''' <summary>
-    ''' AccordAEtéJoué is Boolean, but AccordAEtéJoué1, AccordAEtéJoué2 and AccordAEtéJoué3 share
-    ''' the As String that follows them, so they are Strings starting as Nothing. AccordAEtéJoué_Ext
-    ''' and AccordAEtéAff are Boolean.
-    ''' </summary>
     Private AccordAEtéJoué As Boolean, AccordAEtéJoué1, AccordAEtéJoué2, AccordAEtéJoué3 As String, AccordAEtéJoué_Ext As Boolean, AccordAEtéAff As Boolean
     Private GammeAEtéJouée As Boolean
     Dim MesureCourante As Integer
@@ -201,10 +162,6 @@ Partial Public Class Form1
     Private DerGridCliquée As GridCours
 
     Private AccordMarqué As String, AccordMarquéVoisin As String
-    ''' <summary>
-    ''' Both are Integer and both start at 0. A division by Dénominateur before it is set divides by
-    ''' zero: the \ operator throws DivideByZeroException, while / gives Infinity, or NaN for 0 / 0.
-    ''' </summary>
     Dim Numérateur, Dénominateur As Integer
     Dim HelpOuvert As Boolean
 
@@ -218,10 +175,6 @@ Partial Public Class Form1
     Private LigneCoursGrid5 As Integer
     Dim AccordGrid5 As String, TonalitéGrid5 As String, TonV As String
     Dim SélectionLignes As Integer
-    ''' <summary>
-    ''' Creating the outer list does not create the inner ones. Each inner List(Of String) needs its
-    ''' own New before it is used.
-    ''' </summary>
     Private TabGammesCom As List(Of List(Of String))
     Private GammesCom As List(Of String)
 
@@ -325,9 +278,6 @@ Partial Public Class Form1
     Private Transitions As List(Of Transit)
 
     Private Etat_Extension As Ty_Extension
-    ''' <summary>
-    ''' The same indexer and Add rules as for DicoNotes apply here and to DicoAccords.
-    ''' </summary>
     Public DicPiano As Dictionary(Of String, Boolean)
 
     Private NoteAEtéJouée As Boolean
@@ -335,11 +285,6 @@ Partial Public Class Form1
 
     Public F3_Retour As String
     Public F3_Valeur As String
-    ''' <summary>
-    ''' This field is not declared WithEvents, so no Handles clause can target it. Its events must
-    ''' be wired with AddHandler, and unwired with RemoveHandler when the grid is replaced. The same
-    ''' goes for the grids held in MotifsPerso.
-    ''' </summary>
     Public Grid22 As Grid
     Dim TRacine2 As List(Of String)
 
