@@ -620,8 +620,9 @@ Partial Public Class Form1
 
         If EnChargement = True Then Return
 
-        ' Walks the 42 blocks, 0 to 41. Each block sends its program (Récup_PRG, -1 for "---") on
-        ' the channel of its track, whose Canal byte is cast directly to Midi.Channel.
+        ' Walks the 42 blocks, 0 to 41. Each block sends its program (its PRG index less one, as
+        ' Récup_PRG reads it, so "---" gives -1 and sends nothing) on the channel of its track,
+        ' whose Canal byte is cast directly to Midi.Channel.
         For index = 0 To 41
 
             Dim CanalPiste As Byte = MainArp.LesPistes(Det_IndexPisteMidi(index)).Canal
